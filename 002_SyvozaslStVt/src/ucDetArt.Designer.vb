@@ -1,0 +1,288 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class ucDetArt
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl1 remplace la méthode Dispose pour nettoyer la liste des composants.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Requise par le Concepteur Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    ' REMARQUE : la procédure suivante est requise par le Concepteur Windows Form
+    ' Elle peut être modifiée à l'aide du Concepteur Windows Form.  
+    ' Ne la modifiez pas à l'aide de l'éditeur de code.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ucDetArt))
+        Me.lblScatText = New System.Windows.Forms.Label
+        Me.lblFourn = New System.Windows.Forms.Label
+        Me.lblTailleText = New System.Windows.Forms.Label
+        Me.lblCoulText = New System.Windows.Forms.Label
+        Me.lblSCat = New System.Windows.Forms.Label
+        Me.lblTaille = New System.Windows.Forms.Label
+        Me.tt = New System.Windows.Forms.ToolTip(Me.components)
+        Me.lblLongText = New System.Windows.Forms.Label
+        Me.lblCateg = New System.Windows.Forms.Label
+        Me.lblModText = New System.Windows.Forms.Label
+        Me.lblCritText = New System.Windows.Forms.Label
+        Me.lblCrit = New System.Windows.Forms.Label
+        Me.lblCatText = New System.Windows.Forms.Label
+        Me.lblObs = New System.Windows.Forms.Label
+        Me.lblObsText = New System.Windows.Forms.Label
+        Me.lblEAN = New System.Windows.Forms.Label
+        Me.lblEANText = New System.Windows.Forms.Label
+        Me.lblCodeB = New System.Windows.Forms.Label
+        Me.gbDet = New System.Windows.Forms.GroupBox
+        Me.C1Sizer1 = New C1.Win.C1Sizer.C1Sizer
+        Me.lblCBText = New System.Windows.Forms.Label
+        Me.lblMod = New System.Windows.Forms.Label
+        Me.lblFournText = New System.Windows.Forms.Label
+        Me.lblCoul = New System.Windows.Forms.Label
+        Me.lblLong = New System.Windows.Forms.Label
+        Me.gbDet.SuspendLayout()
+        CType(Me.C1Sizer1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.C1Sizer1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'lblScatText
+        '
+        Me.lblScatText.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblScatText.ForeColor = System.Drawing.Color.RoyalBlue
+        resources.ApplyResources(Me.lblScatText, "lblScatText")
+        Me.lblScatText.Name = "lblScatText"
+        '
+        'lblFourn
+        '
+        Me.lblFourn.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblFourn.ForeColor = System.Drawing.Color.Brown
+        resources.ApplyResources(Me.lblFourn, "lblFourn")
+        Me.lblFourn.Name = "lblFourn"
+        '
+        'lblTailleText
+        '
+        Me.lblTailleText.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblTailleText.ForeColor = System.Drawing.Color.RoyalBlue
+        resources.ApplyResources(Me.lblTailleText, "lblTailleText")
+        Me.lblTailleText.Name = "lblTailleText"
+        '
+        'lblCoulText
+        '
+        Me.lblCoulText.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblCoulText.ForeColor = System.Drawing.Color.RoyalBlue
+        resources.ApplyResources(Me.lblCoulText, "lblCoulText")
+        Me.lblCoulText.Name = "lblCoulText"
+        '
+        'lblSCat
+        '
+        Me.lblSCat.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblSCat.ForeColor = System.Drawing.Color.Brown
+        resources.ApplyResources(Me.lblSCat, "lblSCat")
+        Me.lblSCat.Name = "lblSCat"
+        '
+        'lblTaille
+        '
+        Me.lblTaille.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblTaille.ForeColor = System.Drawing.SystemColors.ControlText
+        resources.ApplyResources(Me.lblTaille, "lblTaille")
+        Me.lblTaille.Name = "lblTaille"
+        '
+        'lblLongText
+        '
+        Me.lblLongText.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblLongText.ForeColor = System.Drawing.Color.RoyalBlue
+        resources.ApplyResources(Me.lblLongText, "lblLongText")
+        Me.lblLongText.Name = "lblLongText"
+        '
+        'lblCateg
+        '
+        Me.lblCateg.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblCateg.ForeColor = System.Drawing.Color.Brown
+        resources.ApplyResources(Me.lblCateg, "lblCateg")
+        Me.lblCateg.Name = "lblCateg"
+        '
+        'lblModText
+        '
+        Me.lblModText.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblModText.ForeColor = System.Drawing.Color.RoyalBlue
+        resources.ApplyResources(Me.lblModText, "lblModText")
+        Me.lblModText.Name = "lblModText"
+        '
+        'lblCritText
+        '
+        Me.lblCritText.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblCritText.ForeColor = System.Drawing.Color.RoyalBlue
+        resources.ApplyResources(Me.lblCritText, "lblCritText")
+        Me.lblCritText.Name = "lblCritText"
+        '
+        'lblCrit
+        '
+        Me.lblCrit.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblCrit.ForeColor = System.Drawing.Color.Brown
+        resources.ApplyResources(Me.lblCrit, "lblCrit")
+        Me.lblCrit.Name = "lblCrit"
+        '
+        'lblCatText
+        '
+        Me.lblCatText.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblCatText.ForeColor = System.Drawing.Color.RoyalBlue
+        resources.ApplyResources(Me.lblCatText, "lblCatText")
+        Me.lblCatText.Name = "lblCatText"
+        '
+        'lblObs
+        '
+        Me.lblObs.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblObs.ForeColor = System.Drawing.Color.Brown
+        resources.ApplyResources(Me.lblObs, "lblObs")
+        Me.lblObs.Name = "lblObs"
+        '
+        'lblObsText
+        '
+        Me.lblObsText.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblObsText.ForeColor = System.Drawing.Color.RoyalBlue
+        resources.ApplyResources(Me.lblObsText, "lblObsText")
+        Me.lblObsText.Name = "lblObsText"
+        '
+        'lblEAN
+        '
+        Me.lblEAN.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblEAN.ForeColor = System.Drawing.SystemColors.ControlText
+        resources.ApplyResources(Me.lblEAN, "lblEAN")
+        Me.lblEAN.Name = "lblEAN"
+        '
+        'lblEANText
+        '
+        Me.lblEANText.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblEANText.ForeColor = System.Drawing.Color.RoyalBlue
+        resources.ApplyResources(Me.lblEANText, "lblEANText")
+        Me.lblEANText.Name = "lblEANText"
+        '
+        'lblCodeB
+        '
+        Me.lblCodeB.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblCodeB.ForeColor = System.Drawing.SystemColors.ControlText
+        resources.ApplyResources(Me.lblCodeB, "lblCodeB")
+        Me.lblCodeB.Name = "lblCodeB"
+        '
+        'gbDet
+        '
+        Me.gbDet.Controls.Add(Me.C1Sizer1)
+        resources.ApplyResources(Me.gbDet, "gbDet")
+        Me.gbDet.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.gbDet.ForeColor = System.Drawing.Color.Blue
+        Me.gbDet.Name = "gbDet"
+        Me.gbDet.TabStop = False
+        '
+        'C1Sizer1
+        '
+        Me.C1Sizer1.AllowDrop = True
+        Me.C1Sizer1.AutoSizeMode = C1.Win.C1Sizer.AutoSizeEnum.None
+        Me.C1Sizer1.Controls.Add(Me.lblObs)
+        Me.C1Sizer1.Controls.Add(Me.lblObsText)
+        Me.C1Sizer1.Controls.Add(Me.lblEAN)
+        Me.C1Sizer1.Controls.Add(Me.lblEANText)
+        Me.C1Sizer1.Controls.Add(Me.lblCodeB)
+        Me.C1Sizer1.Controls.Add(Me.lblCBText)
+        Me.C1Sizer1.Controls.Add(Me.lblMod)
+        Me.C1Sizer1.Controls.Add(Me.lblFournText)
+        Me.C1Sizer1.Controls.Add(Me.lblCoul)
+        Me.C1Sizer1.Controls.Add(Me.lblLong)
+        Me.C1Sizer1.Controls.Add(Me.lblCatText)
+        Me.C1Sizer1.Controls.Add(Me.lblScatText)
+        Me.C1Sizer1.Controls.Add(Me.lblFourn)
+        Me.C1Sizer1.Controls.Add(Me.lblTailleText)
+        Me.C1Sizer1.Controls.Add(Me.lblCoulText)
+        Me.C1Sizer1.Controls.Add(Me.lblSCat)
+        Me.C1Sizer1.Controls.Add(Me.lblTaille)
+        Me.C1Sizer1.Controls.Add(Me.lblLongText)
+        Me.C1Sizer1.Controls.Add(Me.lblCateg)
+        Me.C1Sizer1.Controls.Add(Me.lblModText)
+        Me.C1Sizer1.Controls.Add(Me.lblCritText)
+        Me.C1Sizer1.Controls.Add(Me.lblCrit)
+        resources.ApplyResources(Me.C1Sizer1, "C1Sizer1")
+        Me.C1Sizer1.GridDefinition = "100:False:False;" & Global.Microsoft.VisualBasic.ChrW(9) & "100:False:False;"
+        Me.C1Sizer1.Name = "C1Sizer1"
+        Me.C1Sizer1.SplitterWidth = 1
+        Me.C1Sizer1.TabStop = False
+        '
+        'lblCBText
+        '
+        Me.lblCBText.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblCBText.ForeColor = System.Drawing.Color.RoyalBlue
+        resources.ApplyResources(Me.lblCBText, "lblCBText")
+        Me.lblCBText.Name = "lblCBText"
+        '
+        'lblMod
+        '
+        Me.lblMod.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblMod.ForeColor = System.Drawing.Color.Brown
+        resources.ApplyResources(Me.lblMod, "lblMod")
+        Me.lblMod.Name = "lblMod"
+        '
+        'lblFournText
+        '
+        Me.lblFournText.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblFournText.ForeColor = System.Drawing.Color.RoyalBlue
+        resources.ApplyResources(Me.lblFournText, "lblFournText")
+        Me.lblFournText.Name = "lblFournText"
+        '
+        'lblCoul
+        '
+        Me.lblCoul.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblCoul.ForeColor = System.Drawing.SystemColors.ControlText
+        resources.ApplyResources(Me.lblCoul, "lblCoul")
+        Me.lblCoul.Name = "lblCoul"
+        '
+        'lblLong
+        '
+        Me.lblLong.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.lblLong.ForeColor = System.Drawing.SystemColors.ControlText
+        resources.ApplyResources(Me.lblLong, "lblLong")
+        Me.lblLong.Name = "lblLong"
+        '
+        'ucDetArt
+        '
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.gbDet)
+        Me.Name = "ucDetArt"
+        Me.gbDet.ResumeLayout(False)
+        CType(Me.C1Sizer1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.C1Sizer1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+    Protected Friend WithEvents lblScatText As System.Windows.Forms.Label
+    Protected Friend WithEvents lblFourn As System.Windows.Forms.Label
+    Protected Friend WithEvents lblTailleText As System.Windows.Forms.Label
+    Protected Friend WithEvents lblCoulText As System.Windows.Forms.Label
+    Protected Friend WithEvents lblSCat As System.Windows.Forms.Label
+    Protected Friend WithEvents lblTaille As System.Windows.Forms.Label
+    Protected Friend WithEvents tt As System.Windows.Forms.ToolTip
+    Protected Friend WithEvents lblLongText As System.Windows.Forms.Label
+    Protected Friend WithEvents lblCateg As System.Windows.Forms.Label
+    Protected Friend WithEvents lblModText As System.Windows.Forms.Label
+    Protected Friend WithEvents lblCritText As System.Windows.Forms.Label
+    Protected Friend WithEvents lblCrit As System.Windows.Forms.Label
+    Protected Friend WithEvents lblCatText As System.Windows.Forms.Label
+    Protected Friend WithEvents lblObs As System.Windows.Forms.Label
+    Protected Friend WithEvents lblObsText As System.Windows.Forms.Label
+    Protected Friend WithEvents lblEAN As System.Windows.Forms.Label
+    Protected Friend WithEvents lblEANText As System.Windows.Forms.Label
+    Protected Friend WithEvents lblCodeB As System.Windows.Forms.Label
+    Protected Friend WithEvents gbDet As System.Windows.Forms.GroupBox
+    Protected Friend WithEvents C1Sizer1 As C1.Win.C1Sizer.C1Sizer
+    Protected Friend WithEvents lblCBText As System.Windows.Forms.Label
+    Protected Friend WithEvents lblMod As System.Windows.Forms.Label
+    Protected Friend WithEvents lblFournText As System.Windows.Forms.Label
+    Protected Friend WithEvents lblCoul As System.Windows.Forms.Label
+    Protected Friend WithEvents lblLong As System.Windows.Forms.Label
+
+End Class

@@ -1,0 +1,30 @@
+Public Class frmAddBordReper
+    Inherits System.Windows.Forms.Form
+
+    Private mOnOK As SLMsg.onOK = Nothing
+    Private mIdCat As Integer = 0
+
+    Private Sub frmAddBordReper_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Me.CenterToParent()
+    End Sub
+
+    Sub showForm(idCat As Integer, Optional ByVal onOK As SLMsg.onOK = Nothing)
+        mIdCat = idCat
+        mOnOK = onOK
+        ' Union drops duplicate (Article, TypeM) pairs, so an article found both as mono article
+        ' and as mono lot still appears twice, tagged M and L.
+        Dim l = (From a In createDS.pb_MonoArticleForCateg(mIdCat)
+                 Select a.Article, TypeM = "M").Union(From b In createDS.pb_MonoLotForCateg(mIdCat)
+                                                      Select b.Article, TypeM = "L")
+
+        cFlex.bindData(Me.grdMarch, l)
+    End Sub
+
+
+
+    Private Sub OK_Button_Click(sender As System.Object, e As System.EventArgs) Handles OK_Button.Click
+        SLMsg.DoOK(mOnOK)
+    End Sub
+
+
+End Class

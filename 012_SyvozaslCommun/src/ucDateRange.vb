@@ -1,0 +1,62 @@
+Imports Microsoft.Win32
+Imports Syvoza.slConnect
+
+Public Class ucDateRange
+
+    Public Sub New()
+        InitializeComponent()
+        InitValues(defs.gLastStartDate, defs.gLastEndDate)
+    End Sub
+
+    Private Sub ucDateRange_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim gDateRangeToolTipText As String = defs.gDateShortcutMgr.ToolTipString
+        tt.ToolTipTitle = My.Resources.TxtPlageDeDate
+        SetToolTip(gDateRangeToolTipText)
+    End Sub
+
+    ''' <summary>
+    ''' Any valid shortcut key counts as handled. Its dates apply only when the base class did not
+    ''' handle the key.
+    ''' </summary>
+    Public Overrides Function ProcessKey(ByVal code As Char) As Boolean
+        If defs.gDateShortcutMgr.IsValid(code) Then
+            If Not MyBase.ProcessKey(code) Then
+                StartDate(defs.gDateShortcutMgr.GetStartDate(code))
+                EndDate(defs.gDateShortcutMgr.GetEndDate(code))
+            End If
+            Return True
+        Else
+            Return False
+        End If
+    End Function
+
+    Public Sub Store()
+        ' The database is written only when the range changed. The remembered dates update after
+        ' Exec, so a failed call keeps the old ones.
+        If defs.gLastStartDate <> StartDate() OrElse defs.gLastEndDate <> EndDate() Then
+            Using p As New cProcExec("SetDateFilter")
+                p.AddParam("uid", slConnect.defs.gDBConfigMgr.userId)
+                p.AddParam("fromD", StartDateStr())
+                p.AddParam("toD", EndDateStr(True))
+                p.Exec()
+            End Using
+            defs.gLastStartDate = StartDate()
+            defs.gLastEndDate = EndDate()
+        End If
+    End Sub
+
+    Public Sub InitStore()
+        Try
+            Using p As New cProcExec("SetDateFilter")
+                p.AddParam("uid", slConnect.defs.gDBConfigMgr.userId)
+                p.AddParam("fromD", defs.gLastStartDate.ToShortDateString)
+                ' A range ending on the 10th sends the 11th.
+                p.AddParam("toD", defs.gLastEndDate.AddDays(1).ToShortDateString)
+                p.Exec()
+            End Using
+        Catch ex As Exception
+            'Do nothing
+        End Try
+    End Sub
+
+End Class

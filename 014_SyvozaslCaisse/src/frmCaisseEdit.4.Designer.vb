@@ -1,0 +1,56 @@
+Partial Class frmCaisseEdit
+    Inherits Syvoza.slBaseGrid.frmBaseRech
+
+    Friend WithEvents dtpPaiements As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents dtpVendeurs As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents dtpVentesAnnul As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents dtpDepenses As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents btExportComptable As System.Windows.Forms.Button
+    Friend WithEvents pnlDate As System.Windows.Forms.Panel
+    Friend WithEvents gbBoutonsBas As System.Windows.Forms.GroupBox
+    Friend WithEvents chkDispPAchat As System.Windows.Forms.CheckBox
+    Friend WithEvents chkDispModel As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPrintRemisesBanque As System.Windows.Forms.CheckBox
+    Friend WithEvents btZoom As System.Windows.Forms.Button
+    Friend WithEvents tlpnlStats As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents tlpnlRecap As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents tlpnlTotaux As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents tlpnlPaiements As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents tlpnlVenteInfo As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lblComment As System.Windows.Forms.Label
+    Friend WithEvents btEditComment As System.Windows.Forms.Button
+    Friend WithEvents pnlBasVente As System.Windows.Forms.Panel
+    Friend WithEvents fgVendeurs As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblTDepJour As System.Windows.Forms.Label
+    Friend WithEvents lblDepJour As C1.Win.C1Input.C1Label
+    Friend WithEvents chkPrintVentilationCateg As System.Windows.Forms.CheckBox
+    Friend WithEvents dtpVentilation As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents fgVentilationCateg As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents chkPrintObjJour As System.Windows.Forms.CheckBox
+    Friend WithEvents pbObsVente As System.Windows.Forms.PictureBox
+    Friend WithEvents lblTFondCaisse As System.Windows.Forms.Label
+    Friend WithEvents lblFondCaisse As C1.Win.C1Input.C1Label
+    Friend WithEvents lblFondCaisseVeille As C1.Win.C1Input.C1Label
+    Friend WithEvents lblTFondCaisseVeille As System.Windows.Forms.Label
+    Friend WithEvents lblTVA As C1.Win.C1Input.C1Label
+    Friend WithEvents lblTTVA As System.Windows.Forms.Label
+    Friend WithEvents lblBonAchat As System.Windows.Forms.Label
+    Friend WithEvents lblCarteCadeau As System.Windows.Forms.Label
+    Friend WithEvents lblReglCarteCadeau As C1.Win.C1Input.C1Label
+    Friend WithEvents lblTCarteCadeau As System.Windows.Forms.Label
+    Friend WithEvents pnlClotureAveugle As System.Windows.Forms.Panel
+    Friend WithEvents rtbClotureAveugle As System.Windows.Forms.RichTextBox
+    Friend WithEvents lblErrorClotureAveugle As System.Windows.Forms.Label
+    Friend WithEvents chkDisplayVentesModifiees As System.Windows.Forms.CheckBox
+    Friend WithEvents gbOptColMainCourante As System.Windows.Forms.GroupBox
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lblModifieePar As System.Windows.Forms.Label
+    Friend WithEvents lblModificationDe As System.Windows.Forms.Label
+    Friend WithEvents lblVenteInvalide As System.Windows.Forms.Label
+    Friend WithEvents lblCaisseInvalide As System.Windows.Forms.Label
+    Friend WithEvents rbVentilationFourn As System.Windows.Forms.RadioButton
+    Friend WithEvents rbVentilationCateg As System.Windows.Forms.RadioButton
+    Friend WithEvents fgVentilationFourn As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents pnlVentilationSelect As System.Windows.Forms.Panel
+    Friend WithEvents chkPrintVentilationFourn As System.Windows.Forms.CheckBox
+End Class

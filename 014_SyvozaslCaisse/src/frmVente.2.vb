@@ -1,0 +1,4 @@
+Partial Public Class frmVente
+    Inherits Syvoza.slBase.frmBaseDlg
+
+End Class
