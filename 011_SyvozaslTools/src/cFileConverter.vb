@@ -310,7 +310,7 @@ Public Class cItemDescDict
                             dlg.AddLineFormat(0, "Fichier {1}: La ligne {0} contient un code invalide", lineCount, fileName)
                         ElseIf Me.elems.ContainsKey(s) Then
                             If Me.elems(s) <> arr(1) Then
-                                dlg.AddLineFormat(1, "Fichier {1}, ligne {0} ignorée: le code {2} correspond déjà à une autre valeur: {3}", lineCount, fileName, s, Me.elems(s))
+                                dlg.AddLineFormat(frmExtendedMessage.MessageLevel.Attention, "Fichier {1}, ligne {0} ignorée: le code {2} correspond déjà à une autre valeur: {3}", lineCount, fileName, s, Me.elems(s))
                             End If
                         Else
                             Me.elems.Add(s, arr(1))

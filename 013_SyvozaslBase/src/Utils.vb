@@ -140,6 +140,10 @@ Public NotInheritable Class Utils
         slC.Utils.DecryptFile(fileName)
     End Sub
 
+    Public Shared Function ScrambleString(ByVal text As String) As String
+        Return slC.Utils.ScrambleString(text)
+    End Function
+
 End Class
 
 Public Enum InterfaceLanguage
@@ -151,4 +155,16 @@ Public Enum InterfaceLanguage
     Italian
     Spanish
     Undefined
+    Africans
+    Serbian
+    AF = Africans
+    EN = English
+    FR = None
+    Francais = None
+    IT = Italian
+    Normal = None
+    RU = Russian
+    SP = Spanish
+    SR = Serbian
+    Unknown = None
 End Enum

@@ -456,6 +456,37 @@ Public MustInherit Class cBasePoste
         End Set
     End Property
 
+    Public ReadOnly Property AssistanceSaisieModeles() As Boolean
+        Get
+            Return posteOpt.opt.m_assistanceSaisieModeles
+        End Get
+    End Property
+
+    Public ReadOnly Property AssistVenteLarge() As Boolean
+        Get
+            Return posteOpt.opt.m_assistVenteLarge
+        End Get
+    End Property
+
+    Public ReadOnly Property BlocageDeplacementReglement() As Boolean
+        Get
+            Return posteOpt.opt.m_blocageDeplacementReglement
+        End Get
+    End Property
+
+    ''' <summary>Code demandé pour le vendeur divers, vide si aucun</summary>
+    Public ReadOnly Property CodeVendeurDivers() As String
+        Get
+            Return If(posteOpt.opt.m_codeVendeurDivers, "")
+        End Get
+    End Property
+
+    Public ReadOnly Property ShowNumpad() As Boolean
+        Get
+            Return posteOpt.opt.m_showNumpad
+        End Get
+    End Property
+
 
 #End Region
 

@@ -279,6 +279,11 @@ Public Class cOptions
         Public m_hideFournOnPrint As Boolean
         Public m_showAssistVente As Boolean
         Public m_showEAN As Boolean
+        Public m_assistanceSaisieModeles As Boolean
+        Public m_assistVenteLarge As Boolean
+        Public m_blocageDeplacementReglement As Boolean
+        Public m_codeVendeurDivers As String
+        Public m_showNumpad As Boolean
     End Structure
 #End Region
 

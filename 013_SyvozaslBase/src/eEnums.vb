@@ -8,6 +8,12 @@ Public Enum AccessLevel As Integer
     L3
     L4
     None
+    Admin = L1
+    Caisse = L1
+    DataAdmin = L0
+    levConstruct = L0
+    RESPBOUT = L2
+    RESPMAG = L4
 End Enum
 
 Public Enum DestType As Integer
@@ -15,6 +21,15 @@ Public Enum DestType As Integer
     Fourn
     Mag
     Client
+    CCPeriode
+    cltCpt
+    daPuVers
+    DEST_GROS
+    daClient = Client
+    daInterne = Mag
+    daNone = None
+    Fournisseur = Fourn
+    Magasin = Mag
 End Enum
 
 <Flags()>
@@ -29,6 +44,11 @@ Public Enum EtiqPrintOpt
     FidelNouveau
     FidelRech
     ArtSpe
+    None
+    OneTime
+    ArticleHorsStock = ArtSpe
+    Fidel = FidelRech
+    FidelDirect = FidelNouveau
 End Enum
 
 <Flags()>
@@ -53,6 +73,42 @@ Public Enum UserAccess As Integer
     ModificationAjoutVente = 1 << 16
     VisuPAMMag = 1 << 17
     ' mettre à la puissance pour chaque nouvelle option
+    acGestionVentes = GestionCaisse
+    acRightMagasin = VisuCaissesNonCloturees
+    ADMCaisse = GestionCaisse
+    Admin = Administration
+    Advanced = Administration
+    CommandeInterneCreate = SortieStockInterne
+    Config = ChangementOptions
+    CreationArticles = CreaArt
+    DROITPA = VisuMarges
+    DROITPAM = VisuPAMMag
+    EditCaisse = GestionCaisse
+    enAchat = BonCreationStock
+    enLivrDef = BonSortieStock
+    enLocation = BonSortieStock
+    ExportCaisse = ImpressionCaisse
+    FindArt = BonCreationStock
+    GestionVendeurs = GestionCaisse
+    Grille = CreationModele
+    Imprimante = ImpressionCaisse
+    Inventaire = BonCreationStock
+    lecture = GestionStats
+    LigneImmuable = ModificationAjoutVente
+    Livraison = BonCreationStock
+    Modification = ModificationAjoutVente
+    ModifModel = CreationModele
+    None = Aucun
+    RecapCloture = VisuCaissesNonCloturees
+    Reception = BonCreationStock
+    Saisie = BonCreationStock
+    SaisieBCL = BonSortieStock
+    SeeDeletedPanier = AnnulationVente
+    SortieStockDiff = BonSortieStock
+    Stocks = BonCreationStock
+    uaCreationCategorie = CreationModele
+    uaCreationModelesBon = CreationModele
+    VenteDiffere = VentesDiff
 End Enum
 
 <Flags()>
@@ -75,6 +131,45 @@ Public Enum PosteAccess As Integer
     ' bloquer le détail des comptes lorsque fermeture de caisse
     HideFourn = 1 << 8
     ' 	masquer les fournisseurs dans les produits sur ce pdv ?
+    AccesBon_Valorise = 1 << 9
+    AccesBonComValorises = 1 << 10
+    BonReceptionStock = 1 << 11
+    BonVenteStock = 1 << 12
+    Caisse = 1 << 13
+    DisableRegPaiementCheque = 1 << 14
+    InfoStock = 1 << 15
+    ModifPR = 1 << 16
+    peBonRetourDEPOTOrDEPOTRETOUR = 1 << 17
+    peBonsSortie = 1 << 18
+    slAdmin = 1 << 19
+    Stock = 1 << 20
+    TicketR = 1 << 21
+    UserMag = 1 << 22
+    VisualiseSolde = 1 << 23
+    wManageFournPrices = 1 << 24
+    AccDroitPointageVendeur = HasPointeuse
+    AdminModifPV = AllowChangePV
+    AutorisationStocks0 = AllowQteNeg
+    AutorisationStocks0PourLesCommandesInternes = AllowComQteNeg
+    AutoriserQttNeg = AllowQteNeg
+    DontHaveClients = HideFourn
+    DontUseCaisse = BlockCaisseDetail
+    ENTREE = AllowVisuPA
+    FOURN = HideFourn
+    ModificationDesPrixDeVente = AllowChangePV
+    ModifierPrixVente = AllowChangePV
+    ModifyPerHandMadeProduct = AllowArtDivers
+    ModifyPerHasPointeuse = HasPointeuse
+    ModifyPerHasPurchasePrice = AllowVisuPA
+    ModifyPerHasVentePrice = AllowChangePV
+    ModifyPerStartDate = PeriodeSolde
+    ModifyPerStock0 = AllowQteNeg
+    ModifyPerStock0CommandeIntern = AllowComQteNeg
+    PeriodeDeSolde = PeriodeSolde
+    peSaisieDIVERS = AllowArtDivers
+    PVARTICLE = AllowChangePV
+    PXACH = AllowVisuPA
+    UtilisationDUnePointeuse = HasPointeuse
 End Enum
 
 Public Enum FilterTableType As Integer
@@ -84,18 +179,57 @@ Public Enum FilterTableType As Integer
     DateFilter
     Client
     CliMag
+    Magasinier
+    ClientMag2 = CliMag
+    fctClient = Client
+    fctCliMag = CliMag
+    fctMagasin = Magasin
+    FLTCLI = Client
+    FLTCLIMAG = CliMag
+    FLTCRIT = Critere
+    FLTDATE = DateFilter
+    FLTMAG = Magasin
+    Mag = Magasin
 End Enum
 
 Public Enum ModeVisualisation
     Consultation = 1
     Modification
     Saisie
+    Normal
+    ReadOnly_
+    Stock
+    TypeDeBon
+    VisualisationMulti
+    VisualisationUnique
+    Creation = Saisie
+    Edition = Modification
+    Lecture = Consultation
+    ModeConsultation = Consultation
+    ModeEdition = Modification
+    Modify = Modification
+    [ReadOnly] = Consultation
+    Visualisation = Consultation
 End Enum
 
 Public Enum ModeBon As Integer
     Fournisseur = 0
     Interne
     Client
+    Bon
+    Consultation
+    eMoOutDepot
+    enByDepot
+    Entree
+    Facture
+    Inventaire
+    Rech
+    Recherche
+    Standard
+    Commande = Fournisseur
+    enClient = Client
+    enPrincipal = Fournisseur
+    LivraisonFournisseur = Fournisseur
 End Enum
 
 Public Enum TypeFact As Integer
@@ -107,6 +241,7 @@ Public Enum TypeFact As Integer
 
     FactureClient
     AvoirClient
+    saNone = None
 End Enum
 
 Public Enum TypeBonLivraison
@@ -121,6 +256,65 @@ Public Enum TypeBonLivraison
     RetourClient
     Libre
     Temporaire
+    Avoir
+    BHFact
+    BLCB
+    BLCI
+    BLFact
+    BLI
+    BLInterne
+    BLQ
+    BLX
+    BonSortieStockDiff
+    BPF
+    ClientDirect
+    CommissionaireVersAcheteurFinal
+    enBE
+    enBL
+    enFR
+    enLD
+    enLDC
+    enLF
+    enLocationEnCours
+    enLR
+    enLRF
+    FournisseurClient
+    FournisseurClientReprise
+    LivraisonDeCommande
+    LivraisonDevis
+    PREInterne
+    PREInterneManu
+    Reception
+    RestockInterne
+    saBonLivCaisse
+    saBonRetourUC
+    saDepart
+    saLivAVide
+    saLivInterne
+    saLivVente
+    saRetourMarchandise
+    saTransfertInterne
+    Stock
+    TransfertClient
+    TransfertMagasin
+    Vente
+    BL = Livraison
+    BonCreationDeStock = CreationStock
+    BonCreationStock = CreationStock
+    bonLiv = Livraison
+    BonLivClient = LivraisonClient
+    BonLivraison = Livraison
+    BonLivraisonClient = LivraisonClient
+    bonRetour = Retour
+    BonRetourClient = RetourClient
+    BonRetoureClient = RetourClient
+    BonRetro = Retrocession
+    BonRetrocession = Retrocession
+    BonSortieStock = SortieStock
+    Inconnu = None
+    Retro = Retrocession
+    saNone = None
+    SortieDeStock = SortieStock
 End Enum
 
 <Flags()>
@@ -147,11 +341,139 @@ Public Enum TypeBon
     Gen_LivraisonDeCommande = LivraisonDeCommande Or LivraisonDeCommandeClient Or LivraisonDeCommandeRetro
     Gen_BonClient = LivraisonClient Or RetourClient Or CommandeClient Or FactureClient Or AvoirClient Or LivraisonDeCommandeClient
     Gen_Retro2Mag = Retro Or LivraisonDeCommandeRetro
+    Achat = 1 << 17
+    AvoirAvecFacture = 2 << 17
+    AvoirFournisseur = 3 << 17
+    AvoirSansFacture = 4 << 17
+    BI = 5 << 17
+    BLInterne = 6 << 17
+    Bon = 7 << 17
+    BonArticles = 8 << 17
+    BonCommandeDorsatecCLI = 9 << 17
+    BonDemandeExternes = 10 << 17
+    BonDemandeInternes = 11 << 17
+    BonExpedition = 12 << 17
+    BonInterne = 13 << 17
+    BonLivDorsatecBLC = 14 << 17
+    BonLivraisonInterne = 15 << 17
+    BonNC = 16 << 17
+    BonReception = 17 << 17
+    BonRetourDorsatecRetourC = 18 << 17
+    BonRéception = 19 << 17
+    BonSortie = 20 << 17
+    BonSortieStockDiff = 21 << 17
+    BonStockDiff = 22 << 17
+    BRCC = 23 << 17
+    brFournisseur = 24 << 17
+    clifct = 25 << 17
+    CommandeInterneExp = 26 << 17
+    CommandeInterneMag = 27 << 17
+    ConsignationSortieStock = 28 << 17
+    CSE = 29 << 17
+    DestruicBL = 30 << 17
+    enBC = 31 << 17
+    enEV = 32 << 17
+    enTR = 33 << 17
+    ENV_FOURN = 34 << 17
+    eTTypeBonCI = 35 << 17
+    FI = 36 << 17
+    InterExp = 37 << 17
+    Inventaire = 38 << 17
+    Inventaire_excedent = 39 << 17
+    LivraisonExterne = 40 << 17
+    LivraisonInterne = 41 << 17
+    Perimes = 42 << 17
+    PretClient = 43 << 17
+    PretConsignationClient = 44 << 17
+    ProForma = 45 << 17
+    Rendu2 = 46 << 17
+    Reprise = 47 << 17
+    RetourCommercant = 48 << 17
+    RetourInterne = 49 << 17
+    RetourPrêt = 50 << 17
+    RetroProd = 51 << 17
+    Sortie = 52 << 17
+    SORTIE_PERTE = 53 << 17
+    SortieInterneMagasin = 54 << 17
+    SortieInternePourCreation = 55 << 17
+    SortieInternePourVente = 56 << 17
+    TbCommande = 57 << 17
+    TbConsignationAchat = 58 << 17
+    TbDemandeDeCommande = 59 << 17
+    TbDevis = 60 << 17
+    TbLivraison = 61 << 17
+    TbReception = 62 << 17
+    TbSortieRepresentant = 63 << 17
+    toBonFourn = 64 << 17
+    toMouvementStock = 65 << 17
+    toRetourClient = 66 << 17
+    toTransfertDepot = 67 << 17
+    toTransfertDepotRetour = 68 << 17
+    toTransfertFourn = 69 << 17
+    TransfertEntrepot = 70 << 17
+    TransfertMagasins = 71 << 17
+    TransfertPaye = 72 << 17
+    VP = 73 << 17
+    VPA = 74 << 17
+    VPI = 75 << 17
+    BC = Commande
+    BCCL = CommandeClient
+    BCI = CommandeRetro
+    BCInterne = CommandeRetro
+    BL = Livraison
+    BLC = LivraisonClient
+    blFournDesCde = LivraisonDeCommande
+    blFournisseur = Livraison
+    BonCommande = Commande
+    BonCommandeClient = CommandeClient
+    BonCommandeFournisseur = Commande
+    BonCommandeInterne = CommandeRetro
+    BonCreationStock = CreationStock
+    BondeCommande = Commande
+    BonDeCommandeClient = CommandeClient
+    BondeCommandeInterne = CommandeRetro
+    BonDeCreationStock = CreationStock
+    BonDeLivraisonClient = LivraisonClient
+    BondeLivraisonFournisseur = Livraison
+    BondeReception = Livraison
+    BondeRetour = Retour
+    BonDeRetourFourniClient = RetourClient
+    BonDeRetourFourniFournisseur = Retour
+    BonDeRetrocession = Retro
+    BonDeSortieDeStock = SortieStock
+    BonLiv = Livraison
+    BonLivraison = Livraison
+    BonLivraisonClient = LivraisonClient
+    BonRetour = Retour
+    BonRetourClient = RetourClient
+    BonRetourFournisseur = Retour
+    BonRetro = Retro
+    BonRetrocession = Retro
+    BonSortieStock = SortieStock
+    BR = Retour
+    BRC = RetourClient
+    CommandeFournisseur = Commande
+    CommandeInterne = CommandeRetro
+    CreationDeStock = CreationStock
+    FactureAchat = Facture
+    Retrocession = Retro
+    TbBAvoir = Avoir
+    TbCommandeFourn = Commande
+    TbFacture = Facture
+    TbLivraisonClient = LivraisonClient
+    TbLivraisonFourn = Livraison
+    TbRetourClient = RetourClient
+    TbRetourFourn = Retour
 End Enum
 
 Public Enum TypeFormatEtiq As Integer
     Editeur = 0
     Fichier = 1
+    Etiq
+    editor = Editeur
+    ExternalFile = Fichier
+    file = Fichier
+    InternalDesigner = Editeur
 End Enum
 
 Public Enum TypeMail As Byte
@@ -161,12 +483,17 @@ Public Enum TypeMail As Byte
     Interne = 3
     Fidelite = 4
     Liste = 5
+    Téléphone
     DERNIER
 End Enum
 
 Public Enum ModeModifArticlePA As Integer
     Libre = 0
     ParCoul = 1
+    ArticleAlaCommande
+    ePA_Art
+    MAJVariationPAPV
+    Modifiable
 End Enum
 
 ''' <summary>
@@ -177,6 +504,9 @@ Public Enum ModeRevente
     PV = -1
     None
     PR
+    FromPA = PA
+    FromPR = PR
+    FromPV = PV
 End Enum
 
 <Flags()>
@@ -187,6 +517,9 @@ Public Enum TicketOptions
     Annule = 1 << 1
     Acompte = 1 << 2
     Retour = 1 << 3
+    CarteCadeau = 1 << 4
+    Vente = 1 << 5
+    Annulation = Annule
 End Enum
 
 Public Enum TypeArrondi As Integer
@@ -196,12 +529,22 @@ Public Enum TypeArrondi As Integer
     Euro '0,0 0,5
     Unite '0
     EuroZeroCinq
+    BILLET
+    CENT
+    Centaines
+    CINQEURO
+    DIXCENT
+    DIXEURO
+    Aucun = None
 End Enum
 
 Public Enum SensArrondi As Integer
     Proche = 0
     Inferieur
     Superieur
+    Arrondi = Proche
+    PLUSBAS = Inferieur
+    PLUSHAUT = Superieur
 End Enum
 
 
@@ -235,6 +578,8 @@ Public Enum TypeArticleSpecial
     None
     ChequeCadeau
     Service
+    carteCadeau = ChequeCadeau
+    ChèqueCadeau = ChequeCadeau
 End Enum
 
 ''' <summary>
@@ -251,6 +596,62 @@ Public Enum TypeRetro
     PrixReventeExpediteur3
     PrixReventeExpediteur4
     PrixReventeExpediteur5
+    AgregPAMDPA
+    AgregPAMPA
+    AgregPAMPAMPA
+    AgregPAMpvPAM
+    AgregPAMPVPAMPAM
+    Automatique
+    Bons
+    CoefPA
+    CoefPV1
+    CoefPV2
+    CoefPV3
+    CoefPV4
+    CoefPV5
+    ColisageFournisseur
+    Depot
+    DernierPA
+    famar
+    newFAMar
+    noFAMar
+    PrixIdentique
+    PrixMarge
+    RETRO_DIRECTE
+    RetroParRajout
+    reventeMinus10
+    reventeMinus15
+    reventeMinus20
+    reventeMinus5
+    tMargeSurCoutVente
+    tPR6
+    trPA
+    tTextInside
+    tTextNoEdit
+    UseCoefMargePA
+    Aucun = NonDefini
+    Aucune = NonDefini
+    enMargeMag = AvecMarge
+    enNone = NonDefini
+    enPAMoyen = SansChangerPAMDestinataire
+    enPR1le = PrixReventeExpediteur1
+    enPR2le = PrixReventeExpediteur2
+    enPR3le = PrixReventeExpediteur3
+    enPR4le = PrixReventeExpediteur4
+    enPR5le = PrixReventeExpediteur5
+    Marge = AvecMarge
+    pas_retro = NonDefini
+    revente = PrixReventeDestinataire
+    tPR1 = PrixReventeExpediteur1
+    trDefaut = NonDefini
+    trMarge = AvecMarge
+    trPAExp = PrixExpediteur
+    trPR1 = PrixReventeExpediteur1
+    trPR2 = PrixReventeExpediteur2
+    trPR3 = PrixReventeExpediteur3
+    trPR4 = PrixReventeExpediteur4
+    trPR5 = PrixReventeExpediteur5
+    UsePAM = SansChangerPAMDestinataire
 End Enum
 
 Public Enum TypeOperation As Integer
@@ -261,6 +662,34 @@ Public Enum TypeOperation As Integer
     Inventaire
     SynchroCaisse
     Purge
+    Bon
+    Creation
+    CreationCommande
+    enModificationBon
+    mComClient
+    mLivrClient
+    ModifBL
+    MODIFIER
+    Modify
+    RecalPA
+    saAutomat
+    saClotureFiscale
+    saPrint
+    suppressionBon
+    BonDeCommande = BC
+    BonDeLivraison = BL
+    Commande = BC
+    Livraison = BL
+    saBonCde = BC
+    saBonLiv = BL
+    saFact = Fact
+    saInvent = Inventaire
+    saoperNone = Divers
+    saPurge = Purge
+    saSynchro = SynchroCaisse
+    Standard = Divers
+    stInventaire = Inventaire
+    SyncVente = SynchroCaisse
 End Enum
 
 ''' <summary>
@@ -279,11 +708,32 @@ Public Enum TypeRegl
     PlusieursCheques = 9
     Aucun
     ChequeCadeau
+    APayer
+    CarteCadeauSoldee
+    CashDrawer
+    ChequeDiff
+    Devis
+    eCobroCliente
+    REGLMENT_SURVENTE
+    Carte = CarteCredit
+    CarteCadeau = ChequeCadeau
+    CB = CarteCredit
+    Chèque = Cheque
+    Composé = Compose
+    Différé = Differe
+    Espece = Especes
+    Espèces = Especes
+    Indefini = None
+    REGLEMENT_CHEQUE = Cheque
+    REGLEMENT_NON_DEFINI = None
+    REGLMENT_AVOIR = Avoir
+    REGLMENT_MIXTE = Compose
 End Enum
 
 Public Enum TypeTVA As Byte
     National = 0
     Export = 1
+    TTC = National
 End Enum
 
 ''' <summary>
@@ -297,6 +747,22 @@ Public Enum TypeNumerotationBon
     CommandeClient = 5
     CommandeInterne = 7
     Facture = 8
+    AvoirFournisseur
+    BCPerso
+    BLFact
+    BPFournisseur
+    BPInterne
+    FactureClient
+    Inventaire
+    ListeSortieStock
+    ReglementClient
+    StandardBon
+    BCInterne = CommandeInterne
+    BLInterne = Retrocession
+    BonLivraison = LivraisonClient
+    CommandeInterneExp = CommandeInterne
+    CommandeMagasin = CommandeInterne
+    InternalOrderHead = CommandeInterne
 End Enum
 
 Public Enum HelpPage As Integer
@@ -422,4 +888,43 @@ Public Enum HelpPage As Integer
     Saisie_de_vente_Sortie_de_vente = 98
     Echeancier_Cheques_Diff = 99
     Configuration_Caisse_étendue = 100
+    cheque
+    db_caissier
+    detailConso
+    gestionClient
+    TicketGenConf
+    Avoir = Liste_des_avoirs
+    BDDConxParams = Gestion_de_la_base_de_données_Configuration_de_la_base
+    bon_achat = Consultation_des_bons_de_commande
+    Caisse = Saisie_de_vente
+    Caisse_Depenses = Sortie_de_caisse_dépense_
+    Caisse_Retraits = Sorties_de_caisse
+    CaisseDepense = Sortie_de_caisse_dépense_
+    CaisseEchDiffere = Echeancier_Cheques_Diff
+    Commande_Saisie = Saisie_de_bons_fournisseurs_par_modele
+    Conn = Gestion_de_la_base_de_données
+    DeclaCaisse = Saisie_de_vente
+    DisplayConf = Configuration_Caisse_Options_afficheur
+    EditionVendeur = Gestion_des_vendeurs_Ajout_Modification
+    eHelpFmtLigneTicket = Configuration_Caisse_Format_du_ticket
+    GereModesRegl = Saisie_de_vente_Saisie_du_mode_de_règlement
+    gestionVendeurs = Gestion_des_vendeurs
+    groutageDetailCheques = Echeancier_Cheques_Diff
+    HelpRegl = Saisie_de_vente_Saisie_du_mode_de_règlement
+    hlp_GraphDetail = Fenêtre_de_présentation_des_graphiques
+    InitialConf = Configuration_Caisse_General
+    InvoiceConf = Configuration_Caisse_Format_de_facture
+    Modeles = Gestion_des_modèles
+    ModUpdateModel = Gestion_des_modèles
+    OptionsExtended = Configuration_Caisse_Options_étendues
+    OptionsExtendedDlg = Configuration_Caisse_étendue
+    OptionsExtendedSpec = Configuration_Caisse_Options_avancées
+    PageGestionArticles = Entrée_d_un_code_EAN
+    stockCommande = Consultation_des_stocks_en_commande
+    stockStock = Consultation_des_stocks
+    TbdbCaisses = Tableau_de_bord_des_caisses
+    TicketConf = Configuration_Caisse_Format_du_ticket
+    TicketOptConf = Configuration_Caisse_Options_d_impression
+    UC_Caisse_Options = Configuration_Caisse_General
+    Web_messages = Messagerie_Preparation_Message
 End Enum
