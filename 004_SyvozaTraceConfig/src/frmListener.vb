@@ -36,7 +36,10 @@ Public Class frmListener
         ' -1 stands for this process itself.
         If pid = -1 Then Return System.Diagnostics.Process.GetCurrentProcess().ProcessName
         Try
-            Return System.Diagnostics.Process.GetProcessById(pid).ProcessName
+            Dim name As String = System.Diagnostics.Process.GetProcessById(pid).ProcessName
+            ' Under Mono another program's process is mono itself: its name is the .exe it runs.
+            If name.StartsWith("mono") Then name = IO.Path.GetFileNameWithoutExtension(IO.File.ReadAllText("/proc/" & pid & "/cmdline").Split(ChrW(0)).First(Function(a) a.ToLower.EndsWith(".exe")))
+            Return name
         Catch
             ' GetProcessById throws once the process has gone.
             Return "<exited>"
