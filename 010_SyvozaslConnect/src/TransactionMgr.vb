@@ -237,6 +237,10 @@ Public Class TransactionMgr
         tr.TraceFunctionExit()
     End Sub
 
+    Public Function HasTransactionInProgress() As Boolean
+        Return _currentTransaction IsNot Nothing
+    End Function
+
     Public Sub CommitTransaction()
         If Not (_currentTransaction Is Nothing) Then
             _currentTransaction.Commit()

@@ -118,4 +118,56 @@ Public Class cDBOptMgr
             dbOptions.lastUser = Value
         End Set
     End Property
+
+#Region "Clients"
+    ''' <summary>
+    ''' Customer-specific behaviour follows the database in use: each customer's database bears
+    ''' its name, whatever the case (e.g. database "toto" gives IsToto).
+    ''' </summary>
+    Private Function IsDatabase(ByVal customer As String) As Boolean
+        Return String.Compare(Me.database, customer, True) = 0
+    End Function
+
+    Public ReadOnly Property IsToto() As Boolean
+        Get
+            Return IsDatabase("Toto")
+        End Get
+    End Property
+
+    Public ReadOnly Property IsTelbeRo() As Boolean
+        Get
+            Return IsDatabase("TelbeRo")
+        End Get
+    End Property
+
+    Public ReadOnly Property IsDorsatec() As Boolean
+        Get
+            Return IsDatabase("Dorsatec")
+        End Get
+    End Property
+
+    Public ReadOnly Property IsObberex() As Boolean
+        Get
+            Return IsDatabase("Obberex")
+        End Get
+    End Property
+
+    Public ReadOnly Property IsLPS() As Boolean
+        Get
+            Return IsDatabase("LPS")
+        End Get
+    End Property
+
+    Public ReadOnly Property IsPriviRio() As Boolean
+        Get
+            Return IsDatabase("PriviRio")
+        End Get
+    End Property
+
+    Public ReadOnly Property IsDorleNex() As Boolean
+        Get
+            Return IsDatabase("DorleNex")
+        End Get
+    End Property
+#End Region
 End Class

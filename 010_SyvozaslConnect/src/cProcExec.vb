@@ -107,15 +107,15 @@ Public Class cProcExec
     End Sub
 
     ''' <summary>
-    ''' The "@" is added here, so callers pass bare names. paramVal must not be Nothing, since
-    ''' GetType on Nothing throws. Decimals are sent with precision 19 and scale 2, i.e. two
-    ''' decimal places.
+    ''' The "@" is added here, so callers pass bare names. Without a value the parameter takes
+    ''' its type from the value ChangeParamValue gives it later. Decimals are sent with precision
+    ''' 19 and scale 2, i.e. two decimal places.
     ''' </summary>
-    Public Sub AddParam(ByVal paramName As String, ByVal paramVal As Object, ByVal direction As ParameterDirection)
+    Public Sub AddParam(ByVal paramName As String, Optional ByVal paramVal As Object = Nothing, Optional ByVal direction As ParameterDirection = ParameterDirection.Input)
         Dim prm As SqlParameter
         prm = New SqlParameter("@" & paramName, paramVal)
         prm.Direction = CType(direction, ParameterDirection)
-        If paramVal.GetType Is GetType(Decimal) Then
+        If TypeOf paramVal Is Decimal Then
             prm.Scale = 2
             prm.Precision = 19
         End If
@@ -213,6 +213,14 @@ Public Class cProcExec
             Dim tmpVal As Object = GetParamValue(paramName)
             If tmpVal Is DBNull.Value Then Return 0.0
             Return CType(tmpVal, Double)
+        End Get
+    End Property
+
+    Public ReadOnly Property DecParamValue(ByVal paramName As String) As Decimal
+        Get
+            Dim tmpVal As Object = GetParamValue(paramName)
+            If tmpVal Is DBNull.Value Then Return 0D
+            Return CType(tmpVal, Decimal)
         End Get
     End Property
 

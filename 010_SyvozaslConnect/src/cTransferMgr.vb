@@ -167,6 +167,7 @@ Public Class cTransferMgr
 
     Public Enum transferType As Integer
         image
+        fullTransfer
     End Enum
 
     ''' <summary>

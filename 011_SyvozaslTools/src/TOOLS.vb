@@ -25,6 +25,10 @@ Public Module defs
         ClientComputerDisconnected
         ServerComputerDisconnected
         SQLServerDisconnected
+        SqlServerIncohrence
+        Ok = NoError
+        ConnectionOK = NoError
+        Connected = NoError
     End Enum
 
     Public Enum FWVersion
@@ -295,7 +299,7 @@ Public NotInheritable Class cTools
                 Return My.Resources.ErrorVotreOrdinateurSembleNePasEtreConnecteAInternetVerifiez
             Case ConnectionStatus.ServerComputerDisconnected
                 Return My.Resources.ErrorLOrdinateurServeurSembleNePasEtreActifContactezVotre
-            Case ConnectionStatus.SQLServerDisconnected
+            Case ConnectionStatus.SQLServerDisconnected, ConnectionStatus.SqlServerIncohrence
                 Return My.Resources.ErrorLaBaseDeDonneesEstInnaccessibleContactezVotreAdministrateur
             Case Else
                 Return My.Resources.TxtAucuneErreur
