@@ -28,6 +28,7 @@ Namespace C1.Win.C1Command
 	''' <summary>A tab control whose pages are C1DockingTabPage.</summary>
 	Public Class C1DockingTab
 		Inherits TabControl
+		Implements ISupportInitialize
 
 		Private _selectedTabBold As Boolean
 
@@ -53,6 +54,14 @@ Namespace C1.Win.C1Command
 		End Sub
 
 		Public Sub EndUpdate()
+			Me.ResumeLayout()
+		End Sub
+
+		Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+			Me.SuspendLayout()
+		End Sub
+
+		Public Sub EndInit() Implements ISupportInitialize.EndInit
 			Me.ResumeLayout()
 		End Sub
 

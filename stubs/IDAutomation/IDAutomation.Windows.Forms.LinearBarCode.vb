@@ -258,6 +258,12 @@ Namespace IDAutomation.Windows.Forms.LinearBarCode
 			Me.Invalidate()
 		End Sub
 
+		''' <summary>Repaints at the size of the picture: the control keeps its own size.</summary>
+		Public Overrides Sub Refresh()
+			If _picture IsNot Nothing Then Me.Size = _picture.Size
+			MyBase.Refresh()
+		End Sub
+
 		Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
 			MyBase.OnPaint(e)
 			If _picture IsNot Nothing Then e.Graphics.DrawImageUnscaled(_picture, 0, 0)
