@@ -44,7 +44,7 @@ Public NotInheritable Class SyvozaMessage
     ''' This overload passes buttons and icon through unchanged; the others are shorthands for it.
     ''' </summary>
     Overloads Shared Function Show(ByVal text As String, ByVal caption As String, _
-     ByVal buttons As SyvozaMessageBoxButtons, ByVal icon As Windows.Forms.MessageBoxIcon) As System.Windows.Forms.DialogResult
+     Optional ByVal buttons As SyvozaMessageBoxButtons = SyvozaMessageBoxButtons.OK, Optional ByVal icon As Windows.Forms.MessageBoxIcon = Windows.Forms.MessageBoxIcon.None) As System.Windows.Forms.DialogResult
         Using SyvozaMessageBox As New frmMessageBox
             Return SyvozaMessageBox.ShowDialog(text, caption, buttons, icon)
         End Using

@@ -34,6 +34,7 @@ Public Module defs
     Public Enum FWVersion
         v35SP1
         v40
+        FW35 = v35SP1
     End Enum
 
 End Module

@@ -31,6 +31,7 @@ Public Class frmStatus
         db
         cardMachine
         print
+        nwPromoCode
     End Enum
 
     Public Property DisplayImage() As StatusImageEnum

@@ -93,6 +93,10 @@ Public Class cTicketOptMgr
         Dim noOpenDrawer As Boolean
         Dim lineFeed As Integer
         Dim remiseDetail As Boolean
+        Dim hideRemiseMotif As Boolean
+        Dim fullVendeur As Boolean
+        Dim mailTicketSubject As String
+        Dim mailTicketMessage As String
     End Structure
 #End Region
 
@@ -819,6 +823,42 @@ Public Class cTicketOptMgr
         End Get
         Set(ByVal Value As String)
             ticketOptions.openDrawerPass = Value
+        End Set
+    End Property
+
+    Public Property HideRemiseMotif() As Boolean
+        Get
+            Return ticketOptions.hideRemiseMotif
+        End Get
+        Set(ByVal Value As Boolean)
+            ticketOptions.hideRemiseMotif = Value
+        End Set
+    End Property
+
+    Public Property FullVendeur() As Boolean
+        Get
+            Return ticketOptions.fullVendeur
+        End Get
+        Set(ByVal Value As Boolean)
+            ticketOptions.fullVendeur = Value
+        End Set
+    End Property
+
+    Public Property mailTicketSubject() As String
+        Get
+            Return ticketOptions.mailTicketSubject
+        End Get
+        Set(ByVal Value As String)
+            ticketOptions.mailTicketSubject = Value
+        End Set
+    End Property
+
+    Public Property mailTicketMessage() As String
+        Get
+            Return ticketOptions.mailTicketMessage
+        End Get
+        Set(ByVal Value As String)
+            ticketOptions.mailTicketMessage = Value
         End Set
     End Property
 

@@ -5,6 +5,18 @@ Public Module defs
     ModePortrait
     ModeLandscape
     ModeAuto
+    ' The other names the callers give these three modes.
+    Portrait = ModePortrait
+    PrintPortrait = ModePortrait
+    IsA4 = ModePortrait
+    Landscape = ModeLandscape
+    PrintLandscape = ModeLandscape
+    paysage = ModeLandscape
+    printModeL = ModeLandscape
+    Auto = ModeAuto
+    PrintAuto = ModeAuto
+    pmRowFirst = ModeAuto
+    BMPProgLC3J = ModeAuto
   End Enum
   Class CPrintOpt
     Public orientation As EPrintMode
@@ -31,6 +43,24 @@ Public Module defs
     RIGHT = &H10
     DBLWIDTH = &H20
     DBLHEIGHT = &H40
+    InverseText = &H80
+    IsRed = &H100
+    AutoBreak = &H200
+    WithStars = &H400
+    ' The other names the callers give these modes.
+    NormalText = NORMAL
+    UnderlineText = UNDERLINE
+    IsUnderline = UNDERLINE
+    Bold = EMPHASIZED
+    BoldText = EMPHASIZED
+    IsBold = EMPHASIZED
+    IsRightAlign = RIGHT
+    DoubleWidthBit = DBLWIDTH
+    IsDoubleWidth = DBLWIDTH
+    LINEMODE_DOUBLEWIDTH = DBLWIDTH
+    IsDoubleHigh = DBLHEIGHT
+    DoubleSizeBit = DBLWIDTH Or DBLHEIGHT
+    Reversed = InverseText
   End Enum
 
   Delegate Function GetTicketLine(tp As cTicketPrinter, line As Integer, _
@@ -53,6 +83,8 @@ Public Module defs
     STAT_VENTE = 2
     STAT_AV = 3
     STAT_VA = 4
+    Achat = STAT_ACHAT
+    Vente = STAT_VENTE
   End Enum
 
   Public gGlobalOptions As cGlobalOptions

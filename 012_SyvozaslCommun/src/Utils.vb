@@ -152,7 +152,7 @@ Public NotInheritable Class Utils
 
 
     Public Shared Function GetModCrit(ByVal idMod As Integer) As String
-        Return ExecReturnProc("GetModCrit", "idMod", idMod, "crit", "", 255)
+        Return SqlUtils.ExecReturnProc("GetModCrit", "idMod", idMod, "crit", "", 255)
     End Function
 
     Public Shared Sub InitHashTVA()
@@ -194,7 +194,7 @@ Public NotInheritable Class Utils
                 Throw New SyvozaException("Filtre " & CStr(CInt(filter)) & " non reconnu")
         End Select
         ' Filters are cleared for the current database user only.
-        ExecSimpleProc(sp, "uId", gDBConfigMgr.userId)
+        SqlUtils.ExecSimpleProc(sp, "uId", gDBConfigMgr.userId)
     End Sub
 
     Public Shared Sub SaveTimeFilter(ByVal heureDebut As Date, ByVal heureFin As Date)
@@ -679,7 +679,7 @@ Public NotInheritable Class Utils
 
         ' Returns the number of labels the procedure added to the print queue. An unsupported
         ' document type throws before any database call.
-        Dim myCount As Integer = ExecReturnProc(strSP, "idBon", idBon, "cnt", 0)
+        Dim myCount As Integer = SqlUtils.ExecReturnProc(strSP, "idBon", idBon, "cnt", 0)
 
         If displayMessage Then
             SyvozaMessage.Show(CStr(myCount) & " étiquettes ont été ajoutées à la liste des étiquettes à imprimer", "Gestion des étiquettes", SyvozaMessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -118,6 +118,7 @@ Public Class cAfficheur : Implements IDisposable
         Defile = &H1 ' Le message défile de droite à gauche
         Tourne = &H2 ' Le message défile droite/gauche et gauche/droite successivement
         AlterneTout = &H3 'Le message est affiché entièrement puis l’écran est vidé
+        Alterne = AlterneTout
     End Enum
 
     Public Sub DisplayMessage(ByVal msg1 As Boolean, ByVal msg2 As Boolean, ByVal msg3 As Boolean, ByVal displayMode As AffDisplayMethod)

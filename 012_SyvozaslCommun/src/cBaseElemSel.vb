@@ -287,6 +287,15 @@ Public MustInherit Class cBaseElemSel
         Return dvFilter
     End Function
 
+    Public Function SelectedElemListOfInt() As List(Of Integer)
+        Dim ids As New List(Of Integer)
+        Dim dv As C1.Data.C1DataView = SelectedElemList()
+        For i As Integer = 0 To dv.Count - 1
+            ids.Add(CInt(dv(i).Item("id")))
+        Next
+        Return ids
+    End Function
+
     ''' <summary>
     ''' Returns a condition on colName for the selected ids, or an empty string when all are
     ''' selected.

@@ -56,7 +56,7 @@ Public Class cCaisseAdminOptMgr
 
     End Sub
 
-    Public Function HasRight(ByVal idMag As Int32, ByVal right As PosteAccess) As Boolean
+    Public Overloads Function HasRight(ByVal idMag As Int32, ByVal right As PosteAccess) As Boolean
 
         If (CType(rights(idMag), Int32) And right) = 0 Then
             Return False

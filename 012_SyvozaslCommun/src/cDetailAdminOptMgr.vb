@@ -76,7 +76,7 @@ Public Class cDetailAdminOptMgr
 
     End Sub
 
-    Public Function HasRight(ByVal posteId As Int32, ByVal right As PosteAccess) As Boolean
+    Public Overloads Function HasRight(ByVal posteId As Int32, ByVal right As PosteAccess) As Boolean
 
         If (CType(rights(posteId), Int32) And right) = 0 Then
             Return False

@@ -214,10 +214,10 @@ Public Class cEtiqPrinter
 
         ' Control positions in pixels relative to the panel become mm inside the label, so the
         ' panel layout is reproduced.
-        rt.X = cPrinter.PixToMM(lbl.Left)
-        rt.Y = cPrinter.PixToMM(lbl.Top)
-        rt.Width = cPrinter.PixToMM(lbl.Width)
-        rt.Height = cPrinter.PixToMM(lbl.Height)
+        rt.X = CV.PixToMM(lbl.Left)
+        rt.Y = CV.PixToMM(lbl.Top)
+        rt.Width = CV.PixToMM(lbl.Width)
+        rt.Height = CV.PixToMM(lbl.Height)
 
         If lbl.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle Then
             rt.Style.Borders.All = C1.C1Preview.LineDef.Default
@@ -232,10 +232,10 @@ Public Class cEtiqPrinter
         Dim acPix As Bitmap = New Bitmap(bc.BMPPicture)
         Dim ri As New RenderImage(acPix)
 
-        ri.X = cPrinter.PixToMM(bc.Left)
-        ri.Y = cPrinter.PixToMM(bc.Top)
-        ri.Width = cPrinter.PixToMM(bc.Width)
-        ri.Height = cPrinter.PixToMM(bc.Height)
+        ri.X = CV.PixToMM(bc.Left)
+        ri.Y = CV.PixToMM(bc.Top)
+        ri.Width = CV.PixToMM(bc.Width)
+        ri.Height = CV.PixToMM(bc.Height)
         ra.Children.Add(ri)
 
     End Sub
@@ -244,10 +244,10 @@ Public Class cEtiqPrinter
 
         Dim ri As New RenderImage(pb.Image)
 
-        ri.X = cPrinter.PixToMM(pb.Left)
-        ri.Y = cPrinter.PixToMM(pb.Top)
-        ri.Width = cPrinter.PixToMM(pb.Width)
-        ri.Height = cPrinter.PixToMM(pb.Height)
+        ri.X = CV.PixToMM(pb.Left)
+        ri.Y = CV.PixToMM(pb.Top)
+        ri.Width = CV.PixToMM(pb.Width)
+        ri.Height = CV.PixToMM(pb.Height)
         ra.Children.Add(ri)
 
     End Sub

@@ -47,7 +47,7 @@ Public Class cFormatInventaire
             ' Only the first character of the seventh field is used as the separator.
             sepChar = CType(strs(6), Char)
         Else
-            Throw New SyvozaException("Format de fichier d'inventaire incorrect")
+            Throw New cTools.SyvozaException("Format de fichier d'inventaire incorrect")
         End If
 
         fileMask = strs(0)
@@ -85,7 +85,7 @@ Public Class cFormatInventaire
             Else
                 ' In the separator layout the code is the part before the first separator, and the
                 ' quantity is the part after it.
-                Return SubstringBeforeFirst(line, Me.sepChar).Trim
+                Return cTools.SubstringBeforeFirst(line, Me.sepChar).Trim
             End If
         End Get
     End Property
@@ -98,11 +98,37 @@ Public Class cFormatInventaire
                 ' field gives 0 rather than an error.
                 Return CInt(Val(line.Substring(posQte - 1, sizeQte)))
             Else
-                Return CInt(Val(SubstringAfterFirst(line, Me.sepChar)))
+                Return CInt(Val(cTools.SubstringAfterFirst(line, Me.sepChar)))
             End If
         End Get
     End Property
 
+
+    ''' <summary>
+    ''' A line may carry a price after the quantity: a third field in the separator layout, the
+    ''' rest of the line in the fixed-width one. "." or "," may mark the decimals.
+    ''' </summary>
+    Public ReadOnly Property HasPrice(ByVal line As String) As Boolean
+        Get
+            Return PriceField(line).Length <> 0
+        End Get
+    End Property
+
+    Public ReadOnly Property Price(ByVal line As String) As Double
+        Get
+            Return Val(PriceField(line).Replace(","c, "."c))
+        End Get
+    End Property
+
+    Private Function PriceField(ByVal line As String) As String
+        If Me.formatInvent = formatType.fixedSize Then
+            If line.Length <= posQte - 1 + sizeQte Then Return ""
+            Return line.Substring(posQte - 1 + sizeQte).Trim
+        End If
+        Dim fields() As String = line.Split(Me.sepChar)
+        If fields.Length < 3 Then Return ""
+        Return fields(2).Trim
+    End Function
 
     ''' <summary>
     ''' Builds a composite format pattern and then applies it once. Example: posCode=1, sizeCode=6,

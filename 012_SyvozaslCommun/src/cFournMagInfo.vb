@@ -103,6 +103,10 @@ Public Class cFournMagInfo
     Public Enum FillAddressTablePosition
         Expediteur
         Destinataire
+        Src = Expediteur
+        Dest = Destinataire
+        ' l'expediteur est a gauche
+        Left = Expediteur
     End Enum
 
     ''' <summary>

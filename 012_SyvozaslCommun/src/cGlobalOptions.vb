@@ -12,7 +12,7 @@ Public Class cGlobalOptions
     ''' Holds one default per optIdEnum entry, in the same order. A field may itself contain '|'.
     ''' These defaults fill in when the stored string is empty or shorter.
     ''' </summary>
-    Private defaultOptionStr As String = "1¤¤False¤False¤False¤VISA|AMEX¤0|¤2¤False¤False¤1¤55555¤invent*|1|6|8|6|1|;¤False¤True¤0¤False¤1¤False|0,2||False¤False¤"
+    Private defaultOptionStr As String = "1¤¤False¤False¤False¤VISA|AMEX¤0|¤2¤False¤False¤1¤55555¤invent*|1|6|8|6|1|;¤False¤True¤0¤False¤1¤False|0,2||False¤False¤¤False¤Soldes¤False¤False¤False¤False¤False¤False¤False¤False¤False"
     ''' <summary>
     ''' Keyed by optIdEnum. Some setters store strings and others store boxed Integer or Boolean
     ''' values. The getters convert either form, and Save writes them all with CStr.
@@ -49,6 +49,17 @@ Public Class cGlobalOptions
         optMaxRemise
         autoriserQttNegSurBLC
         tauxFidelFixe
+        autoNumBC
+        messageSolde
+        freeEanCode
+        saisieCodeVendeur
+        bloquerVendeurDivers
+        exportComptaAvoirInCA
+        exportComptableDeduireDepensesDesEspeces
+        exportComptableHideEspBQ
+        afficheCAPrecDansObj
+        retroViaCentral
+        qttDecimal
         ''' <summary>
         ''' lastOpt is the option count and is not stored.
         ''' </summary>
@@ -241,6 +252,126 @@ Public Class cGlobalOptions
         End Set
     End Property
 
+    Public Property AutoNumBC() As Boolean
+        Get
+            Return CBool(optList.Item(optIdEnum.autoNumBC))
+        End Get
+        Set(ByVal value As Boolean)
+            optList.Item(optIdEnum.autoNumBC) = CStr(value)
+        End Set
+    End Property
+
+    Public Property MessageSolde() As String
+        Get
+            Return CStr(optList.Item(optIdEnum.messageSolde))
+        End Get
+        Set(ByVal value As String)
+            optList.Item(optIdEnum.messageSolde) = value
+        End Set
+    End Property
+
+    Public Property FreeEanCode() As Boolean
+        Get
+            Return CBool(optList.Item(optIdEnum.freeEanCode))
+        End Get
+        Set(ByVal value As Boolean)
+            optList.Item(optIdEnum.freeEanCode) = CStr(value)
+        End Set
+    End Property
+
+    Public Property SaisieCodeVendeur() As Boolean
+        Get
+            Return CBool(optList.Item(optIdEnum.saisieCodeVendeur))
+        End Get
+        Set(ByVal value As Boolean)
+            optList.Item(optIdEnum.saisieCodeVendeur) = CStr(value)
+        End Set
+    End Property
+
+    Public Property BloquerVendeurDivers() As Boolean
+        Get
+            Return CBool(optList.Item(optIdEnum.bloquerVendeurDivers))
+        End Get
+        Set(ByVal value As Boolean)
+            optList.Item(optIdEnum.bloquerVendeurDivers) = CStr(value)
+        End Set
+    End Property
+
+    Public Property ExportComptaAvoirInCA() As Boolean
+        Get
+            Return CBool(optList.Item(optIdEnum.exportComptaAvoirInCA))
+        End Get
+        Set(ByVal value As Boolean)
+            optList.Item(optIdEnum.exportComptaAvoirInCA) = CStr(value)
+        End Set
+    End Property
+
+    Public Property ExportComptableDeduireDepensesDesEspeces() As Boolean
+        Get
+            Return CBool(optList.Item(optIdEnum.exportComptableDeduireDepensesDesEspeces))
+        End Get
+        Set(ByVal value As Boolean)
+            optList.Item(optIdEnum.exportComptableDeduireDepensesDesEspeces) = CStr(value)
+        End Set
+    End Property
+
+    Public Property ExportComptableHideEspBQ() As Boolean
+        Get
+            Return CBool(optList.Item(optIdEnum.exportComptableHideEspBQ))
+        End Get
+        Set(ByVal value As Boolean)
+            optList.Item(optIdEnum.exportComptableHideEspBQ) = CStr(value)
+        End Set
+    End Property
+
+    Public Property AfficheCAPrecDansObj() As Boolean
+        Get
+            Return CBool(optList.Item(optIdEnum.afficheCAPrecDansObj))
+        End Get
+        Set(ByVal value As Boolean)
+            optList.Item(optIdEnum.afficheCAPrecDansObj) = CStr(value)
+        End Set
+    End Property
+
+    Public Property RetroViaCentral() As Boolean
+        Get
+            Return CBool(optList.Item(optIdEnum.retroViaCentral))
+        End Get
+        Set(ByVal value As Boolean)
+            optList.Item(optIdEnum.retroViaCentral) = CStr(value)
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Quantites avec decimales (vente au metre, au poids) plutot qu'entieres. QttType,
+    ''' QttStringFormat et QttValue en suivent.
+    ''' </summary>
+    Public Property QttDecimal() As Boolean
+        Get
+            Return CBool(optList.Item(optIdEnum.qttDecimal))
+        End Get
+        Set(ByVal value As Boolean)
+            optList.Item(optIdEnum.qttDecimal) = CStr(value)
+        End Set
+    End Property
+
+    Public ReadOnly Property QttType() As Type
+        Get
+            Return If(QttDecimal, GetType(Decimal), GetType(Integer))
+        End Get
+    End Property
+
+    Public ReadOnly Property QttStringFormat() As String
+        Get
+            Return If(QttDecimal, "#,##0.###", "#,##0")
+        End Get
+    End Property
+
+    Public Function QttValue(ByVal qtt As Decimal) As Object
+        If QttDecimal Then Return qtt
+        Return CInt(qtt)
+    End Function
+
     Public Property TauxFidelFixes() As String
         Get
             Return CStr(optList.Item(optIdEnum.tauxFidelFixe))
@@ -307,7 +438,7 @@ Public Class cGlobalOptions
         sb.Remove(sb.Length - 1, 1)
 
         ' The whole string is written in a single call.
-        ExecSimpleProc("OptionsWrite", "optionStr", sb.ToString)
+        SqlUtils.ExecSimpleProc("OptionsWrite", "optionStr", sb.ToString)
     End Sub
 
     ''' <summary>
@@ -317,7 +448,7 @@ Public Class cGlobalOptions
         ' When not connected the list stays empty, and the getters return False, 0 or Nothing.
         If slConnect.defs.gTxMgr.isConnected Then
             ' At most 512 characters are read back.
-            Dim optionStr As String = ExecReturnProc("OptionsRead", "optionStr", "", 512)
+            Dim optionStr As String = SqlUtils.ExecReturnProc("OptionsRead", "optionStr", "", 512)
 
             ' Si les options ne sont pas definies en base on prend les valeurs par defaut
             If optionStr.Length = 0 Then

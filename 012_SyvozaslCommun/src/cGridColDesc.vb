@@ -27,6 +27,115 @@ Public Class cGridColDesc
         tBoolean
         tDateTime
         tLong
+        ' The other names the callers give these types.
+        text = tString
+        ColStr = tString
+        coltext = tString
+        Texte = tString
+        txt = tString
+        Str = tString
+        ctStr = tString
+        colString = tString
+        Text_Col = tString
+        Text_ColUnique = tString
+        TextLeft = tString
+        kText = tString
+        enString = tString
+        enText = tString
+        gcString = tString
+        fmtString = tString
+        cCol_text = tString
+        InputText = tString
+        OutputText = tString
+        label = tString
+        coFixedLabel = tString
+        Code = tString
+        Dimension = tString
+        NumStringLeft = tString
+        NumStringRight = tString
+        money = tMoney
+        ColMoney = tMoney
+        Money_Col = tMoney
+        enMoney = tMoney
+        moneyValue = tMoney
+        fmtMontant = tMoney
+        gcAmount = tMoney
+        gcCurrency = tMoney
+        curr = tMoney
+        colmontant = tMoney
+        coMontantGlobal = tMoney
+        kPrice = tMoney
+        enMoneyPrecis = tMoneyPrecis
+        percent = tPercent
+        Pct = tPercent
+        ColPercent = tPercent
+        fmtPercent = tPercent
+        fmtTaux = tPercent
+        gcPercent = tPercent
+        gcMarge = tPercent
+        [Decimal] = tDecimal
+        Dbl = tDecimal
+        coldecimal = tDecimal
+        Decimal_Col = tDecimal
+        enDecimal = tDecimal
+        ctFloat_2decim = tDecimal
+        colFloat = tDecimal
+        Real_Col = tDecimal
+        ColCoef = tDecimal
+        Numeric2 = tDecimal
+        [Integer] = tInteger
+        colInt = tInteger
+        intValue = tInteger
+        uintValue = tInteger
+        whole = tInteger
+        number = tInteger
+        Numeric = tInteger
+        ctNumber = tInteger
+        cCol_num = tInteger
+        colQte = tInteger
+        kQuantity = tInteger
+        OutputInt = tInteger
+        Measure = tInteger
+        ColFixedNumeric = tInteger
+        [Long] = tLong
+        gcLong = tLong
+        Hidden = tLong
+        coHidden = tLong
+        kColHidden = tLong
+        ctHiddenNumeric = tLong
+        [Date] = tDate
+        colDate = tDate
+        ctDateEu = tDate
+        [DateTime] = tDateTime
+        DateTime_Col = tDateTime
+        Dateh = tDateTime
+        bool = tBoolean
+        [Boolean] = tBoolean
+        enBoolean = tBoolean
+        kBoolean = tBoolean
+        check = tBoolean
+        egCheckBox = tSelector
+        CheckBox = tSelector
+        Chk_Box = tSelector
+        ctCkBox = tSelector
+        ctCkBoxCheckVisible = tSelector
+        colCheck = tSelector
+        enCheckBox = tSelector
+        enChecked = tSelector
+        cCol_sel = tSelector
+        sel = tSelector
+        Selector = tSelector
+        gcCol = UNDEF
+        fmtDefault = UNDEF
+        enCTLBonConsult = UNDEF
+    End Enum
+
+    ''' <summary>
+    ''' Options des colonnes particulieres: criteres masques, stocks totalises
+    ''' </summary>
+    Public Enum specialCol
+        Critere = COL_HIDDEN
+        Stock = COL_TOTAL
     End Enum
 
     ''' <summary>

@@ -595,7 +595,7 @@ Public Class cGridPrinter
         table.Cells(row, col).RenderObject.SplitVertBehavior = C1.C1Preview.SplitBehaviorEnum.Never
     End Sub
 
-    Public Sub AddTableText(ByVal table As C1.C1Preview.RenderTable, ByVal row As Integer, ByVal col As Integer, ByVal text As String, ByVal printstyle As PrintStyleEnum, ByVal extendToEnd As Boolean)
+    Public Sub AddTableText(ByVal table As C1.C1Preview.RenderTable, ByVal row As Integer, ByVal col As Integer, ByVal text As String, Optional ByVal printstyle As PrintStyleEnum = PrintStyleEnum.Normal, Optional ByVal extendToEnd As Boolean = False)
         With table
             .Cells(row, col).Text = text
             SetObjectTextStyle(.Cells(row, col).Style, printstyle)
@@ -682,6 +682,11 @@ Public Class cGridPrinter
             SetObjectTextStyle(.Rows(rowNo).Style, printstyle)
         End With
 
+    End Sub
+
+    Public Sub AddTableLignesBonText(ByVal table As C1.C1Preview.RenderTable, ByVal cols As List(Of String), ByVal printstyle As PrintStyleEnum)
+        ' One row holding the columns of the list, as many as given.
+        AddTableColText(table, printstyle, cols.ToArray())
     End Sub
 
     Public Function PrepareTableCols(ByVal title As String, ByVal nbrCols As Integer) As C1.C1Preview.RenderTable
@@ -864,7 +869,7 @@ Public Class cGridPrinter
             End With
             ' In ModeAuto, wide grids may also be broken across columns. With a fixed orientation,
             ' grids break by rows only.
-            If orientation = ModeAuto Then
+            If orientation = defs.EPrintMode.ModeAuto Then
                 .PageBreak = C1.Win.C1FlexGrid.PageBreaksEnum.ByColAndRow
             Else
                 .PageBreak = C1.Win.C1FlexGrid.PageBreaksEnum.ByAutoRow
@@ -980,11 +985,29 @@ Public Class cGridPrinter
         Color
         Mag
         Right
+        ' The other names the callers give these styles.
+        isNormal = Normal
+        Small = Normal
+        isBold = Bold
+        strEnTete = Bold
+        kFooter = Bold
+        Caption = Bold
+        isUnderline = Underline
+        isTitle = Title
+        isSubTitle = Title
+        Titles = Title
+        GROUP_2 = Title
+        BigCenterBold = TitleCentered
+        isItalic = Mag
+        ItalicStyle = Mag
     End Enum
 
     Enum PrintGridPosition
         Centered
         FullWidth
         AlignLeft
+        General = Centered
+        infoLeft = AlignLeft
+        [right] = Centered
     End Enum
 End Class

@@ -99,8 +99,8 @@ Public Class cModInfo
             Else
                 ' When the stored file is missing this returns "", whereas the fallback
                 ' returns Nothing. Callers must handle both.
-                If IO.File.Exists(ImageDirectory & "\" & prMod.StrParamValue("imageFile")) Then
-                    Return ImageDirectory & "\" & prMod.StrParamValue("imageFile")
+                If IO.File.Exists(Utils.ImageDirectory & "\" & prMod.StrParamValue("imageFile")) Then
+                    Return Utils.ImageDirectory & "\" & prMod.StrParamValue("imageFile")
                 Else
                     Return ""
                 End If
@@ -117,20 +117,20 @@ Public Class cModInfo
     ''' Nothing if none does.
     ''' </summary>
     Public Shared Function MatchingFileName(ByVal modelName As String) As String
-        If IO.File.Exists(ImageDirectory & "\" & modelName & ".jpg") Then
-            Return ImageDirectory & "\" & modelName & ".jpg"
+        If IO.File.Exists(Utils.ImageDirectory & "\" & modelName & ".jpg") Then
+            Return Utils.ImageDirectory & "\" & modelName & ".jpg"
         End If
 
-        If IO.File.Exists(ImageDirectory & "\" & modelName & ".png") Then
-            Return ImageDirectory & "\" & modelName & ".png"
+        If IO.File.Exists(Utils.ImageDirectory & "\" & modelName & ".png") Then
+            Return Utils.ImageDirectory & "\" & modelName & ".png"
         End If
 
-        If IO.File.Exists(ImageDirectory & "\" & modelName & ".bmp") Then
-            Return ImageDirectory & "\" & modelName & ".bmp"
+        If IO.File.Exists(Utils.ImageDirectory & "\" & modelName & ".bmp") Then
+            Return Utils.ImageDirectory & "\" & modelName & ".bmp"
         End If
 
-        If IO.File.Exists(ImageDirectory & "\" & modelName & ".gif") Then
-            Return ImageDirectory & "\" & modelName & ".gif"
+        If IO.File.Exists(Utils.ImageDirectory & "\" & modelName & ".gif") Then
+            Return Utils.ImageDirectory & "\" & modelName & ".gif"
         End If
 
         Return Nothing
@@ -230,7 +230,7 @@ Public Class cModInfo
     ReadOnly Property ModelFullDesc() As String
         Get
             ' The supplier is only prefixed when CanShowFourn allows it.
-            If CanShowFourn() Then
+            If Utils.CanShowFourn() Then
 
                 Return String.Format("{0} {1} {2} {3}", ModelFourn, ModelName, ModelCat, ModelSCat)
 

@@ -13,6 +13,7 @@ Public Class cOptCompta
     Enum ExportFormat
         None
         Sage
+        TypeEfficience
     End Enum
 
     Private DSOptCompta As C1DataSet = Nothing

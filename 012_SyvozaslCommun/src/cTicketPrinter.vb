@@ -12,6 +12,8 @@ Public Class cTicketPrinter
     Private printOutputFile As String
 
     Private lineCounter As Integer = 0
+    Private isInverse As Boolean
+    Private isRed As Boolean
 
     Const charEsc = ChrW(27)
     Const charGS = ChrW(29)
@@ -126,6 +128,20 @@ Public Class cTicketPrinter
 
     ' Print one line on a ticket and add a LF at its end.
     Public Sub PrintLn(ByVal str As String, ByVal mode As TicketLineMode)
+
+        If (mode And TicketLineMode.WithStars) Then
+            ' texte centre entre deux rangees d'etoiles, sur toute la largeur
+            str = " " & str & " "
+            str = str.PadLeft((LineWidth(mode) + str.Length) \ 2, "*"c).PadRight(LineWidth(mode), "*"c)
+        End If
+        If (mode And TicketLineMode.AutoBreak) AndAlso str.Length > LineWidth(mode) Then
+            ' ligne trop longue: coupee au dernier espace qui tient sur la ligne
+            Dim cut As Integer = str.LastIndexOf(" "c, LineWidth(mode))
+            If cut <= 0 Then cut = LineWidth(mode)
+            PrintLn(str.Substring(0, cut), mode)
+            PrintLn(str.Substring(cut).TrimStart(), mode)
+            Return
+        End If
 
         lineCounter += 1
         If lineCounter Mod 50 = 0 Then
@@ -242,6 +258,12 @@ Public Class cTicketPrinter
         tr.TraceFunctionExit()
     End Sub
 
+    ' Nombre de caracteres d'une ligne: 40, 32 en police B, moitie en double largeur
+    Private Shared Function LineWidth(ByVal mode As TicketLineMode) As Integer
+        LineWidth = If((mode And TicketLineMode.FONTB) <> 0, 32, 40)
+        If (mode And TicketLineMode.DBLWIDTH) <> 0 Then LineWidth \= 2
+    End Function
+
     Private Sub SetMode(ByVal mode As TicketLineMode)
         Dim prMode As Integer = 0
         If (mode And TicketLineMode.FONTB) = 0 AndAlso gTicketOptMgr.Thermique = False Then
@@ -260,6 +282,15 @@ Public Class cTicketPrinter
             prMode += 128
         End If
         SendCmd(charEsc & "!" & Chr(prMode))
+        ' impression inversee et seconde couleur: la commande n'est envoyee que lorsqu'elles changent
+        If ((mode And TicketLineMode.InverseText) <> 0) <> isInverse Then
+            isInverse = Not isInverse
+            SendCmd(charGS & "B" & Chr(If(isInverse, 1, 0)))
+        End If
+        If ((mode And TicketLineMode.IsRed) <> 0) <> isRed Then
+            isRed = Not isRed
+            SendCmd(charEsc & "r" & Chr(If(isRed, 1, 0)))
+        End If
 
         If (mode And TicketLineMode.CENTER) Then
             SendCmd(charEsc & "a" & Chr(1))

@@ -64,7 +64,7 @@ Public Class frmBaseElemList
 
         ' The user's filter for this type is emptied first, so afterwards it holds exactly the one
         ' chosen id.
-        EmptyFilter(filterType)
+        Utils.EmptyFilter(filterType)
         Dim row As C1DataRow = dvFilter.AddNew()
         row("id") = ResultValue
         row("uId") = gDBConfigMgr.userId

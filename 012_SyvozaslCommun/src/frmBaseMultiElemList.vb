@@ -108,7 +108,7 @@ Public Class frmBaseMultiElemList
 
     Protected Overrides Sub ValidateSelection()
         ' The user's filter for this type is emptied, then gets one row per ticked item.
-        EmptyFilter(filterType)
+        Utils.EmptyFilter(filterType)
 
         Dim row As C1DataRow
         Dim items As CheckedListBox.CheckedItemCollection = Result
@@ -181,7 +181,7 @@ Public Class frmBaseMultiElemList
         Dim phId As Integer
         Dim row As C1DataRow
 
-        newname = GetInputCheck("Nouvelle présélection", 25, dvMagSel)
+        newname = Utils.GetInputCheck("Nouvelle présélection", 25, dvMagSel)
 
         ' Nothing means no name was given, and nothing is saved.
         If newname Is Nothing Then Exit Sub

@@ -19,7 +19,7 @@ Public Class frmMagList
         ' The store restriction from FilterMagString applies only when MyPoste is set; otherwise
         ' every type 2 row is listed.
         If Not slBase.defs.MyPoste Is Nothing Then
-            extendedFilter = New C1.Data.FilterCondition(DSMag, "FournMagSimple", FilterMagString)
+            extendedFilter = New C1.Data.FilterCondition(DSMag, "FournMagSimple", SqlUtils.FilterMagString)
         End If
 
     End Sub

@@ -419,6 +419,12 @@ Public Class frmMain
       End If
    End Sub
 
+   Protected Sub StartImageFileTransfer()
+      ' les images en attente sont téléchargées; l'icône de statut disparaît
+      SetStatusPictures(False)
+      myTransferMgr.StartImageTransfer()
+   End Sub
+
    Private Sub Notifier_TextClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbNotifier.TextClick
       Dim notifier As TaskBarNotifier = CType(sender, TaskBarNotifier)
       If notifier.ContentText = My.Resources.TxtVousAvezDesImagesEnAttenteDeTransferCliquezIciPourLesTelechargerMaintenant Then

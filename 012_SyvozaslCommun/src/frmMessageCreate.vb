@@ -62,10 +62,10 @@ Public Class frmMessageCreate
     Private Sub FillGrid()
         Dim i As Integer
 
-        If Not defs.MyPoste Is Nothing Then
+        If Not slBase.defs.MyPoste Is Nothing Then
             Dim f As New FilterConditions
             ' Only stations with no idMag, or sharing an idMag with this station, are listed.
-            f.Add(New FilterCondition(DSPoste, dvPoste.TableViewName, "idMag IS NULL or idMag in (select idMag from magView where idPoste=" & defs.MyPoste.PosteId & ")"))
+            f.Add(New FilterCondition(DSPoste, dvPoste.TableViewName, "idMag IS NULL or idMag in (select idMag from magView where idPoste=" & slBase.defs.MyPoste.PosteId & ")"))
             DSPoste.Fill(f, False)
         Else
             DSPoste.Fill()
@@ -121,10 +121,10 @@ Public Class frmMessageCreate
         Using p As New cProcExec("AddMessage")
             p.AddParam("idPosteDest", idDest)
             ' With no local station, the sender id is sent as 0.
-            If defs.MyPoste Is Nothing Then
+            If slBase.defs.MyPoste Is Nothing Then
                 p.AddParam("idPosteSend", 0)
             Else
-                p.AddParam("idPosteSend", defs.MyPoste.PosteId)
+                p.AddParam("idPosteSend", slBase.defs.MyPoste.PosteId)
             End If
 
             ' A previous message id of 0 is stored as NULL rather than 0.

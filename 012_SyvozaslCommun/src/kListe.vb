@@ -54,7 +54,7 @@ Public Class cKeyedList
         Me.objectTable.Remove(de.Key)
         Me.objectList.RemoveAt(idx)
     End Sub
-    Public Function GetEnumerator1() As IDictionaryEnumerator Implements IDictionary.GetEnumerator
+    Public Function GetEnumerator1() As IDictionaryEnumerator Implements IDictionary.GetEnumerator, IOrderedDictionary.GetEnumerator
         Return New KeyedListEnumerator(Me.objectList)
     End Function
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
@@ -85,7 +85,7 @@ Public Class cKeyedList
     ''' With an Integer argument, VB picks this positional overload over the keyed one. Use
     ''' ValueForKey to look up integer keys.
     ''' </summary>
-    Default Public Property Item(ByVal idx As Integer) As Object
+    Default Public Property Item(ByVal idx As Integer) As Object Implements IOrderedDictionary.Item
         Get
             Dim de As DictionaryEntry = Me.objectList.Item(idx)
             Return de.Value

@@ -25,7 +25,7 @@ Public Class ucMaxRemise
         ' Set directly because CheckedChanged does not fire when Checked keeps its previous value.
         Me.gbOpbMaxRemise.Enabled = Me.chkUseMaxRemise.Checked
 
-        If Not MyPoste Is Nothing AndAlso MyPoste.IsCaisse Then
+        If Not slBase.defs.MyPoste Is Nothing AndAlso slBase.defs.MyPoste.IsCaisse Then
             ' on ne peut pas interdir le changement de magasin pour les postes de caisse,
             ' car sinon, ils sont isolés. Donc, on masque le controle pour eviter de propager
             ' une option sur laquelle l'utilisateur ne peut rien faire.

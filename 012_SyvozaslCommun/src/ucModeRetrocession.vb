@@ -5,6 +5,8 @@ Public Class ucModeRetrocession
         None = 0            'Rien n'est initialisé, aucune valeur n'est positionnée
         Configuration = 1   'Initialisation pour la configuration client
         SaisieBon = 2       'Initialisation pour la saisie des bons de vente
+        AppliquéAuCommercial = SaisieBon
+        MODE_REASSORT = SaisieBon
     End Enum
 
     Private tr As slTools.CBaseTrace = slTools.CBaseTrace.GetTracePtr()
@@ -97,7 +99,7 @@ Public Class ucModeRetrocession
                         For i = 1 To 5
                             ' Levels 1 to 5 map to consecutive values from tPR1: i = 3 gives
                             ' CInt(tPR1) + 2.
-                            .Add(New slTools.cListItem(String.Format(My.Resources.FormatingPrixDeRevente01, i, gPrixReventeMgr.Item(i)(True)), CInt(slBase.TypeRetro.tPR1) + i - 1))
+                            .Add(New slTools.cListItem(String.Format(My.Resources.FormatingPrixDeRevente01, i, gPrixReventeMgr.FormuleRevente(i)(True)), CInt(slBase.TypeRetro.tPR1) + i - 1))
                         Next
                     End If
                 End With
@@ -128,7 +130,7 @@ Public Class ucModeRetrocession
 
                         'cas Nc = 4 à 8, prix de revente
                         For i = 1 To 5
-                            .Add(New slTools.cListItem(String.Format(My.Resources.FormatingPrixDeRevente01, i, gPrixReventeMgr.Item(i)(True)), CInt(slBase.TypeRetro.tPR1) + i - 1))
+                            .Add(New slTools.cListItem(String.Format(My.Resources.FormatingPrixDeRevente01, i, gPrixReventeMgr.FormuleRevente(i)(True)), CInt(slBase.TypeRetro.tPR1) + i - 1))
                         Next
                     End If
                 End With

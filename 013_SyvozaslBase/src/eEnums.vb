@@ -529,12 +529,12 @@ Public Enum TypeArrondi As Integer
     Euro '0,0 0,5
     Unite '0
     EuroZeroCinq
-    BILLET
-    CENT
-    Centaines
-    CINQEURO
-    DIXCENT
-    DIXEURO
+    BILLET = Demi
+    CENT = None
+    Centaines = None
+    CINQEURO = EuroZeroCinq
+    DIXCENT = Dixieme
+    DIXEURO = Unite
     Aucun = None
 End Enum
 
