@@ -1,6 +1,6 @@
 Imports Syvoza.slBase.defs
 
-Module Defs
+Public Module Defs
 
     Public gEtiqPageMgr As cEtiqPageManager
 

@@ -187,15 +187,15 @@ Public Class Utils
 
                 ' The internal designer needs a layout id above zero. An external format needs
                 ' a non-empty file name.
-                If (defs.MyPoste.TypeFormatEtiqProduct = TypeFormatEtiq.InternalDesigner AndAlso defs.MyPoste.DefaultProductEtiq > 0) OrElse _
-                    (defs.MyPoste.TypeFormatEtiqProduct = TypeFormatEtiq.ExternalFile AndAlso defs.MyPoste.DefaultProductEtiqFileFormat.Length > 0) Then
+                If (slBase.defs.MyPoste.TypeFormatEtiqProduct = TypeFormatEtiq.InternalDesigner AndAlso slBase.defs.MyPoste.DefaultProductEtiq > 0) OrElse _
+                    (slBase.defs.MyPoste.TypeFormatEtiqProduct = TypeFormatEtiq.ExternalFile AndAlso slBase.defs.MyPoste.DefaultProductEtiqFileFormat.Length > 0) Then
                     Return True
                 Else
                     Return False
                 End If
 
             Case typeEtiqEnum.fidel
-                Return defs.MyPoste.DefaultFidelEtiq > 0
+                Return slBase.defs.MyPoste.DefaultFidelEtiq > 0
         End Select
 
     End Function
@@ -207,14 +207,14 @@ Public Class Utils
     Public Shared Function GetEtiqListSort() As String
         Dim str As String = ""
 
-        If defs.MyPoste.PrintEtiqGroupByMag Then
+        If slBase.defs.MyPoste.PrintEtiqGroupByMag Then
             str = "idMag, "
         End If
-        Select Case defs.MyPoste.PrintEtiqSort
+        Select Case slBase.defs.MyPoste.PrintEtiqSort
             Case PrintEtiqSort.undefined
                 ' Replaces the prefix so that no trailing comma is left. Without grouping, the
                 ' result is an empty string.
-                If defs.MyPoste.PrintEtiqGroupByMag Then
+                If slBase.defs.MyPoste.PrintEtiqGroupByMag Then
                     str = "idMag"
                 End If
             Case PrintEtiqSort.id

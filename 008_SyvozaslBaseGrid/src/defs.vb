@@ -9,6 +9,14 @@ Public Module defs
         Disabled
         Printer
         Pdf
+        EXCEL
+        ' The other names the callers give these modes.
+        None = Disabled
+        amNone = Disabled
+        Impression = Printer
+        Laser = Printer
+        PRINT = Printer
+        OneDocument = Printer
 
     End Enum
 

@@ -17,6 +17,20 @@ Public Class frmBaseGrid
     Inherits Syvoza.slBase.frmBaseDlg
 
     ''' <summary>
+    ''' Choix rendu par DisplaySaveOptionDialog : document déjà fait, sauvegarde de la grille à
+    ''' poursuivre, ou abandon.
+    ''' </summary>
+    Public Enum SaveOptionResult
+        enDone
+        enContinue
+        enCancel
+        ' The other names the callers give these results.
+        kListArtPrinted = enDone
+        kPrintDetail = enContinue
+        kCancel = enCancel
+    End Enum
+
+    ''' <summary>
     ''' Grid column indices for an average written into colAvg on the total row as colNum divided by
     ''' colDen.
     ''' </summary>
@@ -59,9 +73,10 @@ Public Class frmBaseGrid
     Protected canSaveRequest As Boolean
     Protected modelCol As Integer = -1
 
-    Protected colList() As cGridColDesc
+    Protected colList As IList(Of cGridColDesc)
     Protected dataRows As Integer
     Private ffb As FlexFreezeBottom
+    Friend WithEvents cmd_Cust3 As New C1.Win.C1Ribbon.RibbonButton
     Private isTree As Boolean
 
     ' Gestion du total
@@ -102,8 +117,18 @@ Public Class frmBaseGrid
 
 #Region " Private Windows "
 
-    Public Declare Auto Function PostMessage Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal Msg As Int32, _
+    ''' <summary>
+    ''' Met le message dans la file de la fenêtre : il atteint son WndProc une fois les messages
+    ''' en cours traités.
+    ''' </summary>
+    Public Shared Function PostMessage(ByVal hWnd As IntPtr, ByVal Msg As Int32, _
         ByVal wParam As IntPtr, ByVal lParam As IntPtr) As Boolean
+        Dim frm As frmBaseGrid = TryCast(Control.FromHandle(hWnd), frmBaseGrid)
+        If frm Is Nothing Then Return False
+        Dim m As Message = Message.Create(hWnd, Msg, wParam, lParam)
+        frm.BeginInvoke(New MethodInvoker(Sub() frm.WndProc(m)))
+        Return True
+    End Function
 
 #End Region
 
@@ -233,6 +258,9 @@ Public Class frmBaseGrid
 
     Public Sub New()
         InitializeComponent()
+        ' Troisième menu personnalisé, après les deux du designer
+        cmd_Cust3.Name = "cmd_Cust3"
+        stBarMenu.Items.Add(cmd_Cust3)
         tr.TraceTimer = True
     End Sub
 
@@ -285,11 +313,11 @@ Public Class frmBaseGrid
     Protected Overrides Sub SetVisualStyle()
         MyBase.SetVisualStyle()
         C1StatusBar1.VisualStyle = VisualStyle
-        Utils.SetGridVisualStyle(fgResult)
+        slCommun.Utils.SetGridVisualStyle(fgResult)
     End Sub
 
     Protected Overridable Sub InitializeDialog()
-        printOptions.orientation = defs.EPrintMode.Landscape
+        printOptions.orientation = slCommun.defs.EPrintMode.Landscape
         printOptions.docTitle = My.Resources.TxtImpression
     End Sub
 
@@ -320,14 +348,16 @@ Public Class frmBaseGrid
             .ShowSort = showSort
             ' colList must be filled by the derived class before PrepareGrid runs; its length
             ' fixes the column count.
-            .Cols.Count = colList.Length
+            .Cols.Count = colList.Count
+            ' Every column of colList holds data, the first one included
+            .Cols.Fixed = 0
             .Cols.Frozen = frozenCols
             .Rows.Count = 1
 
             .SelectionMode = SelectionModeEnum.Row
 
             ' Parcours des colonnes pour les arranger correctement
-            For li = 0 To colList.Length - 1
+            For li = 0 To colList.Count - 1
                 .Cols(li).Caption = colList(li).Caption
                 .Cols(li).Name = colList(li).Caption
                 .Cols(li).DataType = colList(li).DataType
@@ -358,7 +388,7 @@ Public Class frmBaseGrid
             ' Mémorisation des colonnes à total
             ReDim totalCols(colTotalCount - 1)
             i = 0
-            For li = 0 To colList.Length - 1
+            For li = 0 To colList.Count - 1
                 If colList(li).HasTotal Then
                     totalCols(i) = li
                     i += 1
@@ -384,7 +414,7 @@ Public Class frmBaseGrid
     ''' <remarks>Fonction à dériver</remarks>
     Protected Overridable Sub EnableActionButtons(ByVal enabled As Boolean)
         ' Dérivée pour les vraies grilles
-        If MyPoste Is Nothing OrElse Not (MyPoste.DispPrintPrev() OrElse Utils.HasPrinterInstalled) Then _
+        If MyPoste Is Nothing OrElse Not (MyPoste.DispPrintPrev() OrElse slCommun.Utils.HasPrinterInstalled) Then _
              btPrint.Enabled = False _
         Else btPrint.Enabled = enabled
         ' Zoom on double-click or Enter depends on this flag.
@@ -564,6 +594,40 @@ Public Class frmBaseGrid
         Next
     End Sub
 
+    ''' <summary>
+    ''' Inversion de toutes les lignes sur la première colonne case à cocher
+    ''' </summary>
+    Protected Overridable Sub CheckAllRows()
+        CheckAllLines(CheckCol())
+    End Sub
+
+    ''' <summary>
+    ''' Première colonne case à cocher de colList, -1 sans colonne case à cocher
+    ''' </summary>
+    Private Function CheckCol() As Integer
+        For c As Integer = 0 To colList.Count - 1
+            If colList(c).ColType = cGridColDesc.gridColType.egCheckBox Then Return c
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>
+    ''' Lignes de données cochées dans la première colonne case à cocher
+    ''' </summary>
+    Protected Function CheckedRows() As IEnumerable(Of Row)
+        Dim checked As New List(Of Row)
+        If dataRows = 0 Then Return checked
+        Dim selCol As Integer = CheckCol()
+        For idx As Integer = firstDataRow To lastDataRow
+            If CBool(fgResult(idx, selCol)) Then checked.Add(fgResult.Rows(idx))
+        Next
+        Return checked
+    End Function
+
+    Protected Function CountCheckedRows() As Integer
+        Return CheckedRows().Count
+    End Function
+
     Protected Overridable Sub MouseEnterCell(ByVal row As Integer, ByVal col As Integer)
     End Sub
 
@@ -602,7 +666,7 @@ Public Class frmBaseGrid
                 Dim r, c As Integer ' r: row - c: col
                 For r = firstDataRow To lastDataRow
                     If fgResult.Rows(r).Visible Then ' Seule première ligne visible
-                        For c = 0 To colList.Length - 1
+                        For c = 0 To colList.Count - 1
                             If fgResult.Cols(c).Visible And colList(c).ColType <> cGridColDesc.gridColType.egCheckBox Then ' Uniquement pour premières colonnes visibles
                                 fgResult.Select(r, c)
                                 Exit For
@@ -1007,6 +1071,7 @@ Public Class frmBaseGrid
 
         HideCustomMenu(1)
         HideCustomMenu(2)
+        HideCustomMenu(3)
     End Sub
 
     Private Sub CancelSearch()
@@ -1023,26 +1088,29 @@ Public Class frmBaseGrid
         Select Case menuNumber
             Case 1 : cmd_Cust1.Visible = False
             Case 2 : cmd_Cust2.Visible = False
-            ' Only menus 1 and 2 exist. Number 3 throws, and any other number changes nothing but
-            ' the separator.
-            Case 3 : Throw New cTools.SyvozaException("Menu inconnu " & menuNumber)
+            ' Menus 1 to 3 exist; any other number changes nothing but the separator.
+            Case 3 : cmd_Cust3.Visible = False
         End Select
         ' The separator is shown while at least one custom entry is visible.
-        stBarSepMenuCustom.Visible = cmd_Cust1.Visible Or cmd_Cust2.Visible
+        stBarSepMenuCustom.Visible = cmd_Cust1.Visible Or cmd_Cust2.Visible Or cmd_Cust3.Visible
     End Sub
 
-    Protected Sub AddCustomMenu(ByVal menuNumber As Integer, ByVal title As String)
+    Protected Sub AddCustomMenu(ByVal menuNumber As Integer, ByVal title As String, Optional ByVal image As Image = Nothing)
         Select Case menuNumber
             Case 1
                 cmd_Cust1.Text = title
+                cmd_Cust1.SmallImage = image
                 cmd_Cust1.Visible = True
             Case 2
                 cmd_Cust2.Text = title
+                cmd_Cust2.SmallImage = image
                 cmd_Cust2.Visible = True
             Case 3
-                Throw New cTools.SyvozaException("Menu inconnu " & menuNumber)
+                cmd_Cust3.Text = title
+                cmd_Cust3.SmallImage = image
+                cmd_Cust3.Visible = True
         End Select
-        stBarSepMenuCustom.Visible = cmd_Cust1.Visible Or cmd_Cust2.Visible
+        stBarSepMenuCustom.Visible = cmd_Cust1.Visible Or cmd_Cust2.Visible Or cmd_Cust3.Visible
     End Sub
 
     ''' <summary>
@@ -1099,11 +1167,11 @@ Public Class frmBaseGrid
     End Sub
     Protected Overridable Sub ProcessPrintGrid(ByVal forcePreview As Boolean)
         ' Printing to a printer when none is installed ends here without a message.
-        If printMode = defs.AutoPrintMode.Printer AndAlso Not Utils.HasPrinterInstalled Then Exit Sub
+        If printMode = defs.AutoPrintMode.Printer AndAlso Not slCommun.Utils.HasPrinterInstalled Then Exit Sub
         printingMode = True
         forcePrintPreview = forcePreview
         ' Force sinon dans l'état suite à AutoPrint
-        printOptions.orientation = defs.EPrintMode.Landscape
+        printOptions.orientation = slCommun.defs.EPrintMode.Landscape
         If Not DisplayPrintOptionDialog() Then
             printingMode = False
             Exit Sub
@@ -1227,6 +1295,10 @@ Public Class frmBaseGrid
     ''' <remarks></remarks>
     Protected Overridable Sub PrintHeader()
         PrepareHeaders()
+        If IncludeLogoInHeader() Then
+            Dim logo As Image = slCommun.Utils.GetLogoImage()
+            If logo IsNot Nothing Then cp.AddElement(New C1.C1Preview.RenderImage(logo))
+        End If
         cp.AddTitle(GetTextReportHeader)
         PrintExtendedReportHeader()
     End Sub
@@ -1237,6 +1309,13 @@ Public Class frmBaseGrid
     ''' <remarks></remarks>
     Protected Overridable Sub PrepareHeaders()
     End Sub
+
+    ''' <summary>
+    ''' Logo du magasin en tête de l'impression
+    ''' </summary>
+    Protected Overridable Function IncludeLogoInHeader() As Boolean
+        Return False
+    End Function
 
     Protected Overridable Function GetTextReportHeader() As String
         Return Me.Text
@@ -1284,7 +1363,7 @@ Public Class frmBaseGrid
 
         If dataRows = 0 Then Exit Sub
         printingMode = True
-        printOptions.orientation = defs.EPrintMode.Landscape
+        printOptions.orientation = slCommun.defs.EPrintMode.Landscape
         InternalPrintGrid()
         cp.EmailDoc(printOptions.docTitle, GetEmailDestination)
         InternalEndPrintGrid()
@@ -1294,11 +1373,30 @@ Public Class frmBaseGrid
     Protected Sub SavePdfGrid()
         If dataRows = 0 Then Exit Sub
         printingMode = True
-        printOptions.orientation = defs.EPrintMode.Landscape
+        printOptions.orientation = slCommun.defs.EPrintMode.Landscape
+        Select Case DisplaySaveOptionDialog()
+            Case SaveOptionResult.enCancel
+                printingMode = False
+                Exit Sub
+            Case SaveOptionResult.enDone
+                ' Le document préparé par la dérivée est dans cp
+                cp.BuildPdf(Nothing)
+                cp = Nothing
+                printingDetail = False
+                printingMode = False
+                Exit Sub
+        End Select
         InternalPrintGrid()
         cp.BuildPdf(Nothing)
         InternalEndPrintGrid()
     End Sub
+
+    ''' <summary>
+    ''' Options de sauvegarde demandées avant la sauvegarde de la grille
+    ''' </summary>
+    Protected Overridable Function DisplaySaveOptionDialog() As SaveOptionResult
+        Return SaveOptionResult.enContinue
+    End Function
 
     Protected Overridable Function GetEmailDestination() As String
         Return ""
@@ -1377,7 +1475,7 @@ Public Class frmBaseGrid
             If colList(c).ColType = cGridColDesc.gridColType.egCheckBox AndAlso r < fixedRows Then
                 ' Ne traite que sur la première colonne qui est une case à cocher
                 ' Inversion de toutes les lignes
-                CheckAllLines(c)
+                CheckAllRows()
             Else
                 ' Si on ne peut pas éditer la cellule il y a zoom
                 If Not fgResult.AllowEditing OrElse Not fgResult.Cols(fgResult.Col).AllowEditing Then StartZoomGrid()
@@ -1530,10 +1628,17 @@ Public Class frmBaseGrid
         HandleCustomMenu2()
     End Sub
 
+    Private Sub cmd_Cust3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_Cust3.Click
+        HandleCustomMenu3()
+    End Sub
+
     Protected Overridable Sub HandleCustomMenu1()
     End Sub
 
     Protected Overridable Sub HandleCustomMenu2()
+    End Sub
+
+    Protected Overridable Sub HandleCustomMenu3()
     End Sub
 
     Private Sub stBarBtStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles stBarBtStop.Click

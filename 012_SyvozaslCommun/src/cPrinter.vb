@@ -40,6 +40,14 @@ Public Class cPrinter
         Return printDoc.Body.Children.Count - 1
     End Function
 
+    ''' <summary>
+    ''' Empties the document, so that what is added next is printed on its own (ucEtiq prints each
+    ''' sheet separately).
+    ''' </summary>
+    Public Sub ClearContent()
+        printDoc.Body.Children.Clear()
+    End Sub
+
     Public Sub NewPage()
         breakBeforeNext = True
     End Sub

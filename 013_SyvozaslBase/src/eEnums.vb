@@ -44,8 +44,8 @@ Public Enum EtiqPrintOpt
     FidelNouveau
     FidelRech
     ArtSpe
-    None
-    OneTime
+    OneTime = 5
+    None = Produit
     ArticleHorsStock = ArtSpe
     Fidel = FidelRech
     FidelDirect = FidelNouveau
@@ -469,7 +469,7 @@ End Enum
 Public Enum TypeFormatEtiq As Integer
     Editeur = 0
     Fichier = 1
-    Etiq
+    Etiq = Editeur
     editor = Editeur
     ExternalFile = Fichier
     file = Fichier
