@@ -15,6 +15,31 @@ Public Enum CTLDisplayMode
     QteRecue
     Seuil
     Ecart
+    ' The same modes under the names that 005 and 006 give them
+    displayNone = None
+    displayQtt = Qte
+    Stock = Qte
+    Quantity = Qte
+    Undividied = Qte
+    Tree = Qte
+    ShowCoulInRows = Qte
+    CTLDisplayModePR = Qte
+    kcCTL_displayModeCommande = Qte
+    displayModeQttBase = Qte
+    displayLastPrice = PA
+    Prix = PA
+    DetailsAcheteur = PA
+    displayPrixAchatMoyen = PAMoyen
+    displayPrixVente = PV
+    displaySoldePrixVente = PVSoldes
+    CTLDisplayModeQC = QteRestant
+    kcCTL_displayModeReste = QteRestant
+    displayModeQttRestante = QteRestant
+    RestitutionQuantity = QteRestant
+    CTLDisplayModeQL = QteRecue
+    kcCTL_displayModeLivree = QteRecue
+    ReceptionQuantity = QteRecue
+    displayModeQttRecomandee = QteRecue
 End Enum
 
 ''' <summary>
@@ -26,6 +51,25 @@ Public Enum CTLDataType
     Taille
     Longueur
     Magasin
+    ' The same kinds under the names that 005 and 006 give them
+    dataNone = None
+    dt0 = None
+    dataCoul = Couleur
+    Couleurs = Couleur
+    dt1 = Couleur
+    CTLHorizontal = Couleur
+    dataTail = Taille
+    Tailles = Taille
+    dt2 = Taille
+    CTLVertical = Taille
+    dataCalc = Longueur
+    Longueurs = Longueur
+    dt3 = Longueur
+    CTLGrid = Longueur
+    dataMag = Magasin
+    Magasins = Magasin
+    dt4 = Magasin
+    dataArt = Magasin
 End Enum
 
 ''' <summary>

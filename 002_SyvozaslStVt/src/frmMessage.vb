@@ -248,7 +248,7 @@ Public Class frmMessage
 
             ' An empty title is taken to mean the original message no longer exists.
             If cProcExec.StrParamValue("title").Length = 0 Then
-                SyvozaMessage.Show(My.Resources.ErrorLeMessageDOrigineEstIntrouvable, My.Resources.ErrorIlAProbablementEteEfface, My.Resources.TitleMessagerie, , MessageBoxIcon.Exclamation)
+                SyvozaMessage.Show(My.Resources.ErrorLeMessageDOrigineEstIntrouvable, My.Resources.ErrorIlAProbablementEteEfface, My.Resources.TitleMessagerie, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return
             End If
             Using fr As New slCommun.frmMessageCreate
@@ -309,7 +309,7 @@ Public Class frmMessage
     Private Sub DSMessage_BeforeFill(ByVal sender As Object, ByVal e As C1.Data.FillEventArgs) Handles DSMessage.BeforeFill
         ' The filter is added before every Fill, so only messages addressed to this workstation
         ' are loaded.
-        e.Filter.Add(New C1.Data.FilterCondition(Me.DSMessage, Me.dvMessage.TableViewName, "idPosteDest=" & defs.MyPoste.PosteId))
+        e.Filter.Add(New C1.Data.FilterCondition(Me.DSMessage, Me.dvMessage.TableViewName, "idPosteDest=" & slBase.defs.MyPoste.PosteId))
     End Sub
 
 End Class

@@ -2075,7 +2075,7 @@ Public Class ucCTL
 
         ' The supplier is left out when the caller asks for it or when Utils.CanShowFourn is
         ' False.
-        If hideFourn OrElse Not Utils.CanShowFourn Then
+        If hideFourn OrElse Not slCommun.Utils.CanShowFourn Then
             modelInfoTable = cp.PrepareModelHeader(Nothing, gModInfo.ModelCat, gModInfo.ModelSCat, gModInfo.ModelName, couleur, longueur, fileName)
         Else
             modelInfoTable = cp.PrepareModelHeader(gModInfo.ModelFourn, gModInfo.ModelCat, gModInfo.ModelSCat, gModInfo.ModelName, couleur, longueur, fileName)

@@ -7,7 +7,7 @@ Public Class ucDetArt
 
     Private Sub ucDetArt_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' The supplier is hidden only at run time, so the designer still shows it.
-        If Not Me.DesignMode AndAlso Not Utils.CanShowFourn Then
+        If Not Me.DesignMode AndAlso Not slCommun.Utils.CanShowFourn Then
             lblFourn.Visible = False
             lblFournText.Visible = False
         End If
@@ -32,7 +32,7 @@ Public Class ucDetArt
         tt.SetToolTip(lblObs, lblObs.Text)
 
         'Caractéristiques techniques
-        lblCrit.Text = Utils.GetModCrit(idMod)
+        lblCrit.Text = slCommun.Utils.GetModCrit(idMod)
         tt.SetToolTip(lblCrit, lblCrit.Text)
 
         Return lblMod.Text

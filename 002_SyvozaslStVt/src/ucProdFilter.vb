@@ -145,7 +145,7 @@ Partial Public Class ucProdFilter
 
         InitControls(baseCtrl)
 
-        If Not Utils.CanShowFourn Then
+        If Not slCommun.Utils.CanShowFourn Then
             lblFourn.Visible = False
             cbFourn.Visible = False
         End If
@@ -172,7 +172,7 @@ Partial Public Class ucProdFilter
 
         ' A remote station reads the encrypted local file. When the file is missing, SaveXML fills
         ' from the database and writes it.
-        If defs.MyPoste.IsDistant Then
+        If slBase.defs.MyPoste.IsDistant Then
             tr.TraceTime("Debut de lecture disque")
 
             If Not InitXML() Then
@@ -300,14 +300,14 @@ Partial Public Class ucProdFilter
             tr.TraceTime("Debut lecture base tous modèles")
             DSModFilter.Fill()
             tr.TraceTime("Fin lecture. Sauvegarde disque")
-            Utils.WriteCryptedXML(DSModFilter, prodFilterFileName)
+            slCommun.Utils.WriteCryptedXML(DSModFilter, prodFilterFileName)
             tr.TraceTime("Fin Sauvegarde disque")
 
         Catch ex As Exception
             ' When the failing request belongs to this dataset, its SQL text is added to the
             ' error.
-            If defs.LastC1DS.Equals("DSModFilter") AndAlso defs.LastC1SQLRequest.Length <> 0 Then
-                Throw New SyvozaException("Erreur de synchro: DSModFilter" + vbCrLf + defs.LastC1SQLRequest, ex)
+            If slBase.defs.LastC1DS.Equals("DSModFilter") AndAlso slBase.defs.LastC1SQLRequest.Length <> 0 Then
+                Throw New SyvozaException("Erreur de synchro: DSModFilter" + vbCrLf + slBase.defs.LastC1SQLRequest, ex)
             Else
                 Throw ex
             End If
@@ -324,7 +324,7 @@ Partial Public Class ucProdFilter
     '--------------------------------------------------------------------------------------
     Private Function InitXML() As Boolean
         If System.IO.File.Exists(prodFilterFileName) Then
-            Utils.ReadCryptedXML(DSModFilter, prodFilterFileName)
+            slCommun.Utils.ReadCryptedXML(DSModFilter, prodFilterFileName)
             ' Les données ont été conservées dans leur état d'origine, mais le filtre
             ' sur les modeles invisibles est réactive (ou désactivé) selon le besoin
             If onlyVisibleMod Then

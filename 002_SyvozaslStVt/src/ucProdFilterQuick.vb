@@ -117,7 +117,7 @@ Partial Public Class ucProdFilterQuick
 
         ' Supplier controls are hidden only in this constructor. The parameterless one always
         ' shows them.
-        If Not (Utils.CanShowFourn()) Then
+        If Not (slCommun.Utils.CanShowFourn()) Then
             lblFourn.Visible = False
             btSelFourn.Visible = False
             btDelFourn.Visible = False

@@ -51,7 +51,7 @@ Public NotInheritable Class SyvozaMessage
     End Function
 
     Overloads Shared Function Show(ByVal line1 As String, ByVal line2 As String, ByVal caption As String, _
-     ByVal buttons As SyvozaMessageBoxButtons, ByVal icon As Windows.Forms.MessageBoxIcon) As System.Windows.Forms.DialogResult
+     Optional ByVal buttons As SyvozaMessageBoxButtons = SyvozaMessageBoxButtons.OK, Optional ByVal icon As Windows.Forms.MessageBoxIcon = Windows.Forms.MessageBoxIcon.None) As System.Windows.Forms.DialogResult
         Using SyvozaMessageBox As New frmMessageBox
             Return SyvozaMessageBox.ShowDialog(line1 & vbNewLine & line2, caption, buttons, icon)
         End Using
