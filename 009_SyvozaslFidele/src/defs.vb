@@ -52,8 +52,8 @@ Public Class cFidelMgr
     ''' stay in this order.
     ''' </summary>
     Public Sub New()
-        GetFidel(cFidel)
-        cFidel.Initialize(GetFormuleFidelite)
+        utils.GetFidel(cFidel)
+        cFidel.Initialize(utils.GetFormuleFidelite)
     End Sub
 
     ' Dispose(ByVal disposing As Boolean) executes in two distinct scenarios.
@@ -283,6 +283,21 @@ Public Class cFidelMgr
             Else
                 tp.PrintLn(My.Resources.TxtEnregistrePourLeProchainAchat)
             End If
+        End If
+    End Sub
+    ''' <summary>
+    ''' The A4 counterpart of PrintTicket, on an invoice or a quote: the same lines, with no
+    ''' ASCII forms since a page printer needs none.
+    ''' </summary>
+    Public Sub PrintA4(ByVal pr As slCommun.cGridPrinter)
+        pr.AddText(String.Format(My.Resources.TxtTicketCarteDeFidelite, CurrentFidelId), slCommun.cGridPrinter.PrintStyleEnum.Bold)
+        pr.AddText(fidelName)
+        If gTxMgr.isConnected Then
+            For Each extra As String In New String() {cFidel.GetRemiseVente(True), cFidel.GetStatusFidelite, cFidel.GetReadableFormule(True)}
+                If extra.Length Then pr.AddText(extra)
+            Next
+        Else
+            pr.AddText(My.Resources.TxtEnregistrePourLeProchainAchat)
         End If
     End Sub
 End Class

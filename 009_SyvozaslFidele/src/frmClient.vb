@@ -77,6 +77,33 @@ Public Class frmClient
         Return MyBase.ShowDialog()
     End Function
 
+    ''' <summary>
+    ''' Edits the card of the given id, as frmFidelInfo does with its own view: the card is loaded,
+    ''' shown, and written back on OK.
+    ''' </summary>
+    Public Overloads Function ShowDialog(ByVal idCarte As Integer) As System.Windows.Forms.DialogResult
+        Using ds As New C1.Data.C1DataSet, dv As New C1.Data.C1DataView
+            ds.DataLibrary = "slDataLibrary"
+            ds.SchemaClassName = "Syvoza.slDataLibrary.DataClass"
+            ds.DataSetDef = "DSFidel"
+            dv.DataSet = ds
+            dv.TableName = "CarteFidel"
+            ds.Fill(New C1.Data.FilterCondition(ds, dv.TableName, "id=" & idCarte), dv.TableName)
+            If dv.Count = 0 Then Return Windows.Forms.DialogResult.Cancel
+
+            Dim res As DialogResult = ShowDialog(dv)
+            If res = Windows.Forms.DialogResult.OK Then
+                Try
+                    ds.Update()
+                Catch ex As Exception
+                    SyvozaMessage.Show(String.Format(My.Resources.ErrorErreurDeModificationDuClient0, ex.Message), My.Resources.TxtCarteDeFidelite)
+                    Return Windows.Forms.DialogResult.Cancel
+                End Try
+            End If
+            Return res
+        End Using
+    End Function
+
     Private Sub frmClient_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' In creation mode dvFidel is Nothing, so nothing is bound.
         If idFidel < 0 Then Exit Sub

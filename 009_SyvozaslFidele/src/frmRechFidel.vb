@@ -31,7 +31,7 @@ Public Class frmRechFidel
         tbNum.SelectAll()
         ' Without a connection only lookup by number is offered. Name search and member creation
         ' are disabled.
-        If Not defs.gTxMgr.isConnected Then
+        If Not slConnect.defs.gTxMgr.isConnected Then
             tbNom.Enabled = False
             btCreate.Enabled = False
         End If

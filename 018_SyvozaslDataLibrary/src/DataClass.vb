@@ -39,7 +39,7 @@ Public Class DataClass
         {"CaisseBackup", "||idArt:L codeEAN:S designation:S nomCat:S nomFourn:S nomMod:S tva:D"},
         {"CaisseBackupStocks", "||idArt:L pa:D pv:D pvs:D qteStock:D"},
         {"CaisseListeArt", "|idTicketLigne|idTicketLigne:L idTicket:I idCaisse:I idArt:L idVendeur:I idFidel:I idPreviousTicket:I heure:T fourn:S model:S modCrit:S cat:S scat:S coul:S taille:S long:S quantite:D PV:D pAchat:D remise:D motifRemise:S tva:D qteStock:D obs:S optionTicket:I detaxeInfo:S empreinte:S Nom:S Prenom:S"},
-        {"CarteFidel", "|id|id:I idMag:I numInterne:I intitule:S nom:S prenom:S adr:S cp:S ville:S email:S dateCreation:T nbrArticles:I nbrPassages:I totMontant:D txFixe:D observations:S"},
+        {"CarteFidel", "|id|id:I idMag:I numInterne:S intitule:I nom:S prenom:S tel:S mobile:S adr:S adr2:S cp:S ville:S pays:S moisNaiss:I anneeNaiss:I email:S dateCreation:T nbrArticles:I nbrPassages:I totMontant:D txFixe:D observations:S"},
         {"CarteFidelDetail", "|+id|id:I idCarteFidel:I idArt:L dateAchat:T description:S quantite:D pVente:D pVendu:D depasse:B utilise:B"},
         {"Categorie", "|id|id:I nom:S idTva:I"},
         {"Commande", "|+id|id:I idMag:I idFourn:I numero:S dateCom:T dateLiv:T dateRegl:T remise:D comRetro:D obs:S"},
