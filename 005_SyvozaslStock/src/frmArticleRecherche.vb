@@ -351,7 +351,7 @@ Public Class frmArticleRecherche
         cbGroupement.DisplayMember = "Value"
         cbGroupement.ValueMember = "ID"
 
-        If Utils.CanShowFourn Then
+        If slCommun.Utils.CanShowFourn Then
             cbGroupement.DataSource = listGroup
         Else
             cbGroupement.DataSource = listGroupHideFourn
@@ -404,7 +404,7 @@ Public Class frmArticleRecherche
     End Sub
 
     Private Function CanChangeRevente() As Boolean
-        Return ((Utils.CanViewPA() AndAlso slCommun.defs.gGlobalOptions.CanUsePR) And MyPoste.IsCentral)
+        Return ((slCommun.Utils.CanViewPA() AndAlso slCommun.defs.gGlobalOptions.CanUsePR) And MyPoste.IsCentral)
     End Function
 
     Protected Overrides Sub CloseForm()
@@ -431,7 +431,7 @@ Public Class frmArticleRecherche
         colList(colDef.pvm).AllowEdit = MyPoste.IsCentral OrElse slCommun.defs.gAdminOptMgr.HasRight(PosteAccess.AdminModifPV) 'Sur le central les prix sont modifiables + option 
         colList(colDef.pvsm).AllowEdit = MyPoste.IsCentral OrElse slCommun.defs.gAdminOptMgr.HasRight(PosteAccess.AdminModifPV) 'Sur le central les prix sont modifiables + option 
 
-        colList(colDef.fourn).Visible = Utils.CanShowFourn()
+        colList(colDef.fourn).Visible = slCommun.Utils.CanShowFourn()
 
         ' colList flags are changed before the base call and direct column settings after it; new
         ' rules should go on the matching side.
@@ -467,7 +467,7 @@ Public Class frmArticleRecherche
         cr.Data = My.Resources.TxtDesignation
 
         'Affiche la colonne de PA si possible
-        fgResult.Cols(colDef.pa).Visible = Utils.CanViewPA
+        fgResult.Cols(colDef.pa).Visible = slCommun.Utils.CanViewPA
 
 
         fgResult.AutoSizeCols()
@@ -482,7 +482,7 @@ Public Class frmArticleRecherche
             ' Here the last purchase price is only shown without cumul and with the PA right; the
             ' average and margin columns require canViewPAM.
             Case VisuPrixEnum.All
-                fgResult.Cols(colDef.pa).Visible = (CurrentCumul = CumulEnum.none) And Utils.CanViewPA()
+                fgResult.Cols(colDef.pa).Visible = (CurrentCumul = CumulEnum.none) And slCommun.Utils.CanViewPA()
                 fgResult.Cols(colDef.pat).Visible = canViewPAM
                 fgResult.Cols(colDef.pam).Visible = canViewPAM
 
@@ -512,7 +512,7 @@ Public Class frmArticleRecherche
                 fgResult.Cols(colDef.margePVS).Visible = False
 
             Case VisuPrixEnum.PA
-                fgResult.Cols(colDef.pa).Visible = (CurrentCumul = CumulEnum.none) And Utils.CanViewPA()
+                fgResult.Cols(colDef.pa).Visible = (CurrentCumul = CumulEnum.none) And slCommun.Utils.CanViewPA()
                 fgResult.Cols(colDef.pat).Visible = canViewPAM
                 fgResult.Cols(colDef.pam).Visible = canViewPAM
 
@@ -527,7 +527,7 @@ Public Class frmArticleRecherche
                 fgResult.Cols(colDef.margePVS).Visible = False
 
             Case VisuPrixEnum.PAPV
-                fgResult.Cols(colDef.pa).Visible = (CurrentCumul = CumulEnum.none) And Utils.CanViewPA()
+                fgResult.Cols(colDef.pa).Visible = (CurrentCumul = CumulEnum.none) And slCommun.Utils.CanViewPA()
                 fgResult.Cols(colDef.pat).Visible = canViewPAM
                 fgResult.Cols(colDef.pam).Visible = canViewPAM
 
@@ -574,7 +574,7 @@ Public Class frmArticleRecherche
             ' When allowed, the PR view always shows the last purchase price, because the resale
             ' margins mr1 to mr5 are resale price / last purchase price.
             Case VisuPrixEnum.PR
-                fgResult.Cols(colDef.pa).Visible = Utils.CanViewPA()
+                fgResult.Cols(colDef.pa).Visible = slCommun.Utils.CanViewPA()
                 fgResult.Cols(colDef.pat).Visible = False
                 fgResult.Cols(colDef.pam).Visible = False
 
@@ -593,11 +593,11 @@ Public Class frmArticleRecherche
                 fgResult.Cols(colDef.pr3).Visible = True
                 fgResult.Cols(colDef.pr4).Visible = True
                 fgResult.Cols(colDef.pr5).Visible = True
-                fgResult.Cols(colDef.mr1).Visible = Utils.CanViewPA()
-                fgResult.Cols(colDef.mr2).Visible = Utils.CanViewPA()
-                fgResult.Cols(colDef.mr3).Visible = Utils.CanViewPA()
-                fgResult.Cols(colDef.mr4).Visible = Utils.CanViewPA()
-                fgResult.Cols(colDef.mr5).Visible = Utils.CanViewPA()
+                fgResult.Cols(colDef.mr1).Visible = slCommun.Utils.CanViewPA()
+                fgResult.Cols(colDef.mr2).Visible = slCommun.Utils.CanViewPA()
+                fgResult.Cols(colDef.mr3).Visible = slCommun.Utils.CanViewPA()
+                fgResult.Cols(colDef.mr4).Visible = slCommun.Utils.CanViewPA()
+                fgResult.Cols(colDef.mr5).Visible = slCommun.Utils.CanViewPA()
 
                 ' Resale prices are computed once per search; FillGrid clears PRFilled.
                 If Not PRFilled Then
@@ -796,13 +796,13 @@ Public Class frmArticleRecherche
             fgResult.Cols(colDef.taille).Visible = True
             fgResult.Cols(colDef.idArt).Visible = True
             fgResult.Cols(colDef.ean).Visible = MyPoste.ShowEAN
-            fgResult.Cols(colDef.pa).Visible = (Utils.CanViewPA AndAlso (CurrentVisu = VisuPrixEnum.All OrElse CurrentVisu = VisuPrixEnum.PA OrElse CurrentVisu = VisuPrixEnum.PR OrElse CurrentVisu = VisuPrixEnum.PAPV))
+            fgResult.Cols(colDef.pa).Visible = (slCommun.Utils.CanViewPA AndAlso (CurrentVisu = VisuPrixEnum.All OrElse CurrentVisu = VisuPrixEnum.PA OrElse CurrentVisu = VisuPrixEnum.PR OrElse CurrentVisu = VisuPrixEnum.PAPV))
         Else
             fgResult.Cols(colDef.longueur).Visible = False
             fgResult.Cols(colDef.taille).Visible = False
             fgResult.Cols(colDef.idArt).Visible = False
             fgResult.Cols(colDef.ean).Visible = False
-            fgResult.Cols(colDef.pa).Visible = (Utils.CanViewPA AndAlso (CurrentVisu = VisuPrixEnum.PR))
+            fgResult.Cols(colDef.pa).Visible = (slCommun.Utils.CanViewPA AndAlso (CurrentVisu = VisuPrixEnum.PR))
         End If
 
         If CurrentCumul = CumulEnum.model Then
@@ -820,7 +820,7 @@ Public Class frmArticleRecherche
     ''' </summary>
     Protected Sub SetVisualisationVisibility()
         'Vérifie si l'utilisateur a accès à la moyenne des prix
-        canViewPAM = Utils.CanViewPAMCaisse AndAlso (MyPoste.IsCentral OrElse elemSel.MonoSelectionId = MyPoste.IdMag)
+        canViewPAM = slCommun.Utils.CanViewPAMCaisse AndAlso (MyPoste.IsCentral OrElse elemSel.MonoSelectionId = MyPoste.IdMag)
         canChangePV = MyPoste.IsCentral OrElse (elemSel.MonoSelectionId = MyPoste.IdMag AndAlso slCommun.defs.gAdminOptMgr.HasRight(PosteAccess.AdminModifPV))
 
         If canViewPAM Then
@@ -993,7 +993,7 @@ Public Class frmArticleRecherche
                 'Affiche les critères uniquement si visibles
                 If fgResult.Cols(colDef.criteres).Visible Then
                     If Not hashModCrit.ContainsKey(idMod) Then
-                        hashModCrit(idMod) = Utils.GetModCrit(drRech("idMod"))
+                        hashModCrit(idMod) = slCommun.Utils.GetModCrit(drRech("idMod"))
                     End If
                     .Item(colDef.criteres) = hashModCrit.Item(idMod)
                 End If
@@ -1124,7 +1124,7 @@ Public Class frmArticleRecherche
 
                                         While dr.Read
                                             pe.ChangeParamValue("idArt", dr.GetInt64(0))
-                                            pe.ChangeParamValue("codeEAN", Utils.BuildEAN(dr.GetInt64(0)))
+                                            pe.ChangeParamValue("codeEAN", slCommun.Utils.BuildEAN(dr.GetInt64(0)))
                                             pe.Exec()
                                         End While
                                         dr.Close()
@@ -1168,7 +1168,7 @@ Public Class frmArticleRecherche
 
                                         While dr.Read
                                             pe.ChangeParamValue("idArt", dr.GetInt64(0))
-                                            pe.ChangeParamValue("codeEAN", Utils.BuildEAN(dr.GetInt64(0)))
+                                            pe.ChangeParamValue("codeEAN", slCommun.Utils.BuildEAN(dr.GetInt64(0)))
                                             pe.Exec()
                                         End While
                                         dr.Close()
@@ -1205,7 +1205,7 @@ Public Class frmArticleRecherche
                         If Not wantAll OrElse (wantAll And CBool(fgResult(i, 0))) Then
                             ' codeEAN is only changed when hiding with UseEANFourn; otherwise
                             ' every row sends the value given in AddParam.
-                            If (hideOperation = 0) And slCommun.defs.gGlobalOptions.UseEANFourn Then pe.ChangeParamValue("codeEAN", Utils.BuildEAN(CLng(fgResult(i, colDef.idArt))))
+                            If (hideOperation = 0) And slCommun.defs.gGlobalOptions.UseEANFourn Then pe.ChangeParamValue("codeEAN", slCommun.Utils.BuildEAN(CLng(fgResult(i, colDef.idArt))))
                             pe.ChangeParamValue("idArt", CLng(fgResult(i, colDef.idArt)))
                             pe.Exec()
                         End If
@@ -1570,9 +1570,9 @@ Public Class frmArticleRecherche
         ' This is only offered without cumul, where the article id column is filled.
         If dataRows > 0 Then
             If HasSelection(0) Then
-                Utils.ExportToPHL(fgResult, firstDataRow, lastDataRow, colDef.idArt, colDef.qtt, Nothing, 0, False, False)
+                slCommun.Utils.ExportToPHL(fgResult, firstDataRow, lastDataRow, colDef.idArt, colDef.qtt, Nothing, 0, False, False)
             Else
-                Utils.ExportToPHL(fgResult, firstDataRow, lastDataRow, colDef.idArt, colDef.qtt, Nothing, -1, False, False)
+                slCommun.Utils.ExportToPHL(fgResult, firstDataRow, lastDataRow, colDef.idArt, colDef.qtt, Nothing, -1, False, False)
             End If
         End If
     End Sub
@@ -2246,7 +2246,7 @@ Public Class frmArticleRecherche
                 'Log des opérations par magasin
                 For i = 1 To gMagSelector.SelectedElemList().Count
                     mkValue = gMagSelector.SelectedElemList().Item(i - 1).Item("id")
-                    Utils.LogOperation(mkValue, logText, 0, 0, TypeOperation.RecalPA, 0, False, False)
+                    slCommun.Utils.LogOperation(mkValue, logText, 0, 0, TypeOperation.RecalPA, 0, False, False)
                 Next i
             End If
 

@@ -45,7 +45,7 @@ Public Class frmInvent
     Private idMod As Integer = -1
     Private idCrit As Integer = -1
     ''' <summary>
-    ''' Maps a model id to its criteria list from Utils.GetModCrit, filled on first use.
+    ''' Maps a model id to its criteria list from slCommun.Utils.GetModCrit, filled on first use.
     ''' </summary>
     Private modCritHash As New Hashtable
     Private typeInventaire As TypeInventaire
@@ -102,7 +102,7 @@ Public Class frmInvent
 
             ' Printing is disabled only when there is neither a preview nor an installed printer.
             If Not MyPoste.DispPrintPrev Then
-                If Not Utils.HasPrinterInstalled Then
+                If Not slCommun.Utils.HasPrinterInstalled Then
                     Me.btPrint.Enabled = False
                 End If
             End If
@@ -413,7 +413,7 @@ Public Class frmInvent
                 ' chosen criterion is matched by its displayed name against the
                 ' semicolon-separated list; for example, a list "A;B" accepts a filter named "B".
                 If Not modCritHash.Contains(prArt.IntParamValue("idMod")) Then
-                    modCritHash(prArt.IntParamValue("idMod")) = Utils.GetModCrit(prArt.IntParamValue("idMod"))
+                    modCritHash(prArt.IntParamValue("idMod")) = slCommun.Utils.GetModCrit(prArt.IntParamValue("idMod"))
                 End If
                 Dim trouve As Boolean = False
                 If Not modCritHash(prArt.IntParamValue("idMod")) Is Nothing Then
@@ -453,7 +453,7 @@ Public Class frmInvent
             .Item(coldef.imageFile) = prArt.StrParamValue("imageFile")
 
             If Not modCritHash.Contains(prArt.IntParamValue("idMod")) Then
-                modCritHash(prArt.IntParamValue("idMod")) = Utils.GetModCrit(prArt.IntParamValue("idMod"))
+                modCritHash(prArt.IntParamValue("idMod")) = slCommun.Utils.GetModCrit(prArt.IntParamValue("idMod"))
             End If
 
             .Item(coldef.crit) = modCritHash(prArt.IntParamValue("idMod"))
@@ -646,7 +646,7 @@ Public Class frmInvent
     Private Sub SaveFile()
         ' Exports id and quantity for data rows only, leaving out the header and the empty entry
         ' row.
-        Utils.ExportToPHL(Me.fgSaisie, 1, fgSaisie.Rows.Count - 2, coldef.idArt, coldef.qte, Nothing, -1, False, False)
+        slCommun.Utils.ExportToPHL(Me.fgSaisie, 1, fgSaisie.Rows.Count - 2, coldef.idArt, coldef.qte, Nothing, -1, False, False)
     End Sub
 
     Private Sub SaveData()

@@ -41,7 +41,7 @@ Partial Public Class frmInventStock
             Me.szDialog.Controls.Remove(UcProdFilter1)
             ' The designer filter is removed and then re-added, so szDialog holds the quick or
             ' full filter chosen by the workstation option rather than the designer instance.
-            If defs.MyPoste.LoadSimpleProductFilter Then
+            If slBase.defs.MyPoste.LoadSimpleProductFilter Then
                 Me.UcProdFilter1 = New ucProdFilterQuick(Me.UcProdFilter1)
             Else
                 Me.UcProdFilter1 = New ucProdFilter(Me.UcProdFilter1)
@@ -93,8 +93,8 @@ Partial Public Class frmInventStock
     Protected Overrides Sub PrepareGrid()
         MyBase.PrepareGrid()
         ' The purchase-price columns stay hidden unless the user may view purchase prices.
-        fgResult.Cols(colDef.pam).Visible = Utils.CanViewPA()
-        fgResult.Cols(colDef.patTheo).Visible = Utils.CanViewPA()
+        fgResult.Cols(colDef.pam).Visible = slCommun.Utils.CanViewPA()
+        fgResult.Cols(colDef.patTheo).Visible = slCommun.Utils.CanViewPA()
         FixedRows = 1
         'Montre pas les criteres
         fgResult.Cols(colDef.criteres).Visible = cmd_ShowCritCol.Pressed
@@ -163,7 +163,7 @@ Partial Public Class frmInventStock
                     ' idMod.
                     If Not hashModCrit.ContainsKey(idMod) Then
 
-                        hashModCrit(idMod) = Utils.GetModCrit(CType(dr.Item("idMod"), Integer))
+                        hashModCrit(idMod) = slCommun.Utils.GetModCrit(CType(dr.Item("idMod"), Integer))
                     End If
                     .Item(colDef.criteres) = hashModCrit(idMod)
 
@@ -230,7 +230,7 @@ Partial Public Class frmInventStock
     End Sub
 
     Protected Overrides Sub LoadDialogOptions()
-        Me.cmd_ShowCritCol.Pressed = CBool(defs.gDialogOptMgr.GetOption(Me, "ShowCritCol", "False"))
+        Me.cmd_ShowCritCol.Pressed = CBool(slBase.defs.gDialogOptMgr.GetOption(Me, "ShowCritCol", "False"))
 
     End Sub
 End Class

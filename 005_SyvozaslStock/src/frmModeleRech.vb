@@ -123,7 +123,7 @@ Public Class frmModeleRech : Inherits frmBaseRech
     Protected Overrides Sub PrepareGrid()
         ' Visibility is set before the base prepares the grid so that the base can take it into
         ' account.
-        colList(colDef.fourn).Visible = CanShowFourn()
+        colList(colDef.fourn).Visible = slCommun.Utils.CanShowFourn()
         MyBase.PrepareGrid()
 
         ' Ligne de titre
@@ -146,11 +146,11 @@ Public Class frmModeleRech : Inherits frmBaseRech
 
         ' Margins are hidden with the purchase columns because the price ratio would reveal the
         ' purchase price.
-        fgResult.Cols(colDef.pam).Visible = CanViewPA()
-        fgResult.Cols(colDef.pa).Visible = CanViewPA()
-        fgResult.Cols(colDef.pat).Visible = CanViewPA()
-        fgResult.Cols(colDef.margePV).Visible = CanViewPA()
-        fgResult.Cols(colDef.margePVS).Visible = CanViewPA()
+        fgResult.Cols(colDef.pam).Visible = slCommun.Utils.CanViewPA()
+        fgResult.Cols(colDef.pa).Visible = slCommun.Utils.CanViewPA()
+        fgResult.Cols(colDef.pat).Visible = slCommun.Utils.CanViewPA()
+        fgResult.Cols(colDef.margePV).Visible = slCommun.Utils.CanViewPA()
+        fgResult.Cols(colDef.margePVS).Visible = slCommun.Utils.CanViewPA()
         fgResult.AutoSizeCols()
 
     End Sub

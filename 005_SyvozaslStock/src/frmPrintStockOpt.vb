@@ -18,13 +18,13 @@ Public Class frmPrintStockOpt
         ' The three radio buttons share a group, so exactly one sets the orientation; rbOrAuto
         ' starts checked.
         If rbOrAuto.Checked Then
-            result.printOrientation = defs.EPrintMode.PrintAuto
+            result.printOrientation = slCommun.defs.EPrintMode.PrintAuto
         End If
         If rbOrPortrait.Checked Then
-            result.printOrientation = defs.EPrintMode.PrintPortrait
+            result.printOrientation = slCommun.defs.EPrintMode.PrintPortrait
         End If
         If rbOrLand.Checked Then
-            result.printOrientation = defs.EPrintMode.PrintLandscape
+            result.printOrientation = slCommun.defs.EPrintMode.PrintLandscape
         End If
         ' Setting DialogResult closes the modal form, which is how F5 to F7 end the dialog; the
         ' print buttons already carry OK.

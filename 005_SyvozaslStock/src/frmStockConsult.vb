@@ -70,7 +70,7 @@ Public Class frmStockConsult
         btMissedSale.Visible = ModeVente AndAlso My.Computer.FileSystem.FileExists(Application.StartupPath & "\extAirtag.dll")
 
         ' Printing stays available when print preview is allowed, even without a printer.
-        If slBase.defs.MyPoste.DispPrintPrev = False AndAlso utils.HasPrinterInstalled() = False Then
+        If slBase.defs.MyPoste.DispPrintPrev = False AndAlso slCommun.Utils.HasPrinterInstalled() = False Then
             'aucune imprimante, pas d'aperçu
             btPrint.Enabled = False
         End If
@@ -142,7 +142,7 @@ Public Class frmStockConsult
 
         cbDisplayType.DisplayMember = "Value"
         cbDisplayType.ValueMember = "ID"
-        If utils.CanViewPA Then
+        If slCommun.Utils.CanViewPA Then
             cbDisplayType.DataSource = slStVt.defs.displayModesStock
         Else
             cbDisplayType.DataSource = slStVt.defs.displayModesCaisse
@@ -246,7 +246,7 @@ Public Class frmStockConsult
     ''' Nothing.
     ''' </summary>
     Private Sub ChangeEAN()
-        Dim newCode As String = utils.EnterEAN(CStr(currentArtRow("couleur")), CStr(currentArtRow("taille")), CStr(currentArtRow("codeb_EAN")))
+        Dim newCode As String = slCommun.Utils.EnterEAN(CStr(currentArtRow("couleur")), CStr(currentArtRow("taille")), CStr(currentArtRow("codeb_EAN")))
         If newCode IsNot Nothing Then
             SqlUtils.ExecSimpleProc("UpdateEAN", "id", CLng(currentArtRow!idArt), "code", newCode)
             ' The filter narrows the view to every row of this article (one per shop) so each copy

@@ -24,6 +24,22 @@ Friend Enum PriceToChange
     PrixAchatMoyen
 End Enum
 
+''' <summary>
+''' Prix de référence du nouveau PAM (frmModifPrix.PAMRef) hors prix de revente 1 à 5.
+''' </summary>
+Friend Enum PrixFormule
+    PrixAchat = 0
+    PrixAchatMoyen = 6
+End Enum
+
+''' <summary>
+''' Taille passée au détail du stock d'une couleur : aucune taille choisie, le stock des
+''' magasins sélectionnés est affiché.
+''' </summary>
+Friend Enum ArtStatus
+    UseSelectedMagasin = 0
+End Enum
+
 Public Class ucDetStockArt
     Inherits slStVt.ucDetArt
 

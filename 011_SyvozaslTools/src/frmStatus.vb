@@ -32,6 +32,7 @@ Public Class frmStatus
         cardMachine
         print
         nwPromoCode
+        Loader
     End Enum
 
     Public Property DisplayImage() As StatusImageEnum
