@@ -15,6 +15,22 @@ Public Class cBaseStockReport
     ''' </summary>
     Private filterCrit As Byte
 
+    ' Report kinds listed by frmRepartStock; each has the value of the frmRepartBase.typeEtat
+    ' state that it is, so the base form shows the filters of that state.
+    Public Const crFourn As Integer = 0
+    Public Const crCat As Integer = 1
+    Public Const crPriceBuy As Integer = 2
+    Public Const crPriceSell As Integer = 3
+    Public Const crSCat As Integer = 4
+    Public Const crColor As Integer = 5
+    Public Const crSize As Integer = 6
+    Public Const crBoutFourn As Integer = 9
+    Public Const crBoutCat As Integer = 10
+    Public Const crFournCom As Integer = 15
+    Public Const crCatCom As Integer = 16
+    Public Const crMag As Integer = 17
+    Public Const crCritere As Integer = 18
+
     ''' <summary>
     ''' Set this before FillGrid, because filterCrit is read and sent only there.
     ''' </summary>
@@ -84,7 +100,7 @@ Public Class cBaseStockReport
         nrow(colDef.libelle) = myReader.GetString(0)
         nrow(colDef.quantite) = myReader.GetInt32(3)
         ' Users without Utils.CanViewPA see column 2 instead of column 1 in the amount column.
-        If Utils.CanViewPA Then
+        If slCommun.Utils.CanViewPA Then
             nrow(colDef.montant) = myReader.GetDecimal(1)
         Else
             nrow(colDef.montant) = myReader.GetDecimal(2)

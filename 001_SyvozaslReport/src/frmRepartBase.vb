@@ -31,6 +31,15 @@ Public Class frmRepartBase
         commandeCat
         boutique
         critere
+        ' The names frmRepartStat gives the same states.
+        fournisseur = fourn
+        categorie = categ
+        pAchat = prixAchat
+        pVente = prixVente
+        sousCategorie = sCat
+        couleur = coul
+        modeleFourn = modelFourn
+        modeleCat = modelCat
     End Enum
     Protected compareMode As Boolean = False    'C'est une saisie pour comparaison ?
     Private maxLines As Integer = 15        'The grid must not be completly filled if there are more than maxLines
@@ -135,11 +144,11 @@ Public Class frmRepartBase
                 cbCategorie.Select()
             Case typeEtat.categ, typeEtat.modelFourn, typeEtat.commandeCat
                 btBornes.Visible = False
-                cbFourn.Visible = Utils.CanShowFourn
+                cbFourn.Visible = slCommun.Utils.CanShowFourn
                 cbCategorie.Visible = False
                 cbScat.Visible = False
                 lblSCat.Visible = False
-                lblFiltrage.Visible = Utils.CanShowFourn
+                lblFiltrage.Visible = slCommun.Utils.CanShowFourn
                 lblFiltrage.Text = My.Resources.Resources.LblFournisseur
                 elemSel.Enabled = MyPoste.IsCentral
                 cbFourn.Select()
@@ -161,11 +170,11 @@ Public Class frmRepartBase
                 elemSel.Enabled = False
             Case typeEtat.boutiqueFourn
                 btBornes.Visible = False
-                cbFourn.Visible = Utils.CanShowFourn
+                cbFourn.Visible = slCommun.Utils.CanShowFourn
                 cbCategorie.Visible = False
                 cbScat.Visible = False
                 lblSCat.Visible = False
-                lblFiltrage.Visible = Utils.CanShowFourn
+                lblFiltrage.Visible = slCommun.Utils.CanShowFourn
                 lblFiltrage.Text = My.Resources.Resources.LblFournisseur
                 elemSel.Enabled = False
                 cbFourn.Select()
@@ -214,8 +223,8 @@ Public Class frmRepartBase
         ' True.
         Select Case CInt(cbEtat.SelectedValue)
             Case typeEtat.fourn
-                fgResult.Cols(1).Visible = Utils.CanShowFourn
-                Me.enableGraph = Utils.CanShowFourn
+                fgResult.Cols(1).Visible = slCommun.Utils.CanShowFourn
+                Me.enableGraph = slCommun.Utils.CanShowFourn
             Case typeEtat.categ
             Case typeEtat.prixAchat
             Case typeEtat.prixVente

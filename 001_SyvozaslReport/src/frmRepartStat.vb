@@ -74,7 +74,7 @@ Public Class frmRepartStat
         New cListItem(My.Resources.TxtJour, typeEtat.jour), _
         New cListItem("Mois", typeEtat.mois)}
 
-    Dim typeStat As defs.TypeStatEnum
+    Dim typeStat As slCommun.defs.TypeStatEnum
 
     Dim idVendeur As Integer = -1
     ''' <summary>
@@ -111,11 +111,11 @@ Public Class frmRepartStat
 
 #End Region
 
-    Public Overloads Function ShowDialog(ByVal theStatType As defs.TypeStatEnum) As DialogResult
+    Public Overloads Function ShowDialog(ByVal theStatType As slCommun.defs.TypeStatEnum) As DialogResult
         typeStat = theStatType
 
         ' Without PA rights, the purchase states do not offer purchase price grouping.
-        If typeStat = defs.TypeStatEnum.achats Then
+        If typeStat = slCommun.defs.TypeStatEnum.achats Then
             If slCommun.Utils.CanViewPA Then
                 cbEtat.DataSource = listEtatAchat
             Else
@@ -143,7 +143,7 @@ Public Class frmRepartStat
         ' Without PA rights, rate and gain are always hidden. Amount and amount share are hidden
         ' for purchases only.
         If Not slCommun.Utils.CanViewPA Then
-            If Me.typeStat = defs.TypeStatEnum.achats Then
+            If Me.typeStat = slCommun.defs.TypeStatEnum.achats Then
                 fgResult.Cols.Item(4).Visible = False
                 fgResult.Cols.Item(5).Visible = False
             End If
@@ -237,10 +237,10 @@ Public Class frmRepartStat
         ' Period mode uses the same type.
         If compareMode Then
             If Me.compareAVMode Then
-                If typeStat = defs.TypeStatEnum.achats Then
-                    Return FillCompareGrid(defs.TypeStatEnum.ventes)
+                If typeStat = slCommun.defs.TypeStatEnum.achats Then
+                    Return FillCompareGrid(slCommun.defs.TypeStatEnum.ventes)
                 Else
-                    Return FillCompareGrid(defs.TypeStatEnum.achats)
+                    Return FillCompareGrid(slCommun.defs.TypeStatEnum.achats)
                 End If
             Else
                 Return FillCompareGrid(typeStat)
@@ -414,7 +414,7 @@ Public Class frmRepartStat
         End If
     End Sub
 
-    Private Function FillCompareGrid(ByVal stat As defs.TypeStatEnum) As Integer
+    Private Function FillCompareGrid(ByVal stat As slCommun.defs.TypeStatEnum) As Integer
         Dim statReport As cBaseStatReport = Nothing
         Dim cr As CellRange
 
@@ -423,7 +423,7 @@ Public Class frmRepartStat
         SetCompareColsTitle()
 
         cr = fgResult.GetCellRange(0, 2, 0, 7)
-        If Me.typeStat = defs.TypeStatEnum.achats Then
+        If Me.typeStat = slCommun.defs.TypeStatEnum.achats Then
             cr.Data = My.Resources.ButtonStatistiquesAchats
         Else
             cr.Data = My.Resources.ButtonStatistiquesVentes
@@ -432,7 +432,7 @@ Public Class frmRepartStat
                     String.Format(My.Resources.TxtFormatDu0Au1, ucDRPeriode.StartDateStr, ucDRPeriode.EndDateStr)
 
         cr = fgResult.GetCellRange(0, 8, 0, 11)
-        If stat = defs.TypeStatEnum.achats Then
+        If stat = slCommun.defs.TypeStatEnum.achats Then
             cr.Data = My.Resources.ButtonComparaisonAchats
         Else
             cr.Data = My.Resources.ButtonComparaisonVentes
@@ -482,7 +482,7 @@ Public Class frmRepartStat
         ' always sales amount over purchase amount, and column 14 sales quantity over purchase
         ' quantity. Example: 150 sold out of 200 bought gives 0.75.
         If compareAVMode Then
-            If typeStat = defs.TypeStatEnum.achats Then
+            If typeStat = slCommun.defs.TypeStatEnum.achats Then
                 idxCurA = 4
                 idxCurP = 9
                 idxOldA = 8
@@ -543,7 +543,7 @@ Public Class frmRepartStat
 
         ' The seller choice is offered only for sales, only when the state is not grouped by
         ' store, and only when one store is selected or only one exists.
-        If Me.typeStat = defs.TypeStatEnum.ventes Then
+        If Me.typeStat = slCommun.defs.TypeStatEnum.ventes Then
 
             statEtat = CType(cbEtat.SelectedValue, typeEtat)
             If statEtat <> typeEtat.boutiqueFourn And _
@@ -552,8 +552,8 @@ Public Class frmRepartStat
                 showGroup = True
             End If
 
-            If defs.gMagSelector.SelectedElemCount = 1 Or _
-                defs.gMagSelector.ElemCount = 1 Then
+            If slCommun.defs.gMagSelector.SelectedElemCount = 1 Or _
+                slCommun.defs.gMagSelector.ElemCount = 1 Then
                 showVendeur = True
             End If
 
@@ -614,13 +614,13 @@ Public Class frmRepartStat
 
     Protected Overrides Function GetStartTitle() As String
         If compareMode Then
-            If Me.typeStat = defs.TypeStatEnum.achats Then
+            If Me.typeStat = slCommun.defs.TypeStatEnum.achats Then
                 Return My.Resources.TitleEditionComparativeEnPrixDAchatGroupeePar
             Else
                 Return My.Resources.TitleEditionComparativeEnPrixDeVenteGroupeePar
             End If
         Else
-            If Me.typeStat = defs.TypeStatEnum.achats Then
+            If Me.typeStat = slCommun.defs.TypeStatEnum.achats Then
                 Return My.Resources.TitleRepartitionDesAchatsGroupeePar
             Else
                 Return My.Resources.TitleRepartitionDesVentesGroupeePar
@@ -686,7 +686,7 @@ Public Class frmRepartStat
                 End If
             Next
 
-            If typeStat = defs.TypeStatEnum.achats Then
+            If typeStat = slCommun.defs.TypeStatEnum.achats Then
                 legend(0) = My.Resources.TxtAchats
             Else
                 legend(0) = My.Resources.TxtVentes
@@ -695,7 +695,7 @@ Public Class frmRepartStat
 
             ' The Xor picks the same type the comparison was filled with in FillGrid: the same
             ' type in period mode, the opposite type in purchase-versus-sales mode.
-            If (Me.compareAVMode Xor typeStat = defs.TypeStatEnum.achats) Then
+            If (Me.compareAVMode Xor typeStat = slCommun.defs.TypeStatEnum.achats) Then
                 legend(1) = My.Resources.TxtAchats
             Else
                 legend(1) = My.Resources.TxtVentes
@@ -708,7 +708,7 @@ Public Class frmRepartStat
     End Function
 
     Protected Overrides Sub OnElemChanged()
-        If typeStat = defs.TypeStatEnum.ventes Then
+        If typeStat = slCommun.defs.TypeStatEnum.ventes Then
             ' The seller choice depends on the store selection, so it is reset to all sellers.
             idVendeur = -1
             lblVendeur.Text = My.Resources.TxtTousVendeurs

@@ -98,7 +98,7 @@ Public Class frmRepartStock
 
         ' Without CanViewPA, the lists leave out the purchase-price breakdown. Non-central
         ' stations also lose the criterion and shop breakdowns.
-        If Utils.CanViewPA Then
+        If slCommun.Utils.CanViewPA Then
             If slBase.defs.MyPoste.IsCentral Then
                 listEtatStock = listEtatStockCentral
             Else
@@ -154,7 +154,7 @@ Public Class frmRepartStock
         With Me.fgResult
             .Cols(2).Visible = Not display
             .Cols(3).Visible = Not display
-            If Utils.CanViewPA Then
+            If slCommun.Utils.CanViewPA Then
                 .Cols(4).Visible = Not display
                 .Cols(5).Visible = Not display
                 .Cols(6).Visible = display
@@ -274,7 +274,7 @@ Public Class frmRepartStock
 
         ' Without CanViewPA the amount column is hidden, so rows are ordered by quantity, largest
         ' first.
-        If Not Utils.CanViewPA Then
+        If Not slCommun.Utils.CanViewPA Then
             Me.fgResult.Sort(C1.Win.C1FlexGrid.SortFlags.Descending, 2)
         End If
     End Function
@@ -361,7 +361,7 @@ Public Class frmRepartStock
     ''' for orders.
     ''' </summary>
     Protected Overrides Sub DisplayGraph()
-        If Utils.CanViewPA Then
+        If slCommun.Utils.CanViewPA Then
             Select Case Me.currentSortCol
                 Case 2
                     If Me.fgResult.Cols(2).Visible Then

@@ -85,6 +85,8 @@ Public Module defs
     STAT_VA = 4
     Achat = STAT_ACHAT
     Vente = STAT_VENTE
+    achats = STAT_ACHAT
+    ventes = STAT_VENTE
   End Enum
 
   Public gGlobalOptions As cGlobalOptions
