@@ -10,6 +10,8 @@ Public Module defs
     Public gPosteName As String = ""
     Public gPosteMailSender As String = ""
     Public gDialogsBackColor As System.Drawing.Color = System.Drawing.SystemColors.Control
+    ''' <summary>Code de la société, repris dans le code barre des vendeurs</summary>
+    Public gCompanyCode As String = ""
 
     Public trReal As New CTrace
     Public trDummy As New CDummyTrace
@@ -599,6 +601,50 @@ Public NotInheritable Class cTools
             Return True
         End Using
     End Function
+#End Region
+
+#Region "Recherche, saisie de date, IP, journal"
+    ''' <summary>Forme d'une recherche LIKE: la valeur commence par le texte, ou le contient.</summary>
+    Public Enum SearchMode
+        smBegins
+        smContains
+        LIKE_ANY = smContains
+        containing = smContains
+    End Enum
+
+    ''' <summary>
+    ''' Filtre de DataView "champ LIKE 'texte*'" (ou '*texte*'): les quotes du texte saisi sont doublées et
+    ''' les caractères spéciaux du LIKE ([, ], *, %) mis entre crochets.
+    ''' </summary>
+    Public Shared Function PrepareDataviewLikeSearch(ByVal field As String, ByVal mode As SearchMode, ByVal value As String) As String
+        Dim v As String = Regex.Replace(value, "[\[\]\*%]", "[$0]").Replace("'", "''")
+        Return String.Format("{0} LIKE '{1}{2}*'", field, If(mode = SearchMode.smContains, "*", ""), v)
+    End Function
+
+    ''' <summary>Saisie d'une date (frmEnterDate): Faux si l'utilisateur annule, result inchangé.</summary>
+    Public Shared Function EnterDate(ByVal title As String, ByRef result As Date) As Boolean
+        Using frm As New frmEnterDate
+            frm.Text = title
+            If frm.ShowDialog(result) <> Windows.Forms.DialogResult.OK Then Return False
+            result = frm.Result
+            Return True
+        End Using
+    End Function
+
+    ''' <summary>Adresse IPv4 écrite en quatre nombres de 0 à 255 séparés par des points.</summary>
+    Public Shared Function ISValidIP(ByVal ip As String) As Boolean
+        Dim addr As System.Net.IPAddress = Nothing
+        Return ip IsNot Nothing AndAlso ip.Split("."c).Length = 4 AndAlso System.Net.IPAddress.TryParse(ip, addr)
+    End Function
+
+    ''' <summary>Ajoute le message et l'exception, datés, au fichier journal fileName du dossier du programme.</summary>
+    Public Shared Sub LogSyvozaException(ByVal message As String, ByVal ex As Exception, ByVal fileName As String)
+        Try
+            IO.File.AppendAllText(IO.Path.Combine(Application.StartupPath, fileName), String.Format("{0:G} {1}{2}{3}{2}", Now, message, Environment.NewLine, GetExceptionInfo(ex)))
+        Catch
+            ' Le journal ne doit pas masquer l'erreur que l'appelant traite.
+        End Try
+    End Sub
 #End Region
 
     ''' <summary>

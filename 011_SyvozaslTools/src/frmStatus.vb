@@ -33,6 +33,7 @@ Public Class frmStatus
         print
         nwPromoCode
         Loader
+        classique_loader = Loader
     End Enum
 
     Public Property DisplayImage() As StatusImageEnum
@@ -98,6 +99,45 @@ Public Class frmStatus
             ' ControlBox drives the title X, and the Escape handler reads this same property, so
             ' one setting governs both ways of closing.
             Me.ControlBox = Value
+        End Set
+    End Property
+
+    ''' <summary>Texte affiché</summary>
+    Public Property Message() As String
+        Get
+            Return lblStatus.Text
+        End Get
+        Set(ByVal value As String)
+            lblStatus.Text = value
+            Application.DoEvents()
+        End Set
+    End Property
+
+    Private pbProgress As ProgressBar
+
+    ''' <summary>Affiche une barre de progression (0 à 100) au bas de la fenêtre</summary>
+    Public Property ShowProgress() As Boolean
+        Get
+            Return pbProgress IsNot Nothing AndAlso pbProgress.Visible
+        End Get
+        Set(ByVal value As Boolean)
+            If value AndAlso pbProgress Is Nothing Then
+                pbProgress = New ProgressBar With {.Dock = DockStyle.Bottom, .Height = 12}
+                Me.Controls.Add(pbProgress)
+            End If
+            If pbProgress IsNot Nothing Then pbProgress.Visible = value
+            Application.DoEvents()
+        End Set
+    End Property
+
+    ''' <summary>Avancement en pourcents, montré par la barre de ShowProgress</summary>
+    Public Property Progress() As Double
+        Get
+            Return If(pbProgress Is Nothing, 0, pbProgress.Value)
+        End Get
+        Set(ByVal value As Double)
+            ShowProgress = True
+            pbProgress.Value = CInt(Math.Max(0, Math.Min(100, value)))
         End Set
     End Property
 

@@ -63,10 +63,13 @@ Public Module defs
     Reversed = InverseText
   End Enum
 
-  Delegate Function GetTicketLine(tp As cTicketPrinter, line As Integer, _
+  ' The form that cVentePrint invokes and that the sale screens hand in: no printer, and the
+  ' supplier, colour and size labels with the TTC and HT totals of the line.
+  Delegate Function GetTicketLine(line As Integer, _
                      ByRef idArt As Long, ByRef catStr As String, _
-                     ByRef sCatStr As String, ByRef modStr As String, ByRef qte As Integer, _
-                     ByRef pv As Double, ByRef remise As Double, _
+                     ByRef sCatStr As String, ByRef modStr As String, _
+                     ByRef fournStr As String, ByRef coulStr As String, ByRef tailStr As String, _
+                     ByRef qte As Double, ByRef pvTTC As Double, ByRef pvHT As Double, ByRef remise As Double, _
                      ByRef motifRemise As String, ByRef txTVA As Double) As Boolean
 
   Delegate Function GetTicketRegl(tp As cTicketPrinter, line As Integer, ByRef mode As String, ByRef montant As Double) As Integer
@@ -101,6 +104,13 @@ Public Module defs
   Public gCliMagSelector As cCliMagSel
 
   Public TVATable As New cKeyedList
+  ' Loaded from the database on first use.
+  Public gTVAMgr As New cTVAMgr
+  Public gFournGroup As New cFournGroupMgr
+
+  ' Sale units of a model; the IDs are the values stored in its unit field.
+  Public listUnitesVente() As cListItem = {New cListItem("", 0), New cListItem("Kg", 1), New cListItem("L", 2), _
+                                           New cListItem("M", 3), New cListItem("M²", 4), New cListItem("Pièce", 5)}
 
   Public listIntitules() As cListItem = {New cListItem("", 0), _
                                                 New cListItem("Mr", 1), _

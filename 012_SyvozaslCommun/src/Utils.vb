@@ -226,6 +226,27 @@ Public NotInheritable Class Utils
         Return Nothing
     End Function
 
+    ''' <summary>
+    ''' The ticket printer is an Epson fiscal printer: the USB ticket printer chosen in the ticket
+    ''' options is named as one (EPSON FP-..., or a name holding FISCAL). Such a printer prints
+    ''' only fiscal tickets, no cheques or documents.
+    ''' </summary>
+    Public Shared Function UseFiscalPrinter() As Boolean
+        If gTicketOptMgr Is Nothing OrElse Not gTicketOptMgr.UseUSBPrinter OrElse gTicketOptMgr.USBPrinterName Is Nothing Then Return False
+        Dim name As String = gTicketOptMgr.USBPrinterName.ToUpper()
+        Return name.StartsWith("EPSON FP") OrElse name.Contains("FISCAL")
+    End Function
+
+    ''' <summary>City of a postal code (procedure GetVille), Nothing when it is unknown.</summary>
+    Public Shared Function GetCity(ByVal codePostal As String) As String
+        Using p As New cProcExec("GetVille")
+            p.AddParam("codePostal", codePostal)
+            p.AddParam("ville", "", 32, ParameterDirection.Output)
+            p.Exec()
+            Return p.StrParamValue("ville", True)
+        End Using
+    End Function
+
     Public Shared Function HasPrinterInstalled() As Boolean
         If Drawing.Printing.PrinterSettings.InstalledPrinters.Count = 0 Then Return False
         Return True

@@ -29,6 +29,9 @@ Public Class cFournMagInfo
     Public codeAPE As String
     Public capital As String
     Public eMail As String
+    ''' <summary>How VAT is invoiced to this destination, and the mention printed above the VAT totals.</summary>
+    Public typeTVA As TypeTVA
+    Public mentionFacture As String
 
     ''' <summary>
     ''' Constructeur
@@ -59,6 +62,8 @@ Public Class cFournMagInfo
             pe.AddParam("codeAPE", "", 30, ParameterDirection.Output)
             pe.AddParam("capital", "", 30, ParameterDirection.Output)
             pe.AddParam("email", "", 32, ParameterDirection.Output)
+            pe.AddParam("typeTVA", 0, ParameterDirection.Output)
+            pe.AddParam("mentionFacture", "", 255, ParameterDirection.Output)
             pe.Exec()
 
             Me.type = CType(pe.IntParamValue("type"), DestType)
@@ -78,6 +83,8 @@ Public Class cFournMagInfo
             Me.codeAPE = pe.StrParamValue("codeAPE")
             Me.capital = pe.StrParamValue("capital")
             Me.eMail = pe.StrParamValue("email")
+            Me.typeTVA = CType(pe.IntParamValue("typeTVA"), TypeTVA)
+            Me.mentionFacture = pe.StrParamValue("mentionFacture")
         End Using
     End Sub
 

@@ -7,12 +7,19 @@ Imports System.Data.SqlClient
 ''' All global options are kept as a single string separated by '¤'. Each field's position is the
 ''' numeric value of its optIdEnum entry.
 ''' </summary>
+Public Enum LogoPos0Enum
+    none
+    left
+    center
+    right
+End Enum
+
 Public Class cGlobalOptions
     ''' <summary>
     ''' Holds one default per optIdEnum entry, in the same order. A field may itself contain '|'.
     ''' These defaults fill in when the stored string is empty or shorter.
     ''' </summary>
-    Private defaultOptionStr As String = "1¤¤False¤False¤False¤VISA|AMEX¤0|¤2¤False¤False¤1¤55555¤invent*|1|6|8|6|1|;¤False¤True¤0¤False¤1¤False|0,2||False¤False¤¤False¤Soldes¤False¤False¤False¤False¤False¤False¤False¤False¤False"
+    Private defaultOptionStr As String = "1¤¤False¤False¤False¤VISA|AMEX¤0|¤2¤False¤False¤1¤55555¤invent*|1|6|8|6|1|;¤False¤True¤0¤False¤1¤False|0,2||False¤False¤¤False¤Soldes¤False¤False¤False¤False¤False¤False¤False¤False¤False¤0"
     ''' <summary>
     ''' Keyed by optIdEnum. Some setters store strings and others store boxed Integer or Boolean
     ''' values. The getters convert either form, and Save writes them all with CStr.
@@ -60,6 +67,7 @@ Public Class cGlobalOptions
         afficheCAPrecDansObj
         retroViaCentral
         qttDecimal
+        logoPosition
         ''' <summary>
         ''' lastOpt is the option count and is not stored.
         ''' </summary>
@@ -352,6 +360,18 @@ Public Class cGlobalOptions
         End Get
         Set(ByVal value As Boolean)
             optList.Item(optIdEnum.qttDecimal) = CStr(value)
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Place of the shop logo (logo.jpg) at the top of the A4 sale documents, or none.
+    ''' </summary>
+    Public Property LogoPosition() As LogoPos0Enum
+        Get
+            Return CType(CInt(optList.Item(optIdEnum.logoPosition)), LogoPos0Enum)
+        End Get
+        Set(ByVal value As LogoPos0Enum)
+            optList.Item(optIdEnum.logoPosition) = CInt(value)
         End Set
     End Property
 

@@ -180,6 +180,11 @@ Public Class cGridColDesc
     ''' <summary>
     ''' An option of 0 keeps the defaults: visible, sortable, not editable and no total.
     ''' </summary>
+    ''' <summary>A column of any data type (UNDEF).</summary>
+    Public Sub New(ByVal caption As String)
+        Me.New(caption, gridColType.UNDEF)
+    End Sub
+
     Public Sub New(ByVal caption As String, ByVal colType As gridColType)
         Me.New(caption, colType, 0)
     End Sub

@@ -663,6 +663,70 @@ Public Class cGridPrinter
 
         Return ligneBonTable
     End Function
+    ''' <summary>
+    ''' Lines of a bon, one column per value the caller lists: the code and the designation (or,
+    ''' with descriptionInCols, the code and six description columns: EAN, supplier, model,
+    ''' observation, colour, size), then the quantity, lot and DLUO, shelves and the prices asked.
+    ''' </summary>
+    Public Function PrepareTableLignesBon(ByVal showPABrut As Boolean, ByVal showPANet As Boolean, ByVal showPV As Boolean, ByVal isDorsatecBLC As Boolean, ByVal showEntrepot As Boolean, ByVal descriptionInCols As Boolean) As C1.C1Preview.RenderTable
+        Return PrepareTableLignesBonCols(If(descriptionInCols, 7, 2), 1 + If(isDorsatecBLC, 2, 0) + CountTrue(showEntrepot, showPABrut, showPANet, showPV))
+    End Function
+
+    ''' <summary>
+    ''' Lines of a bon: supplier or code, designation, quantity, then the purchase price and the
+    ''' unit prices asked, and the selling amount (net of discount with displayRemise). A light
+    ''' table has no cell padding.
+    ''' </summary>
+    Public Function PrepareTableLignesBon(ByVal lightTable As Boolean, ByVal displayPa As Boolean, ByVal displayRemise As Boolean, ByVal displayPu As Boolean, ByVal displayPuTtc As Boolean, ByVal displayPuDevise As Boolean, Optional ByVal displayPv As Boolean = True) As C1.C1Preview.RenderTable
+        Dim table As C1.C1Preview.RenderTable = PrepareTableLignesBonCols(2, 1 + CountTrue(displayPa, displayPu, displayPuTtc, displayPuDevise, displayPv))
+        If lightTable Then table.CellStyle.Padding.All = 0
+        Return table
+    End Function
+
+    ''' <summary>
+    ''' Lines of an internal order to the warehouse, one table per supplier: the code and
+    ''' designation (or supplier, code and five description columns), the selling price, the
+    ''' quantity ordered, then shelves and purchase prices.
+    ''' </summary>
+    Public Function PrepareTableLignesBonBCIEntrepotObberex(ByVal showPABrut As Boolean, ByVal showPANet As Boolean, ByVal showPV As Boolean, ByVal isDorsatecBLC As Boolean, ByVal showEntrepot As Boolean, ByVal descriptionInCols As Boolean) As C1.C1Preview.RenderTable
+        Return PrepareTableLignesBonCols(If(descriptionInCols, 7, 2), 1 + CountTrue(showPV, showEntrepot, showPABrut, showPANet))
+    End Function
+
+    ''' <summary>Draws the lines between all the cells of the table.</summary>
+    Public Sub AddTableGridLines(ByVal table As C1.C1Preview.RenderTable)
+        table.Style.GridLines.All = C1.C1Preview.LineDef.Default
+    End Sub
+
+    Private Shared Function CountTrue(ByVal ParamArray flags() As Boolean) As Integer
+        Return flags.Count(Function(f) f)
+    End Function
+
+    ''' <summary>
+    ''' A table laid out as PrepareTableLignesBon: text columns first (a narrow code column and the
+    ''' designation, or equal description columns), then right-aligned value columns.
+    ''' </summary>
+    Private Function PrepareTableLignesBonCols(ByVal nbrTextCols As Integer, ByVal nbrValueCols As Integer) As C1.C1Preview.RenderTable
+        Dim table As C1.C1Preview.RenderTable = PrepareTableLignesBon(False, False)
+        Dim valueWidth As Integer = If(nbrTextCols > 2, 8, 10)
+        Dim textWidth As Integer = 100 - valueWidth * nbrValueCols
+        With table
+            .Cols.Count = nbrTextCols + nbrValueCols
+            For i As Integer = 0 To .Cols.Count - 1
+                If i >= nbrTextCols Then
+                    .Cols(i).Width = valueWidth & "%parent"
+                    .Cols(i).Style.TextAlignHorz = C1.C1Preview.AlignHorzEnum.Right
+                ElseIf nbrTextCols = 2 Then
+                    .Cols(i).Width = If(i = 0, 15, textWidth - 15) & "%parent"
+                    .Cols(i).Style.TextAlignHorz = C1.C1Preview.AlignHorzEnum.Left
+                Else
+                    .Cols(i).Width = textWidth \ nbrTextCols & "%parent"
+                    .Cols(i).Style.TextAlignHorz = C1.C1Preview.AlignHorzEnum.Left
+                End If
+            Next
+        End With
+        Return table
+    End Function
+
     Public Sub AddTableLignesBonText(ByVal table As C1.C1Preview.RenderTable, ByVal col0 As String, ByVal col1 As String, ByVal col2 As String, ByVal col3 As String, ByVal col4 As String, ByVal printstyle As PrintStyleEnum)
         Dim rowNo As Integer
 
@@ -780,6 +844,24 @@ Public Class cGridPrinter
         ' Inserting at index 0 keeps the title above everything already added. A second call puts
         ' the newer title first.
         printDoc.Body.Children.Insert(0, titleText)
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' The title, with the shop logo above it when withLogo is set, placed as the global options
+    ''' say (no logo with LogoPos0Enum.none).
+    ''' </summary>
+    Public Function AddTitle(ByVal title As String, ByVal withLogo As Boolean) As Integer
+        AddTitle(title)
+        If withLogo AndAlso gGlobalOptions.LogoPosition <> LogoPos0Enum.none Then
+            Dim logo As Image = Utils.GetLogoImage()
+            If logo IsNot Nothing Then
+                Dim logoImage As New C1.C1Preview.RenderImage(logo)
+                logoImage.Width = "30%parent"
+                logoImage.Style.FlowAlign = CType(gGlobalOptions.LogoPosition - 1, C1.C1Preview.FlowAlignEnum)
+                printDoc.Body.Children.Insert(0, logoImage)
+            End If
+        End If
         Return 0
     End Function
 

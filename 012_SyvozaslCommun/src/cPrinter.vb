@@ -82,11 +82,12 @@ Public Class cPrinter
     End Sub
 
     ''' <summary>
-    ''' Writes the document as a pdf. Without a file name, a temporary file is used. Returns the
-    ''' file name.
+    ''' Writes the document as a pdf. Without a file name, the user chooses one; Nothing when he
+    ''' cancels. Returns the file name.
     ''' </summary>
     Public Function BuildPdf(ByVal fileName As String) As String
-        If String.IsNullOrEmpty(fileName) Then fileName = IO.Path.ChangeExtension(IO.Path.GetTempFileName(), ".pdf")
+        If String.IsNullOrEmpty(fileName) Then fileName = cTools.GetSaveFileName("Adobe PDF (*.pdf)|*.pdf", "Enregistrer en PDF")
+        If fileName Is Nothing Then Return Nothing
         printDoc.Generate()
         printDoc.Export(fileName)
         Return fileName

@@ -4,6 +4,15 @@ Imports Syvoza.slTools.cTools
 Imports System.IO.Ports
 Imports Syvoza.slTools
 
+''' <summary>
+''' How an Epson fiscal printer takes the next ticket: a sale ticket, or one whose footer lines
+''' are left out.
+''' </summary>
+Public Enum EpsonFiscalTicketMode
+    MODE_VENTE
+    NoPrintFooter
+End Enum
+
 Public Class cTicketPrinter
     Implements IDisposable
 
@@ -22,6 +31,13 @@ Public Class cTicketPrinter
     Dim tr As cBaseTrace = cBaseTrace.GetTracePtr
 
     Private _charSet As Integer = 16
+
+    ' Fiscal printer: the mode set before the header, the printer's own stored header, and the
+    ' total of the items of the fiscal ticket, printed before its first payment.
+    Private fiscalMode As EpsonFiscalTicketMode = EpsonFiscalTicketMode.MODE_VENTE
+    Private fiscalPrinterHeader As Boolean
+    Private fiscalTicketOpen As Boolean
+    Private fiscalTotal As Double
 
     Public Property CharSet() As Integer
         Get
@@ -396,7 +412,48 @@ Public Class cTicketPrinter
 
     End Sub
 
+    ''' <summary>
+    ''' Set before the header. printerHeader True leaves the header to the one stored in the
+    ''' fiscal printer, so PrintHeader prints nothing.
+    ''' </summary>
+    Public Sub SetFiscalTicketMode(ByVal mode As EpsonFiscalTicketMode, ByVal printerHeader As Boolean)
+        fiscalMode = mode
+        fiscalPrinterHeader = printerHeader
+    End Sub
+
+    ''' <summary>Opens the fiscal ticket: the items and payments that follow belong to it.</summary>
+    Public Sub BeginFiscalTicket()
+        fiscalTicketOpen = True
+        fiscalTotal = 0
+    End Sub
+
+    Public Sub PrintArtFiscal(ByVal str As String, ByVal qte As Double, ByVal amount As Double)
+        If qte <> 1 Then str = String.Format("{0} x {1}", qte, str)
+        PrintArt(str, amount, TicketLineMode.IsBold)
+        fiscalTotal += amount
+    End Sub
+
+    Public Sub PrintArtFiscalDiscount(ByVal str As String, ByVal amount As Double)
+        PrintArt(str, -amount)
+        fiscalTotal -= amount
+    End Sub
+
+    ''' <summary>The first payment of a fiscal ticket closes its item list with the total.</summary>
+    Public Sub PrintFiscalRegl(ByVal mode As String, ByVal amount As Double)
+        If fiscalTicketOpen Then
+            PrintTotal(fiscalTotal)
+            fiscalTicketOpen = False
+        End If
+        PrintArt(mode, amount)
+    End Sub
+
+    ''' <summary>True when the text does not fit on one line of normal print.</summary>
+    Public Function isTooLong(ByVal str As String) As Boolean
+        Return str.Length > LineWidth(TicketLineMode.NORMAL)
+    End Function
+
     Public Sub PrintHeader(ByVal theDate As String, ByVal theTime As String, ByVal isFact As Boolean)
+        If fiscalPrinterHeader Then Exit Sub
 
         If gTicketOptMgr.Heure Then
             PrintLn(theDate & " " & theTime, TicketLineMode.CENTER)
@@ -430,6 +487,7 @@ Public Class cTicketPrinter
     End Sub
 
     Public Sub PrintFooter(ByVal isFact As Boolean)
+        If fiscalMode = EpsonFiscalTicketMode.NoPrintFooter Then Exit Sub
 
         Dim length As Integer
 

@@ -30,6 +30,29 @@ Public Class ucDateRange
         End If
     End Function
 
+    ''' <summary>The dates are shown and cannot be edited.</summary>
+    Public Property IsReadOnly() As Boolean
+        Get
+            Return Controls.OfType(Of C1.Win.C1Input.C1DateEdit)().All(Function(d) d.ReadOnly)
+        End Get
+        Set(ByVal value As Boolean)
+            For Each d As C1.Win.C1Input.C1DateEdit In Controls.OfType(Of C1.Win.C1Input.C1DateEdit)()
+                d.ReadOnly = value
+            Next
+        End Set
+    End Property
+
+    Private _isValid As Boolean = True
+    ''' <summary>The range can be used: not set invalid, and its start is not after its end.</summary>
+    Public Property IsValid() As Boolean
+        Get
+            Return _isValid AndAlso StartDate() <= EndDate()
+        End Get
+        Set(ByVal value As Boolean)
+            _isValid = value
+        End Set
+    End Property
+
     Public Sub Store()
         ' The database is written only when the range changed. The remembered dates update after
         ' Exec, so a failed call keeps the old ones.

@@ -90,7 +90,7 @@ Public NotInheritable Class Utils
                     ' If no register exists for aDate, theCaisse is Nothing, and the resulting
                     ' exception is rethrown below as a SyvozaException.
                     .idCaisse = theCaisse.Id
-                    .optionTicket = OptionTicket.Annule
+                    .optionTicket = slBase.TicketOptions.Annule
                     .heure = Now
                     .idVendeur = 0
                     .montant = 0
@@ -98,7 +98,7 @@ Public NotInheritable Class Utils
                     .idFidel = 0
 
                     ' The two lines of +0.01 and -0.01 cancel out, so the ticket has lines yet
-                    ' totals 0, matching montant 0 and the zero Fictif payment.
+                    ' totals 0, matching montant 0 and the zero payment of type Aucun.
                     Dim tl1 = New TicketLigne
                     With tl1
                         .idArticle = 0
@@ -120,7 +120,7 @@ Public NotInheritable Class Utils
                     Dim tReg As New TicketReglement
                     With tReg
                         .libelle = ""
-                        .idTypeRegl = TypeReglement.Fictif
+                        .idTypeRegl = slBase.TypeRegl.Aucun
                         .montant = 0
                     End With
 
@@ -281,5 +281,20 @@ Public NotInheritable Class Utils
             expCompta.Export(lstCaisses, fileName)
         End Using
     End Sub
+
+    ''' <summary>Le ticket s'imprime sur une imprimante fiscale (voir slCommun.Utils)</summary>
+    Public Shared Function UseFiscalPrinter() As Boolean
+        Return slCommun.Utils.UseFiscalPrinter()
+    End Function
+
+    ''' <summary>
+    ''' Un code de moins de 13 chiffres est l'id de l'article (ean vide); à partir de 13 chiffres c'est un
+    ''' EAN, rendu dans ean, et l'id est 0: GetArtInfo le retrouve, comme dans frmVente.CheckArtCode.
+    ''' </summary>
+    Public Shared Function GetIdArtFromCode(ByVal code As String, ByRef ean As String) As Long
+        If code.Trim.Length >= 13 Then ean = code.Trim : Return 0
+        ean = ""
+        Return CLng(code)
+    End Function
 
 End Class

@@ -11,6 +11,7 @@ Public Class cCBOptMgr
     Public Enum ModeConnexionTPE As Integer
         Serial
         TcpIp
+        ConnexionDirect = Serial
     End Enum
 
     ''' <summary>

@@ -303,12 +303,12 @@ Public Class cCaisseDataMgr
     End Sub
 
     Public Sub SaveDBData()
-        Utils.WriteCryptedXML(Me.DSOptions, Me.optSaveFile)
+        slCommun.Utils.WriteCryptedXML(Me.DSOptions, Me.optSaveFile)
     End Sub
 
     Public Sub LoadDBData()
         Try
-            Utils.ReadCryptedXML(DSOptions, Me.optSaveFile)
+            slCommun.Utils.ReadCryptedXML(DSOptions, Me.optSaveFile)
         Catch ex As FileNotFoundException
             SyvozaMessage.Show(My.Resources.ErrorFichierDeSynchronisationIntrouvable & optSaveFile, _
                                My.Resources.TxtLApplicationDoitEtreLanceeEnModeConnecteAuMoinsUneFoisAvantDePouvoirTravaillerEnModeDeconnecte, _

@@ -103,9 +103,9 @@ Public Class cCaisseRecap
         ' values.
         Try
             ' The file is decrypted in place, read as plain text, then encrypted again.
-            cTools.DecryptFile(fileName)
+            slBase.Utils.DecryptFile(fileName)
             lines = System.IO.File.ReadAllLines(fileName)
-            cTools.EncryptFile(fileName)
+            slBase.Utils.EncryptFile(fileName)
 
             Me.CA = lines(0)
             Me.nbrVentes = lines(1)
@@ -213,7 +213,7 @@ Public Class cCaisseRecap
 
         ' The file is first written in plain text, then encrypted in place.
         System.IO.File.WriteAllLines(recapFile, lines)
-        cTools.EncryptFile(recapFile)
+        slBase.Utils.EncryptFile(recapFile)
     End Sub
 
     ''' <summary>

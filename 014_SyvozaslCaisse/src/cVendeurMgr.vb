@@ -164,13 +164,13 @@ Public Class cVendeurMgr
                 evtDate = beu.DateParamValue("evtDate")
             Else
                 If File.Exists(pointageFileName) Then
-                    cTools.DecryptFile(pointageFileName)
+                    slBase.Utils.DecryptFile(pointageFileName)
                 End If
                 Dim cStreamWriter As New StreamWriter(pointageFileName, True, System.Text.Encoding.Default)
 
                 beu.WriteProcValues(cStreamWriter)
                 cStreamWriter.Close()
-                cTools.EncryptFile(pointageFileName)
+                slBase.Utils.EncryptFile(pointageFileName)
             End If
         End Using
     End Sub
@@ -186,7 +186,7 @@ Public Class cVendeurMgr
 
     Public Sub SaveDataLocally()
         Try
-            Utils.WriteCryptedXML(DSVendeursCaisse, vdSaveFile)
+            slCommun.Utils.WriteCryptedXML(DSVendeursCaisse, vdSaveFile)
         Catch exp As Exception
             SyvozaMessage.Show(My.Resources.ErrorErreurDecritureDuFichierDeSynchronisation & vdSaveFile, My.Resources.TitleErreurDeLancement, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
             Environment.Exit(1)
@@ -195,7 +195,7 @@ Public Class cVendeurMgr
 
     Public Sub LocaLocalData()
         Try
-            Utils.ReadCryptedXML(DSVendeursCaisse, vdSaveFile)
+            slCommun.Utils.ReadCryptedXML(DSVendeursCaisse, vdSaveFile)
         Catch ex As FileNotFoundException
             SyvozaMessage.Show(My.Resources.ErrorFichierDeSynchronisationIntrouvable & vdSaveFile, My.Resources.TxtLApplicationDoitEtreLanceeEnModeConnecteAuMoinsUneFoisAvantDePouvoirTravaillerEnModeDeconnecte, My.Resources.TitleErreurDeLancement, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
             Environment.Exit(1)
@@ -213,7 +213,7 @@ Public Class cVendeurMgr
 
     Public Shared Sub SaveLocaDataToDB()
         If My.Computer.FileSystem.FileExists(pointageFileName) Then
-            cTools.DecryptFile(pointageFileName)
+            slBase.Utils.DecryptFile(pointageFileName)
             Dim reader As New StreamReader(pointageFileName, System.Text.Encoding.Default)
             gTxMgr.StartTransaction()
             Dim ligne As String
@@ -235,7 +235,7 @@ Public Class cVendeurMgr
                 Catch ex As Exception
                     gTxMgr.RollbackTransaction()
                     reader.Close()
-                    cTools.EncryptFile(pointageFileName)
+                    slBase.Utils.EncryptFile(pointageFileName)
                     Throw New cTools.SyvozaException(String.Format(My.Resources.ErreurDeSynchronisationDesInformationsDePointeuse0, pointageFileName), ex)
                 End Try
             End Using

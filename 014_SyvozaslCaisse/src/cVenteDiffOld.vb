@@ -60,7 +60,7 @@ Public Class cVenteDiffOld : Implements IDisposable
             ' These are placeholders that set each parameter's type; the loop overwrites them for
             ' every row.
             pVenteDiff.AddParam("id", 0, ParameterDirection.InputOutput)
-            pVenteDiff.AddParam("idMag", defs.MyPoste.IdMag)
+            pVenteDiff.AddParam("idMag", slBase.defs.MyPoste.IdMag)
             pVenteDiff.AddParam("dateVente", Now)
             pVenteDiff.AddParam("nomVendeur", "")
             pVenteDiff.AddParam("idVendeur", 0)

@@ -85,7 +85,7 @@ Public Class cVenteFileReader
 
     Public Sub Open(ByVal fileName As String)
         currentFileName = fileName
-        cTools.DecryptFile(fileName)
+        slBase.Utils.DecryptFile(fileName)
         srVente = New StreamReader(fileName, Encoding.Default)
     End Sub
 
@@ -99,7 +99,7 @@ Public Class cVenteFileReader
             My.Computer.FileSystem.WriteAllText(currentFileName, "", False, System.Text.Encoding.Default)
         End If
 
-        cTools.EncryptFile(currentFileName)
+        slBase.Utils.EncryptFile(currentFileName)
     End Sub
 
 End Class

@@ -25,7 +25,7 @@ Friend Class cVenteInfo
 
     Public ReadOnly Property IsCanceled As Boolean
         Get
-            Return (Me.options And TicketOptions.Annulation) <> 0
+            Return (Me.options And slBase.TicketOptions.Annulation) <> 0
         End Get
     End Property
 
@@ -38,27 +38,27 @@ Friend Class cVenteInfo
 
     Public ReadOnly Property IsDetaxe As Boolean
         Get
-            Return (Me.options And TicketOptions.Detaxe) <> 0
+            Return (Me.options And slBase.TicketOptions.Detaxe) <> 0
         End Get
     End Property
 
     Public ReadOnly Property IsDetaxeWithModule As Boolean
         Get
             ' The Detaxe flag alone is not enough; detaxeInfo must also be non-empty.
-            Return ((Me.options And TicketOptions.Detaxe) <> 0 AndAlso
+            Return ((Me.options And slBase.TicketOptions.Detaxe) <> 0 AndAlso
                     Me.detaxeInfo.Length <> 0)
         End Get
     End Property
 
     Public ReadOnly Property IsAcompte As Boolean
         Get
-            Return (Me.options And TicketOptions.Acompte) <> 0
+            Return (Me.options And slBase.TicketOptions.Acompte) <> 0
         End Get
     End Property
 
     Public ReadOnly Property IsCarteCadeau As Boolean
         Get
-            Return (Me.options And TicketOptions.CarteCadeau) <> 0
+            Return (Me.options And slBase.TicketOptions.CarteCadeau) <> 0
         End Get
     End Property
 
@@ -100,7 +100,7 @@ Friend Class cVenteInfo
             End If
         Next bon
 
-        Return builder.Build(True)
+        Return builder.Build()
 
     End Function
 

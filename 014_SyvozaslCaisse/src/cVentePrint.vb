@@ -829,7 +829,7 @@ Public Class cVentePrint
 
                 ' A cash register with mail settings filled in switches to EmailDirect, so the
                 ' mail is sent below without the email dialog.
-                If MyPoste.IsCaisse AndAlso cMailSend.CheckMailConfigFilled() Then
+                If MyPoste.IsCaisse AndAlso MyPoste.EmailIsFilled Then
                     mode = ProcessA4Mode.EmailDirect
                 Else
                     pr.EmailDoc(typePieceA4, factMail)

@@ -94,7 +94,7 @@ Public Class frmAvoirs : Inherits slBase.frmBaseDlg
             Me.SetIcon(My.Resources.CaisseAcompte_16)
         End If
 
-        Utils.SetGridVisualStyle(Me.fgResult)
+        slCommun.Utils.SetGridVisualStyle(Me.fgResult)
 
         ' lastCol is 6, which gives columns 0 to 5 for id through dateExpiration.
         fgResult.Cols.Count = coldef.lastCol

@@ -26,7 +26,7 @@ Partial Public Class frmCaisseEdit
         With fgListArt
             .Cols(1).Visible = opt.numVente
             .Cols(2).Visible = opt.idArt
-            .Cols(3).Visible = opt.fourn AndAlso Utils.CanShowFourn()
+            .Cols(3).Visible = opt.fourn AndAlso slCommun.Utils.CanShowFourn()
             .Cols(4).Visible = opt.cat
             .Cols(5).Visible = opt.sCat
             .Cols(6).Visible = Not opt.hideModel
@@ -38,7 +38,7 @@ Partial Public Class frmCaisseEdit
             .Cols(12).Visible = True
             .Cols(13).Visible = opt.pVendu
             .Cols(14).Visible = opt.pVente
-            .Cols(15).Visible = opt.pAchat And Utils.CanViewPA()
+            .Cols(15).Visible = opt.pAchat And slCommun.Utils.CanViewPA()
             .Cols(16).Visible = opt.remise
             .Cols(17).Visible = opt.remisePourcent
             .Cols(18).Visible = opt.motifRemise

@@ -95,7 +95,7 @@ Partial Public Class frmCaisseEdit
             ' Customer collections and cancelled payments are left out of the payment grid.
             If rgl.type <> TypeRegl.eCobroCliente AndAlso Not rgl.annule Then
                 r = fgPaiements.Rows.Add
-                r(0) = Utils.GetTypeReglStr(rgl.type)
+                r(0) = slBase.Utils.GetTypeReglStr(rgl.type)
                 r(1) = rgl.desc
                 r(2) = rgl.montant
                 r(3) = rgl.libelle
@@ -283,7 +283,7 @@ Partial Public Class frmCaisseEdit
             End If
             lblClot.Visible = True
 
-            Using dc As New dcCaisseDataContext(defs.gDBConfigMgr.cxString)
+            Using dc As New dcCaisseDataContext(slConnect.defs.gDBConfigMgr.cxString)
                 ' A blind closure entry, if any, is checked against the computed takings. The
                 ' panel shows only when GetClotureErrors returns text.
                 Dim cloture = dc.CaisseClotures.FirstOrDefault(Function(c) c.idCaisse = csInfo.idCaisse)

@@ -69,8 +69,8 @@ Partial Public Class frmCaisseEdit
 
             ' PV is summed after discount, so prix is the sold total; the list price is rebuilt
             ' later by adding the discount back.
-            prix = CMoney(prix + CDbl(dr("PV")))
-            remise = CMoney(remise + CDbl(dr("remise")))
+            prix = CV.CMoney(prix + CDbl(dr("PV")))
+            remise = CV.CMoney(remise + CDbl(dr("remise")))
             qteArtVente += CInt(dr("quantite"))
 
             ' Later assignments override earlier ones, so a gift-card style wins over a deposit
@@ -149,7 +149,7 @@ Partial Public Class frmCaisseEdit
         Dim prixVente As Double
         ' For example, PV totals of 80 and discounts of 20 give a list price of 100, a sold price
         ' of 80 and a rate of 0.2.
-        prixVente = CMoney(prix + remise)
+        prixVente = CV.CMoney(prix + remise)
 
         lblPrixVente.Value = prixVente
         lblRemise.Value = remise

@@ -369,7 +369,7 @@ Partial Public Class frmCaisseEdit
                     pe.Exec()
                     If pe.LngParamValue("idArt") <= 0 Then
                         ' article inexistant (code barre inconnu)
-                        SyvozaMessage.Show(My.Resources.ErrorCodeBarreInvalide, My.Resources.TitleErreurDeSaisie, vbOKOnly, MessageBoxIcon.Error)
+                        SyvozaMessage.Show(My.Resources.ErrorCodeBarreInvalide, My.Resources.TitleErreurDeSaisie, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
 
                         Exit Sub
                     Else
@@ -391,7 +391,7 @@ Partial Public Class frmCaisseEdit
                             ' the Stock right.
                             If CDbl(rw(13)) >= 0 Then
                                 If pe.DblParamValue("qtestock") < artFinal Then
-                                    SyvozaMessage.Show(My.Resources.TxtStocksInsuffisants, My.Resources.TxtModificationDeCode, vbOKOnly, MessageBoxIcon.Error)
+                                    SyvozaMessage.Show(My.Resources.TxtStocksInsuffisants, My.Resources.TxtModificationDeCode, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
                                     Exit Sub
                                 End If
                             End If

@@ -309,7 +309,8 @@ Partial Public Class frmCaisseEdit
 #Region "Event handlers"
     Private Sub hScrollVente_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles hScrollVente.ValueChanged
         ' Every change to Value goes through here, so handlers that set hScrollVente.Value also
-        ' redisplay the sale.
+        ' redisplay the sale. Mono raises it too when Minimum or Maximum move Value, before any sale is loaded.
+        If lstVentes Is Nothing OrElse Not lstVentes.ContainsKey(hScrollVente.Value) Then Return
         Me.DisplayVente(hScrollVente.Value)
         lblCurVente.Text = CStr(hScrollVente.Value)
 
@@ -333,7 +334,7 @@ Partial Public Class frmCaisseEdit
         Me.hScrollVente.Value = CInt(Me.fgListArt.Rows(Me.fgListArt.Row)(1))
         dtDetailArticles.SelectedIndex = 1
     End Sub
-    Private Sub frmCaisseEdit_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub frmCaisseEdit_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.F2 ' Clôture caisse
                 If Me.btCloture.Enabled AndAlso btCloture.Visible Then

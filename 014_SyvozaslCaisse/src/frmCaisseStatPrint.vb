@@ -5,7 +5,7 @@ Public Class frmCaisseStatPrint
 
     Private Sub frmCaisseStatPrint_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' With only one store, all stores means that store.
-        If CType(defs.gMagSelector, cBaseElemSel).ElemCount = 1 Then chkPrintAllMags.Visible = False
+        If CType(slCommun.defs.gMagSelector, cBaseElemSel).ElemCount = 1 Then chkPrintAllMags.Visible = False
 
         ' The resource text of the label is the format string: it needs a {0} slot for the folder,
         ' and other braces would throw.

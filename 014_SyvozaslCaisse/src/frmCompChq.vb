@@ -127,7 +127,7 @@ Public Class frmCompChq
     End Sub
 
     Private Function GetTotal() As Double
-        Return CMoney(CDbl(tbEch1.Value) + CDbl(tbEch2.Value) + CDbl(tbEch3.Value) + CDbl(tbEch4.Value) + CDbl(tbEch5.Value))
+        Return slCommun.CV.CMoney(CDbl(tbEch1.Value) + CDbl(tbEch2.Value) + CDbl(tbEch3.Value) + CDbl(tbEch4.Value) + CDbl(tbEch5.Value))
     End Function
 
     Private Function CheckTotal() As Integer
@@ -136,7 +136,7 @@ Public Class frmCompChq
         If _montantInitial - GetTotal() >= 0 Then lblMontantRest.Text = (_montantInitial - GetTotal()).ToString("c")
         ' The result is positive when the entered total is above the amount due, zero when they
         ' match, and negative while some amount is still unallocated.
-        Return GetTotal.CompareTo(CMoney(_montantInitial))
+        Return GetTotal.CompareTo(slCommun.CV.CMoney(_montantInitial))
     End Function
 
     Private Sub ValidateForm()

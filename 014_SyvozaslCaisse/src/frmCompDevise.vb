@@ -66,7 +66,7 @@ Public Class frmCompDevise
 
         _reglDirect = reglDirect
 
-        Utils.SetGridVisualStyle(Me.fgDevise)
+        slCommun.Utils.SetGridVisualStyle(Me.fgDevise)
         With Me.fgDevise
             .Rows.Count = 0
             ' Column 1 holds the rate used for conversions; only the name is shown.

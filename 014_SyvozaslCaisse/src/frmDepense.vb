@@ -51,13 +51,13 @@ Public Class frmDepense
 
                 ' The file is kept encrypted at rest, so it must be decrypted before appending
                 ' plain lines and encrypted again as a whole afterwards.
-                If File.Exists(nomFichier) Then cTools.DecryptFile(nomFichier)
+                If File.Exists(nomFichier) Then slBase.Utils.DecryptFile(nomFichier)
 
                 Dim sw As New StreamWriter(nomFichier, True, System.Text.Encoding.Default)
                 cmd.WriteProcValues(sw)
                 sw.Close()
 
-                cTools.EncryptFile(nomFichier)
+                slBase.Utils.EncryptFile(nomFichier)
             End If
             cmd.Dispose()
             cmd = Nothing
@@ -76,7 +76,7 @@ Public Class frmDepense
         Dim sr As StreamReader
         Dim s As String
 
-        cTools.DecryptFile(fileName)
+        slBase.Utils.DecryptFile(fileName)
         sr = New StreamReader(fileName, System.Text.Encoding.Default)
 
         gTxMgr.StartTransaction()
@@ -104,7 +104,7 @@ Public Class frmDepense
             Catch ex As Exception
                 gTxMgr.RollbackTransaction()
                 sr.Close()
-                cTools.EncryptFile(fileName)
+                slBase.Utils.EncryptFile(fileName)
                 Throw New cTools.SyvozaException(String.Format(My.Resources.ErrorErreurDeSynchronisationDesDepensesFichier0, fileName), ex)
             End Try
         End Using

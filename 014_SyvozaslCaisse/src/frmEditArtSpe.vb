@@ -35,7 +35,7 @@ Public Class frmEditArtSpe
 
 
     Private Sub frmEditArtSpe_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Using cmd As New SqlClient.SqlCommand("select id, tva from tva", defs.gTxMgr.cx)
+        Using cmd As New SqlClient.SqlCommand("select id, tva from tva", slConnect.defs.gTxMgr.cx)
             Dim dr As SqlClient.SqlDataReader
             dr = cmd.ExecuteReader()
             While dr.Read()

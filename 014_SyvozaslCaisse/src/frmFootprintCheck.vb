@@ -30,12 +30,12 @@ Public Class frmFootprintCheck
    ''' <summary>
    ''' One entry per colDef member before lastCol, in the same order.
    ''' </summary>
-   Private myColList As New List(Of cGridColDesc) From _
-      {New cGridColDesc("Magasin", cGridColDesc.gridColType.Texte), _
-       New cGridColDesc("Date", cGridColDesc.gridColType.date), _
-       New cGridColDesc("Nbr tickets", cGridColDesc.gridColType.Integer), _
-       New cGridColDesc("Id Ticket", cGridColDesc.gridColType.Integer), _
-       New cGridColDesc("Valide", cGridColDesc.gridColType.Bool)}
+   Private myColList As New List(Of slCommun.cGridColDesc) From _
+      {New slCommun.cGridColDesc("Magasin", slCommun.cGridColDesc.gridColType.Texte), _
+       New slCommun.cGridColDesc("Date", slCommun.cGridColDesc.gridColType.date), _
+       New slCommun.cGridColDesc("Nbr tickets", slCommun.cGridColDesc.gridColType.Integer), _
+       New slCommun.cGridColDesc("Id Ticket", slCommun.cGridColDesc.gridColType.Integer), _
+       New slCommun.cGridColDesc("Valide", slCommun.cGridColDesc.gridColType.Bool)}
 #End Region
 
 #Region "Creation/Destruction"

@@ -45,7 +45,7 @@ Public Class frmRechArtSpec
     Protected Overrides Sub PrepareGrid()
         MyBase.PrepareGrid()
         ' Only hides the column; the purchase price is still loaded into it.
-        fgResult.Cols(colDef.PA).Visible = Utils.CanViewPA()
+        fgResult.Cols(colDef.PA).Visible = slCommun.Utils.CanViewPA()
     End Sub
 
     Protected Overloads Overrides Function FillGrid() As Integer

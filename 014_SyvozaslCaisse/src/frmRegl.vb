@@ -80,15 +80,15 @@ Public Class frmRegl
     ''' </summary>
     Private Function CheckVtDiffRights() As Boolean
         Dim savedLevel As AccessLevel
-        If (defs.gAccessRights.HasAccess(UserAccess.VenteDiffere) = False) Then
-            savedLevel = defs.gAccessRights.GetLevel
-            defs.gAccessRights.ChangeLevel()
-            If (defs.gAccessRights.HasAccess(UserAccess.VenteDiffere) = False) Then
+        If (slBase.defs.gAccessRights.HasAccess(UserAccess.VenteDiffere) = False) Then
+            savedLevel = slBase.defs.gAccessRights.GetLevel
+            slBase.defs.gAccessRights.ChangeLevel()
+            If (slBase.defs.gAccessRights.HasAccess(UserAccess.VenteDiffere) = False) Then
                 SyvozaMessage.Show(My.Resources.ErrorVosDroitsDAccesSontInsuffisantsPourCetteOperation, My.Resources.TitleErreurDAcces)
-                defs.gAccessRights.ChangeLevel(savedLevel)
+                slBase.defs.gAccessRights.ChangeLevel(savedLevel)
                 Return False
             Else
-                defs.gAccessRights.ChangeLevel(savedLevel)
+                slBase.defs.gAccessRights.ChangeLevel(savedLevel)
                 Return True
             End If
         Else

@@ -30,7 +30,7 @@ Public Class frmSelVendeur
         Me.SetIcon(My.Resources.vendeurs_16)
         btOther.Enabled = gTxMgr.isConnected
 
-        Utils.SetGridVisualStyle(fgVendeurs)
+        slCommun.Utils.SetGridVisualStyle(fgVendeurs)
         fgVendeurs.Cols(0).Visible = False
 
         fgVendeurs.Rows.Count = fgVendeurs.Rows.Fixed

@@ -34,12 +34,12 @@ Public Class frmSortieCaisse
         fgAllowEdit = True
         ' A till station sees its own store only and searches on open. The add button is hidden
         ' there, and so is the period picker unless the user has SeeDeletedPanier.
-        If defs.MyPoste.IsCaisse Then
+        If slBase.defs.MyPoste.IsCaisse Then
             RevertToOldLevel = True
             AutoSearch = True
             elemSel.SingleSelection = True
 
-            If Not defs.gAccessRights.HasAccess(slBase.UserAccess.SeeDeletedPanier) Then
+            If Not slBase.defs.gAccessRights.HasAccess(slBase.UserAccess.SeeDeletedPanier) Then
                 ucDateSel.Visible = False
             End If
             btAdd.Visible = False
@@ -72,7 +72,7 @@ Public Class frmSortieCaisse
     Protected Overrides Sub PostInitializeDialog()
         ' On a till, the store is fixed to the station's, the period defaults to the current month
         ' and the store column is hidden, all before InitializeDialog.
-        If defs.MyPoste.IsCaisse Then
+        If slBase.defs.MyPoste.IsCaisse Then
             gMagSelector.MonoSelection = MyPoste.IdMag
             elemSel.Visible = False
             elemSel.MonoSelectionId = MyPoste.IdMag
@@ -146,8 +146,8 @@ Public Class frmSortieCaisse
     Private Sub AddSortie()
         Dim rep As DialogResult = Windows.Forms.DialogResult.None
         Using CurrSortie As New frmDepense
-            If defs.MyPoste.IsCaisse Then
-                rep = CurrSortie.ShowDialog(defs.MyPoste.IdMag)
+            If slBase.defs.MyPoste.IsCaisse Then
+                rep = CurrSortie.ShowDialog(slBase.defs.MyPoste.IdMag)
             ElseIf gMagSelector.SelectedElemCount = 1 Then
                 rep = CurrSortie.ShowDialog(gMagSelector.SelectedElemId)
             Else

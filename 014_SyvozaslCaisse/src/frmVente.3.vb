@@ -20,16 +20,7 @@ Partial Public Class frmVente
 
 #Region "Vars"
 
-   Private currentMag As Integer,
-            arrondi As Integer,
-            prArt As Syvoza.slConnect.cProcExec,   ' Procédure cherchant l'article (via EAN Code)
-            imageMap As Hashtable,
-            vendeurId As Integer,
-            vendeurStr As String,
-            colVente As colDef,
-            frmRegl As frmReglComp,
-            idVenteDifferee As Integer,
-            vtSaveFile As String
+   Private currentMag As Integer
 
 #End Region
 
@@ -308,7 +299,7 @@ Partial Public Class frmVente
       If Not MyPoste.IsCaisse Then Return
       ' Compares short-date strings, so both sides must use the same culture format.
       If defs.dateCaisse <> Now.ToShortDateString Then
-         SyvozaMessage.Show(My.Resources.TxtDateDuJourDifferente, My.Resources.TxtDateDuJourDifferente2, My.Resources._SyvozaCaisse,, MessageBoxIcon.Exclamation)
+         SyvozaMessage.Show(My.Resources.TxtDateDuJourDifferente, My.Resources.TxtDateDuJourDifferente2, My.Resources._SyvozaCaisse, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Exclamation)
       End If
    End Sub
 
@@ -356,7 +347,7 @@ Partial Public Class frmVente
    ''' opens.
    ''' </summary>
    Public Overloads Function ShowDialog(ByVal codeB As Int64, ByVal montant As Double,
-                                        ByVal obs As String, ByVal isCarteCadeau As Boolean) As System.Windows.Forms.DialogResult
+                                        ByVal obs As String, Optional ByVal isCarteCadeau As Boolean = False) As System.Windows.Forms.DialogResult
       If isCarteCadeau Then
          Return Me.ShowDialogCreateCarteCadeau(codeB, montant, obs)
       Else

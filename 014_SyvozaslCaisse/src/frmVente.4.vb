@@ -309,7 +309,7 @@ Partial Public Class frmVente
         End Select
 
     End Function
-    Private Sub frmVente_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub frmVente_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         e.Handled = HandleKeyboard(e.KeyCode, e.Modifiers)
     End Sub
 #End Region
@@ -543,7 +543,7 @@ Partial Public Class frmVente
 #End Region
 
 #Region " Gestionnaire de la liste "
-    Private Sub fgTicket_StartEdit(ByVal sender As System.Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub fgTicket_StartEdit(ByVal sender As System.Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgTicket.StartEdit
         Dim cancel As Boolean = False
         ClearError()
         Select Case CType(e.Col, colDef)
@@ -592,7 +592,7 @@ Partial Public Class frmVente
     End Sub
 
 
-    Private Sub fgTicket_ValidateEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.ValidateEditEventArgs)
+    Private Sub fgTicket_ValidateEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.ValidateEditEventArgs) Handles fgTicket.ValidateEdit
         tr.TraceFunctionEntry(False)
         ' An empty entry discards the edit instead of validating it.
         If fgTicket.Editor.Text.Length = 0 Then
@@ -670,7 +670,7 @@ Partial Public Class frmVente
         End If
     End Function
 
-    Private Sub fgTicket_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub fgTicket_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgTicket.AfterEdit
         Select Case e.Col
             Case colDef.modele
                 ' Le code article a ete modifié dans la colonne 'Modèle'
@@ -701,7 +701,7 @@ Partial Public Class frmVente
     End Sub
 
 
-    Private Sub fgTicket_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub fgTicket_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles fgTicket.KeyDown
         Select Case e.KeyCode
             Case Keys.F4
                 ' Remising d'article
@@ -723,7 +723,7 @@ Partial Public Class frmVente
         End Select
     End Sub
 
-    Private Sub fgTicket_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs)
+    Private Sub fgTicket_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles fgTicket.KeyPressEdit
         ' Escape discards the edit. Every column except the model column accepts only characters
         ' the grid's numeric test allows.
         If e.KeyChar = Convert.ToChar(Keys.Escape) Then
@@ -734,7 +734,7 @@ Partial Public Class frmVente
         End If
     End Sub
 
-    Private Sub fgTicket_BeforeRowColChange(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RangeEventArgs)
+    Private Sub fgTicket_BeforeRowColChange(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RangeEventArgs) Handles fgTicket.BeforeRowColChange
         With e.NewRange
             ' On veut supprimer les fusions de cellules sur les commentaires
             If .RightCol = 4 AndAlso .TopRow = e.OldRange.TopRow Then
@@ -749,7 +749,7 @@ Partial Public Class frmVente
         End With
     End Sub
 
-    Private Sub fgTicket_RowColChange(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub fgTicket_RowColChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles fgTicket.RowColChange
         ' Columns 0 and 1 can never be the current column.
         If fgTicket.Col < 2 Then
             fgTicket.Col = 2
@@ -776,7 +776,7 @@ Partial Public Class frmVente
         End If
     End Sub
 
-    Private Sub frmVente_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub frmVente_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Select Case DialogResult
             ' Abort closes without running any exit step. Retry runs ExitVente, which may allow
             ' tax-free processing.
@@ -790,7 +790,7 @@ Partial Public Class frmVente
         FreeMemory()
     End Sub
 
-    Private Sub frmVente_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmVente_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         ' The grid is resized only while the form is visible.
         If Visible Then ChangeGridSize(0)
     End Sub
@@ -804,11 +804,11 @@ Partial Public Class frmVente
         End If
     End Sub
 
-    Private Sub btExpressOrder_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btExpressOrder_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btExpressOrder.Click
         ExpressOrder()
     End Sub
 
-    Private Sub btBonsAchat_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btBonsAchat_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btBonsAchat.Click
         DisplayBonsAchat()
     End Sub
 

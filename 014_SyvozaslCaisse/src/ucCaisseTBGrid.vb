@@ -46,7 +46,7 @@ Public Class ucCaisseTBGrid
     Private Sub InitData()
         With fgResult
             .BeginUpdate()
-            Utils.SetGridVisualStyle(fgResult)
+            slCommun.Utils.SetGridVisualStyle(fgResult)
 
             Using dc As New dcCaisseDataContext(gDBConfigMgr.cxString)
                 Dim lMags = From m In dc.FournMags Join mv In dc.magViews On m.id Equals mv.idMag _
@@ -81,7 +81,7 @@ Public Class ucCaisseTBGrid
             fgResult.Cols(coldef.idMag).Visible = False
 
             ' pas levée aux franchisés
-            If MyPoste.IsCaisse OrElse Not Utils.CanViewPA() Then
+            If MyPoste.IsCaisse OrElse Not slCommun.Utils.CanViewPA() Then
                 fgResult.Cols(coldef.marge).Visible = False
                 fgResult.Cols(coldef.txMarge).Visible = False
             End If

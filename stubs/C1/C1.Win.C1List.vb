@@ -563,7 +563,7 @@ Namespace C1.Win.C1List
 				If cm IsNot Nothing Then RemoveHandler cm.ListChanged, AddressOf Source_ListChanged
 				_dataSource = v
 				store.Bind(v, Columns)
-				cm = If(v Is Nothing, Nothing, CType(BindingContext(v), CurrencyManager))
+				cm = If(v Is Nothing OrElse BindingContext Is Nothing, Nothing, CType(BindingContext(v), CurrencyManager))
 				If cm IsNot Nothing Then AddHandler cm.ListChanged, AddressOf Source_ListChanged
 				Rebuild()
 			End Set
@@ -693,6 +693,12 @@ Namespace C1.Win.C1List
 			it.ForeColor = st.ForeColor
 			it.BackColor = st.BackColor
 			it.Font = If(st.Font, Font)
+		End Sub
+
+		''' <summary>A list given its DataSource before it joins a form binds once the form's BindingContext reaches it.</summary>
+		Protected Overrides Sub OnBindingContextChanged(ByVal e As EventArgs)
+			MyBase.OnBindingContextChanged(e)
+			If _dataSource IsNot Nothing AndAlso cm Is Nothing AndAlso BindingContext IsNot Nothing Then DataSource = _dataSource
 		End Sub
 
 		''' <summary>Columns and rows shown again, after a change of columns or data.</summary>

@@ -107,10 +107,10 @@ Namespace BaseGrid008
         End Sub
 
         ''' <summary>Answers the next save dialog with the given file.</summary>
-        Private Shared Sub AnswerSaveDialog(ByVal fileName As String)
+        Private Shared Sub AnswerSaveDialog(ByVal fileName As String, Optional ByVal title As String = "Sélection du fichier d'exportation")
             Dim t As New Timer With {.Interval = 200}
             AddHandler t.Tick, Sub()
-                                   Dim dlg As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(frm) frm.Text = "Sélection du fichier d'exportation")
+                                   Dim dlg As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(frm) frm.Text = title)
                                    If dlg Is Nothing Then Return
                                    t.Stop()
                                    Dim all As Func(Of Control, IEnumerable(Of Control)) = Nothing
@@ -255,11 +255,17 @@ Namespace BaseGrid008
         <InlineData(frmBaseGrid.SaveOptionResult.enContinue, 1)>
         <InlineData(frmBaseGrid.SaveOptionResult.enDone, 0)>
         Public Sub SaveOptionChoice_DecidesWhetherTheGridIsSaved(ByVal choice As frmBaseGrid.SaveOptionResult, ByVal gridDocuments As Integer)
+            Dim fileName As String = Path.Combine(Path.GetTempPath(), "BaseGrid008.pdf")
+            File.Delete(fileName)
             Using f As New frmRechTest With {.SaveChoice = choice}
-                Run(f, Sub(frm) frm.MenuItem("Enregistrer en PDF").PerformClick())
+                Run(f, Sub(frm)
+                           If choice <> frmBaseGrid.SaveOptionResult.enCancel Then AnswerSaveDialog(fileName, "Enregistrer en PDF")
+                           frm.MenuItem("Enregistrer en PDF").PerformClick()
+                       End Sub)
                 Assert.Equal(gridDocuments, f.HeaderPrints)
                 Assert.False(f.PdfStillBuilding)
             End Using
+            Assert.Equal(choice <> frmBaseGrid.SaveOptionResult.enCancel, File.Exists(fileName))
         End Sub
 
     End Class

@@ -115,7 +115,37 @@ Namespace Commun012
             End Using
         End Sub
 
+        <Fact>
+        Public Sub FiscalTicketTotalledBeforeItsFirstPaymentWithoutFooter()
+            SC.defs.gTicketOptMgr = New SC.cTicketOptMgr
+            SC.defs.gTicketOptMgr.PortName = "SCR"
+            SC.defs.gTicketOptMgr(6) = "Merci de votre visite"
+            Using tp As New SC.cTicketPrinter
+                tp.SetFiscalTicketMode(SC.EpsonFiscalTicketMode.NoPrintFooter, False)
+                tp.BeginFiscalTicket()
+                tp.PrintArtFiscal("Manteau", 2, 100)
+                tp.PrintArtFiscalDiscount("Remise", 10)
+                tp.PrintFiscalRegl("Especes", 50)
+                tp.PrintFiscalRegl("Carte", 40)
+                tp.PrintFooter(False)
+            End Using
+            Dim ticket As String = File.ReadAllText(Path.Combine(Windows.Forms.Application.StartupPath, "ticket0.tmp"), Text.Encoding.Default)
+            Assert.Contains("2 x Manteau", ticket)
+            Assert.Contains("90" & CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & "00", ticket.Substring(0, ticket.IndexOf("Especes")))
+            Assert.DoesNotContain("Merci", ticket)
+        End Sub
+
         ' --- Rules ---
+
+        <Fact>
+        Public Sub FiscalPrinterKnownByTheUSBTicketPrinterName()
+            SC.defs.gTicketOptMgr = New SC.cTicketOptMgr
+            SC.defs.gTicketOptMgr.UseUSBPrinter = True
+            SC.defs.gTicketOptMgr.USBPrinterName = "EPSON FP-81 II"
+            Assert.True(SC.Utils.UseFiscalPrinter())
+            SC.defs.gTicketOptMgr.USBPrinterName = "EPSON TM-T20"
+            Assert.False(SC.Utils.UseFiscalPrinter())
+        End Sub
 
         <Fact>
         Public Sub TicketLinesFramedAndBroken()
