@@ -179,6 +179,35 @@ Public Class Utils
     ''' <summary>
     ''' Types other than product and fidel fall through to End Function and return False.
     ''' </summary>
+    ''' <summary>
+    ''' Queues in the store's label print list the given quantity of labels of each article.
+    ''' </summary>
+    Public Shared Sub AddEtiqToPrint(ByVal idMag As Integer, ByVal artQte As IDictionary(Of Long, Integer))
+        Using cmd As New slConnect.cProcExec("AddEtiqArtPrint")
+            cmd.AddParam("idArt", 0L)
+            cmd.AddParam("idMag", idMag)
+            cmd.AddParam("qte", 0)
+            cmd.AddParam("id", 0, ParameterDirection.Output)
+            For Each kv As KeyValuePair(Of Long, Integer) In artQte
+                cmd.ChangeParamValue("idArt", kv.Key)
+                cmd.ChangeParamValue("qte", kv.Value)
+                cmd.Exec()
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Queues in the store's label print list the given number of labels of a parcel.
+    ''' </summary>
+    Public Shared Sub AddEtiqColisToPrint(ByVal idMag As Integer, ByVal idColis As Long, ByVal qte As Integer)
+        Using cmd As New slConnect.cProcExec("AddEtiqColisPrint")
+            cmd.AddParam("idColis", idColis)
+            cmd.AddParam("idMag", idMag)
+            cmd.AddParam("qte", qte)
+            cmd.Exec()
+        End Using
+    End Sub
+
     Public Shared Function HasDefaultEtiq(ByVal type As typeEtiqEnum) As Boolean
 
         Select Case type

@@ -11,4 +11,5 @@ Public Enum EtatChangeBLI
     Demande = 1
     Accepte = 2
     Rejet = 3
+    Valide = Accepte
 End Enum

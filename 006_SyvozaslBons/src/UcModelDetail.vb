@@ -615,9 +615,9 @@ Public Class UcModelDetail
             ' An editable, filled EAN creates the article with that code. Otherwise automatic
             ' creation uses an empty code.
             If Not tbEAN.ReadOnly AndAlso eanCode IsNot Nothing Then
-                idArt = slCommun.defs.gCategMonoArtMgr.AddArticle(_currentModel.id, CType(cbCat.SelectedValue, Integer), eanCode, _currentModel.PA, _currentModel.PV)
+                idArt = defs.gCategMonoArtMgr.AddArticle(_currentModel.id, CType(cbCat.SelectedValue, Integer), eanCode, _currentModel.PA, _currentModel.PV)
             ElseIf chkAutoCreateArt.Checked Then
-                idArt = slCommun.defs.gCategMonoArtMgr.AddArticle(_currentModel.id, CType(cbCat.SelectedValue, Integer), "", _currentModel.PA, _currentModel.PV)
+                idArt = defs.gCategMonoArtMgr.AddArticle(_currentModel.id, CType(cbCat.SelectedValue, Integer), "", _currentModel.PA, _currentModel.PV)
             End If
 
             ' Information comme quoi c'est un "forced article" pour ne pas crééer le Max_art, typeLogo etc...

@@ -15,7 +15,7 @@ Public Class cColisMgr
     Public Property idBL As Integer
 
     Public Shared Function HasColis(ByVal idBon As Integer, ByVal isCommande As Boolean) As Boolean
-        Using ctxBN As New dcColisDataContext(defs.gDBConfigMgr.cxString)
+        Using ctxBN As New dcColisDataContext(slConnect.defs.gDBConfigMgr.cxString)
             If isCommande Then
                 Return ctxBN.LigneComColis.Any(Function(f) f.idCom = idBon)
             Else
@@ -44,7 +44,7 @@ Public Class cColisMgr
                     Return False
                 End If
 
-                Using ctxBN As New dcBonsDataContext(defs.gDBConfigMgr.cxString)
+                Using ctxBN As New dcBonsDataContext(slConnect.defs.gDBConfigMgr.cxString)
 
                     Dim _lc = (From b In ctxBN.Commandes Where b.id = idBC).FirstOrDefault
                     Dim _lv As New EBons.LivraisonRetour With {.type = 10, .idMag = _lc.idMag, .idFourn = _lc.idFourn, .obs = _lc.obs, .remise = _lc.remise, .idCom = idBC, .dateLivr = _lc.dateLiv, .totAtypique = 0, .comRetro = If(_lc.comRetro Is Nothing, 1, _lc.comRetro), .numero = "", .pointe = 0}
@@ -87,7 +87,7 @@ Public Class cColisMgr
     ''' sortieStock is True the parcels leave stock; otherwise they are added back.
     ''' </summary>
     Public Sub CreateBLColis(ByVal sortieStock As Boolean)
-        Using ctxBN As New dcColisDataContext(defs.gDBConfigMgr.cxString)
+        Using ctxBN As New dcColisDataContext(slConnect.defs.gDBConfigMgr.cxString)
             For Each _k In lstColis
                 ctxBN.LigneLivrColis.InsertOnSubmit(New EColis.LigneLivrColi With {.idLivr = idBL, .idColis = _k.Key, .quantite = _k.Value})
                 Dim _coli = (From c In ctxBN.Colis Where c.id = _k.Key).First
@@ -113,7 +113,7 @@ Public Class cColisMgr
         Dim _sepGrille As New cStringSeparator("/")
         Dim _sepColisage As New cStringSeparator("/")
         Dim _col As EColis.Coli
-        Using ctxBN As New dcColisDataContext(defs.gDBConfigMgr.cxString)
+        Using ctxBN As New dcColisDataContext(slConnect.defs.gDBConfigMgr.cxString)
             _col = (From c In ctxBN.Colis Where c.id = idColis).First
             _colDet = _col.ColisDetails.FirstOrDefault
             ' The size grid is taken from the first article of the first detail. The parcel must
@@ -156,7 +156,7 @@ Public Class cColisMgr
     Public Shared Function IsBCColisDeliverable(ByVal idBC As Integer, ByRef lstUndeliverable As String, ByRef deliverableQtt As Integer, ByRef totalQtt As Integer) As Boolean
         With New StringBuilder
             Dim _availableQttCol As Integer
-            Using ctxCO As New dcColisDataContext(defs.gDBConfigMgr.cxString)
+            Using ctxCO As New dcColisDataContext(slConnect.defs.gDBConfigMgr.cxString)
                 Dim _qr = From c In ctxCO.LigneComColis
                           Where c.idCom = idBC And c.quantiteRest > 0
                           Select c.idColis, c.Coli.nom, c.quantiteRest, c.Coli.qtt

@@ -37,7 +37,7 @@ Public Class cToolsBon
 
                 For Each l2 In (db.LigneComColis.Where(Function(l) l.idCom = idBC2))
                     ' Parcel lines are matched on the pair of order and parcel.
-                    Dim l1 As LigneComColi = db.LigneComColis.FirstOrDefault(Function(l) l.idCom = idMainBC And l.idColis = l2.idColis)
+                    Dim l1 As EColis.LigneComColi = db.LigneComColis.FirstOrDefault(Function(l) l.idCom = idMainBC And l.idColis = l2.idColis)
                     If l1 Is Nothing Then
                         l2.idCom = idMainBC
                     Else
@@ -92,7 +92,7 @@ Public Class cToolsBon
                 Next
 
                 For Each l2 In (db.LigneLivrColis.Where(Function(l) l.idLivr = idBL2))
-                    Dim l1 As LigneLivrColi = db.LigneLivrColis.FirstOrDefault(Function(l) l.idLivr = idMainBL And l.idColis = l2.idColis)
+                    Dim l1 As EColis.LigneLivrColi = db.LigneLivrColis.FirstOrDefault(Function(l) l.idLivr = idMainBL And l.idColis = l2.idColis)
                     If l1 Is Nothing Then
                         l2.idLivr = idMainBL
                     Else

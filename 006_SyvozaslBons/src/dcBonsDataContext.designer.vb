@@ -30,15 +30,15 @@ Public Class dcBonsDataContext
 		End Get
 	End Property
 	
-	Public ReadOnly Property StockMags() As System.Data.Linq.Table(Of EBons.StockMag)
+	Public ReadOnly Property StockMags() As System.Data.Linq.Table(Of Invent.StockMag)
 		Get
-			Return Me.GetTable(Of EBons.StockMag)
+			Return Me.GetTable(Of Invent.StockMag)
 		End Get
 	End Property
 	
-	Public ReadOnly Property Articles() As System.Data.Linq.Table(Of EBons.Article)
+	Public ReadOnly Property Articles() As System.Data.Linq.Table(Of Article)
 		Get
-			Return Me.GetTable(Of EBons.Article)
+			Return Me.GetTable(Of Article)
 		End Get
 	End Property
 	
@@ -48,21 +48,21 @@ Public Class dcBonsDataContext
 		End Get
 	End Property
 	
-	Public ReadOnly Property FournMags() As System.Data.Linq.Table(Of EBons.FournMag)
+	Public ReadOnly Property FournMags() As System.Data.Linq.Table(Of FournMag)
 		Get
-			Return Me.GetTable(Of EBons.FournMag)
+			Return Me.GetTable(Of FournMag)
 		End Get
 	End Property
 	
-	Public ReadOnly Property LigneLivrColis() As System.Data.Linq.Table(Of EBons.LigneLivrColi)
+	Public ReadOnly Property LigneLivrColis() As System.Data.Linq.Table(Of EColis.LigneLivrColi)
 		Get
-			Return Me.GetTable(Of EBons.LigneLivrColi)
+			Return Me.GetTable(Of EColis.LigneLivrColi)
 		End Get
 	End Property
 	
-	Public ReadOnly Property LigneComColis() As System.Data.Linq.Table(Of EBons.LigneComColi)
+	Public ReadOnly Property LigneComColis() As System.Data.Linq.Table(Of EColis.LigneComColi)
 		Get
-			Return Me.GetTable(Of EBons.LigneComColi)
+			Return Me.GetTable(Of EColis.LigneComColi)
 		End Get
 	End Property
 	
@@ -72,15 +72,15 @@ Public Class dcBonsDataContext
 		End Get
 	End Property
 	
-	Public ReadOnly Property SousCategories() As System.Data.Linq.Table(Of EBons.SousCategorie)
+	Public ReadOnly Property SousCategories() As System.Data.Linq.Table(Of SousCategorie)
 		Get
-			Return Me.GetTable(Of EBons.SousCategorie)
+			Return Me.GetTable(Of SousCategorie)
 		End Get
 	End Property
 	
-	Public ReadOnly Property Categories() As System.Data.Linq.Table(Of EBons.Categorie)
+	Public ReadOnly Property Categories() As System.Data.Linq.Table(Of Categorie)
 		Get
-			Return Me.GetTable(Of EBons.Categorie)
+			Return Me.GetTable(Of Categorie)
 		End Get
 	End Property
 	
@@ -90,15 +90,15 @@ Public Class dcBonsDataContext
 		End Get
 	End Property
 	
-	Public ReadOnly Property Tailles() As System.Data.Linq.Table(Of EBons.Taille)
+	Public ReadOnly Property Tailles() As System.Data.Linq.Table(Of EColis.Taille)
 		Get
-			Return Me.GetTable(Of EBons.Taille)
+			Return Me.GetTable(Of EColis.Taille)
 		End Get
 	End Property
 	
-	Public ReadOnly Property Models() As System.Data.Linq.Table(Of EBons.Model)
+	Public ReadOnly Property Models() As System.Data.Linq.Table(Of Model)
 		Get
-			Return Me.GetTable(Of EBons.Model)
+			Return Me.GetTable(Of Model)
 		End Get
 	End Property
 	
@@ -120,9 +120,9 @@ Public Class dcBonsDataContext
 		End Get
 	End Property
 	
-	Public ReadOnly Property ColisDetails() As System.Data.Linq.Table(Of EBons.ColisDetail)
+	Public ReadOnly Property ColisDetails() As System.Data.Linq.Table(Of EColis.ColisDetail)
 		Get
-			Return Me.GetTable(Of EBons.ColisDetail)
+			Return Me.GetTable(Of EColis.ColisDetail)
 		End Get
 	End Property
 	

@@ -125,9 +125,9 @@ Partial Public Class dcColisDataContext
         End Get
     End Property
     
-    Public ReadOnly Property LivraisonRetours() As System.Data.Linq.Table(Of EColis.LivraisonRetour)
+    Public ReadOnly Property LivraisonRetours() As System.Data.Linq.Table(Of EBons.LivraisonRetour)
         Get
-            Return Me.GetTable(Of EColis.LivraisonRetour)
+            Return Me.GetTable(Of EBons.LivraisonRetour)
         End Get
     End Property
     

@@ -50,9 +50,9 @@ Public Class dcModelDataContext
         End Get
     End Property
 
-    Public ReadOnly Property Critere() As System.Data.Linq.Table(Of Critere)
+    Public ReadOnly Property Critere() As System.Data.Linq.Table(Of EColis.Critere)
         Get
-            Return Me.GetTable(Of Critere)()
+            Return Me.GetTable(Of EColis.Critere)()
         End Get
     End Property
 
@@ -98,15 +98,15 @@ Public Class dcModelDataContext
         End Get
     End Property
 
-    Public ReadOnly Property Colis() As System.Data.Linq.Table(Of Coli)
+    Public ReadOnly Property Colis() As System.Data.Linq.Table(Of EColis.Coli)
         Get
-            Return Me.GetTable(Of Coli)()
+            Return Me.GetTable(Of EColis.Coli)()
         End Get
     End Property
 
-    Public ReadOnly Property ColisDetails() As System.Data.Linq.Table(Of ColisDetail)
+    Public ReadOnly Property ColisDetails() As System.Data.Linq.Table(Of EColis.ColisDetail)
         Get
-            Return Me.GetTable(Of ColisDetail)()
+            Return Me.GetTable(Of EColis.ColisDetail)()
         End Get
     End Property
 
@@ -140,4 +140,53 @@ Public Class dcModelDataContext
         Return CInt(result.ReturnValue)
     End Function
 
+    ''' <summary>
+    ''' Reads the colour and size that the articles of a mono-article category are created with.
+    ''' Both are output parameters, copied back after the call.
+    ''' </summary>
+    <[Function](Name:="dbo.GetCategCoulTail")> _
+    Public Function GetCategCoulTail(<Parameter(DbType:="Int")> ByVal idCat As System.Nullable(Of Integer), <Parameter(DbType:="Int")> ByRef idCoul As System.Nullable(Of Integer), <Parameter(DbType:="Int")> ByRef idTail As System.Nullable(Of Integer)) As Integer
+        Dim result As IExecuteResult = Me.ExecuteMethodCall(Me, CType(MethodBase.GetCurrentMethod(), MethodInfo), idCat, idCoul, idTail)
+        idCoul = CType(result.GetParameterValue(1), System.Nullable(Of Integer))
+        idTail = CType(result.GetParameterValue(2), System.Nullable(Of Integer))
+        Return CInt(result.ReturnValue)
+    End Function
+
+    ''' <summary>
+    ''' Creates one article of a model with its prices and EAN code. The new article's id comes
+    ''' back in id (index 10).
+    ''' </summary>
+    ''' <summary>
+    ''' The articles of the single-article models of a category.
+    ''' </summary>
+    <[Function](Name:="dbo.pb_MonoArticleForCateg")> _
+    Public Function pb_MonoArticleForCateg(<Parameter(DbType:="Int")> ByVal idCat As System.Nullable(Of Integer)) As ISingleResult(Of pb_MonoForCategResult)
+        Dim result As IExecuteResult = Me.ExecuteMethodCall(Me, CType(MethodBase.GetCurrentMethod(), MethodInfo), idCat)
+        Return CType(result.ReturnValue, ISingleResult(Of pb_MonoForCategResult))
+    End Function
+
+    ''' <summary>
+    ''' The articles of the single-lot models of a category.
+    ''' </summary>
+    <[Function](Name:="dbo.pb_MonoLotForCateg")> _
+    Public Function pb_MonoLotForCateg(<Parameter(DbType:="Int")> ByVal idCat As System.Nullable(Of Integer)) As ISingleResult(Of pb_MonoForCategResult)
+        Dim result As IExecuteResult = Me.ExecuteMethodCall(Me, CType(MethodBase.GetCurrentMethod(), MethodInfo), idCat)
+        Return CType(result.ReturnValue, ISingleResult(Of pb_MonoForCategResult))
+    End Function
+
+    <[Function](Name:="dbo.AddArticle")> _
+    Public Function AddArticle(<Parameter(DbType:="Int")> ByVal idGam As System.Nullable(Of Integer), <Parameter(DbType:="Int")> ByVal idMod As System.Nullable(Of Integer), <Parameter(DbType:="Int")> ByVal idCoul As System.Nullable(Of Integer), <Parameter(DbType:="Int")> ByVal idTail As System.Nullable(Of Integer), <Parameter(DbType:="Int")> ByVal idLong As System.Nullable(Of Integer), <Parameter(DbType:="Decimal(19,2)")> ByVal dernierPA As System.Nullable(Of Decimal), <Parameter(DbType:="Decimal(19,2)")> ByVal pv As System.Nullable(Of Decimal), <Parameter(DbType:="Decimal(19,2)")> ByVal pvs As System.Nullable(Of Decimal), <Parameter(DbType:="VarChar(15)")> ByVal codeB As String, <Parameter(DbType:="Int")> ByVal idMag As System.Nullable(Of Integer), <Parameter(DbType:="BigInt")> ByRef id As System.Nullable(Of Long)) As Integer
+        Dim result As IExecuteResult = Me.ExecuteMethodCall(Me, CType(MethodBase.GetCurrentMethod(), MethodInfo), idGam, idMod, idCoul, idTail, idLong, dernierPA, pv, pvs, codeB, idMag, id)
+        id = CType(result.GetParameterValue(10), System.Nullable(Of Long))
+        Return CInt(result.ReturnValue)
+    End Function
+
+End Class
+
+''' <summary>
+''' A row of pb_MonoArticleForCateg and pb_MonoLotForCateg: the article.
+''' </summary>
+Public Class pb_MonoForCategResult
+    <Column(Name:="Article", DbType:="VarChar(100)")> _
+    Public Property Article As String
 End Class

@@ -22,6 +22,13 @@ Public Class frmAddBordReper
 
 
 
+    ''' <summary>
+    ''' A data context on the database, for one query.
+    ''' </summary>
+    Private Shared Function createDS() As dcModelDataContext
+        Return New dcModelDataContext(slConnect.defs.gDBConfigMgr.cxString)
+    End Function
+
     Private Sub OK_Button_Click(sender As System.Object, e As System.EventArgs) Handles OK_Button.Click
         SLMsg.DoOK(mOnOK)
     End Sub

@@ -98,7 +98,7 @@ Partial Public Class frmCommande
                 Throw New cTools.SyvozaException("Type de bon inconnu " & CType(typeDeBon, Integer))
         End Select
 
-        If defs.MyPoste.IsCaisse Then
+        If slBase.defs.MyPoste.IsCaisse Then
             Me.RevertToOldLevel = True
         End If
 
@@ -107,7 +107,7 @@ Partial Public Class frmCommande
         ' already holds.
         If Not CheckRights(False) Then Return DialogResult.Abort
 
-        If defs.MyPoste.IsCentral Then
+        If slBase.defs.MyPoste.IsCentral Then
             Select Case typeDeBon
                 Case TypeBon.Sortie, TypeBon.Retour, TypeBon.CreationStock
                     If Not gMagSelector.SelectOneElem(Nothing, -1, My.Resources.TxtMagasinBis) Then Return DialogResult.Abort
@@ -182,32 +182,32 @@ Partial Public Class frmCommande
         Else
             Select Case typeDeBon
                 Case TypeBon.SortieStock
-                    idExp = defs.MyPoste.IdMag
+                    idExp = slBase.defs.MyPoste.IdMag
                     ' Locally, the receiving shop is fixed to this station's own shop and is not
                     ' chosen.
-                    gMagSelector.MonoSelection = defs.MyPoste.IdMag
+                    gMagSelector.MonoSelection = slBase.defs.MyPoste.IdMag
 
                 Case TypeBon.SortieInternePourVente
                     Dim expName As String = Nothing
 
                     idExp = gIdDepot
-                    If Not gMagSelector.SelectOneElem(expName, idExp, My.Resources.TxtMagasinExpediteur, defs.MyPoste.IdMag _
+                    If Not gMagSelector.SelectOneElem(expName, idExp, My.Resources.TxtMagasinExpediteur, slBase.defs.MyPoste.IdMag _
                         ) Then Return DialogResult.Abort
                     Me.lblFournT.Text = expName
-                    gMagSelector.MonoSelection = defs.MyPoste.IdMag
+                    gMagSelector.MonoSelection = slBase.defs.MyPoste.IdMag
                     FillRetroInfo()
 
                 Case TypeBon.CommandeInterne
-                    idExp = defs.MyPoste.IdMag
+                    idExp = slBase.defs.MyPoste.IdMag
                     If Not gMagSelector.SelectOneElem(Nothing, -1, My.Resources.TxtMagasinDestinataire) Then _
                         Return DialogResult.Abort
                     FillRetroInfo()
 
                 Case Else
-                    gMagSelector.MonoSelection = defs.MyPoste.IdMag
+                    gMagSelector.MonoSelection = slBase.defs.MyPoste.IdMag
             End Select
             'test droit à créer en interne
-            If Not Utils.CanCreateCommandeInterne(defs.MyPoste.IdMag) Then Return DialogResult.Abort
+            If Not Utils.CanCreateCommandeInterne(slBase.defs.MyPoste.IdMag) Then Return DialogResult.Abort
             ' On a non-central station every type has exactly one destination, either this
             ' station's shop or the single shop or client chosen, so destCount is forced to 1.
             destCount = 1
@@ -360,7 +360,7 @@ Partial Public Class frmCommande
     Private ReadOnly Property CanPointe() As Boolean
         Get
             ' Pointing is offered only for internal orders entered on a central station.
-            Return typeDeBon = TypeBon.CommandeInterne AndAlso defs.MyPoste.IsCentral
+            Return typeDeBon = TypeBon.CommandeInterne AndAlso slBase.defs.MyPoste.IsCentral
         End Get
     End Property
 

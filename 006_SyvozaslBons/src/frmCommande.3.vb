@@ -466,4 +466,25 @@ Partial Public Class frmCommande
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The row (discount, margin and rounding) of the sending store, for the stock exits and
+    ''' creations: the sender is then a store, which the suppliers of dvFourn do not hold.
+    ''' </summary>
+    Private Function GetRowExp() As C1DataRow
+        Dim ds As New C1DataSet
+        Dim dv As New C1DataView
+
+        ds.DataLibrary = "slDataLibrary"
+        ds.SchemaClassName = "Syvoza.slDataLibrary.DataClass"
+        ds.DataSetDef = "DSFournCom"
+        ds.FillOnRequest = False
+        dv.DataSet = ds
+        dv.TableViewName = "FournMagCom"
+        dv.Sort = "id"
+        ds.Fill()
+        Dim pos As Integer = dv.Find(idExp)
+        If pos < 0 Then Return Nothing
+        Return dv(pos)
+    End Function
+
 End Class

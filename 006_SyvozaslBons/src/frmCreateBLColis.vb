@@ -27,7 +27,7 @@ Public Class frmCreateBLColis
     ''' this loading.
     ''' </summary>
     Public Overloads Function ShowDialog() As DialogResult
-        With New dcColisDataContext(defs.gDBConfigMgr.cxString)
+        With New dcColisDataContext(slConnect.defs.gDBConfigMgr.cxString)
             Dim reqColis = From c In .LigneComColis Where c.idCom = Me.idBon Select idColis = c.idColis, nom = c.Coli.nom, c.quantite, c.quantiteRest, qtt = c.Coli.qtt
             ' Keeps only the header row, so a second call doesn't append the lines again.
             fgBonColis.Rows.Count = 1
@@ -77,7 +77,7 @@ Public Class frmCreateBLColis
             If hz <> Me.fgBonColis.Row Then
                 hz = Me.fgBonColis.Row
                 idColis = CType(Me.fgBonColis(hz, 0), Long)
-                With New dcColisDataContext(defs.gDBConfigMgr.cxString)
+                With New dcColisDataContext(slConnect.defs.gDBConfigMgr.cxString)
                     ' First throws if no package has this id.
                     Dim leColi = (From c In .Colis Where c.id = idColis Select c).First()
 

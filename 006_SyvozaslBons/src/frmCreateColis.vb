@@ -166,7 +166,7 @@ Partial Public Class frmCreateColis
                 Else
                     Dim res As String
 
-                    res = slCommun.Utils.CompleteCheckEAN(ean, False)
+                    res = Utils.CompleteCheckEAN(ean, False)
                     ' A result other than Nothing is the error text to show, and the save stops.
                     If (Not res Is Nothing) Then
                         SyvozaMessage.Show(res, My.Resources.CréationDeColis)
@@ -201,7 +201,7 @@ Partial Public Class frmCreateColis
                     )
                 Next
 
-                If (slCommun.Utils.IsTypeBonCommande(Me.typeDeBon)) Then
+                If (Utils.IsTypeBonCommande(Me.typeDeBon)) Then
                     c.LigneComColis.Add( _
                         New Syvoza.slBons.EColis.LigneComColi With { _
                             .idCom = Me.idBon, _

@@ -84,7 +84,7 @@ Public Class frmDetailBC
         ' A count of 0 means the store was changed. Any other count means part of the order was
         ' delivered, and nothing is logged.
         If cnt = 0 Then
-            Utils.LogOperation(Me.idSource, String.Format(My.Resources.TxtFormatChangementDeMagasinDuBonDeCommandeN01Du2DdMMYyVers3, Me.tbNum.Text, Me.lblDest.Value, Me.lblDate.Value, magText), Me.fgResult(Me.totalRow, 12), Me.fgResult(Me.totalRow, 11), TypeOperation.Modify, Me.IdBon)
+            Utils.LogOperation(Me.idSource, String.Format(My.Resources.TxtFormatChangementDeMagasinDuBonDeCommandeN01Du2DdMMYyVers3, Me.tbNum.Text, Me.lblDest.Value, Me.lblDate.Value, magText), Me.fgResult(Me.totalRow, 12), Me.fgResult(Me.totalRow, 11), TypeOperation.Modify, Me.IdBon, False, False)
             Me.OKPressed = True
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Else

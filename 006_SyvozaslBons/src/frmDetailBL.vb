@@ -255,14 +255,14 @@ Partial Public Class frmDetailBL
           ' The discount, stock and statistics updates are committed together or rolled back
           ' together.
           gTxMgr.StartTransaction()
-          ExecSimpleProc("UpdateBLRemise", "idBL", Me.IdBon, "remise", newRemise)
+          slCommun.SqlUtils.ExecSimpleProc("UpdateBLRemise", "idBL", Me.IdBon, "remise", newRemise)
           If (Me.typeDeBon = Syvoza.slBase.TypeBon.blFournisseur) Then
-            ExecSimpleProc("UpdateStockFromBL", "idBon", Me.IdBon, "diffRemise", Me.coefRemiseMarge - oldCoef)
+            slCommun.SqlUtils.ExecSimpleProc("UpdateStockFromBL", "idBon", Me.IdBon, "diffRemise", Me.coefRemiseMarge - oldCoef)
 
             ' Statistics for this note are deleted before being rebuilt with the new discount, so
             ' they are not counted twice.
-            ExecSimpleProc("DeleteStatFromBL", "idBL", Me.idBon)
-            ExecSimpleProc("AddStatAFromBL", "idBL", Me.idBon, "sortieStock", False, "applyMagDest", False)
+            slCommun.SqlUtils.ExecSimpleProc("DeleteStatFromBL", "idBL", Me.idBon)
+            slCommun.SqlUtils.ExecSimpleProc("AddStatAFromBL", "idBL", Me.idBon, "sortieStock", False, "applyMagDest", False)
           End If
 
           gTxMgr.CommitTransaction()
@@ -342,12 +342,12 @@ Partial Public Class frmDetailBL
 
   Protected Overrides Sub UpdateStocks()
     MyBase.UpdateStocks()
-    Me.cToolsBon.DoAddStockFromBL(Me.IdBon, False, False, True, True)
+    cToolsBon.DoAddStockFromBL(Me.IdBon, False, False, True, True)
   End Sub
   Protected Overrides Sub UpdateStats()
     MyBase.UpdateStats()
 
-    ExecSimpleProc("AddStatAFromBL", "idBL", Me.idBon, "sortieStock", False, "applyMagDest", False)
+    slCommun.SqlUtils.ExecSimpleProc("AddStatAFromBL", "idBL", Me.idBon, "sortieStock", False, "applyMagDest", False)
   End Sub
 
   Protected Overrides Sub PrepareHeaders()

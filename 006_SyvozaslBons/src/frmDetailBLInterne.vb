@@ -251,7 +251,7 @@ Public Class frmDetailBLInterne
         Dim oldCoef As Double = Me.coefRemiseMarge
         Dim newCoef As Double = CType(Me.tbMarge.Value, Double)
         ' Nothing is saved if the prompt is cancelled or the value is unchanged.
-        If cTools.EnterDoubleNumber("Entrez la nouvelle marge", newCoef) _
+        If cTools.EnterDecimalNumber("Entrez la nouvelle marge", newCoef) _
                 AndAlso newCoef <> CType(Me.tbMarge.Value, Double) Then
             Me.tbMarge.Value = newCoef
             Me.coefRemiseMarge = newCoef
@@ -261,7 +261,7 @@ Public Class frmDetailBLInterne
             Try
                 gTxMgr.StartTransaction()
 
-                ExecSimpleProc("UpdateBLComRetro", "idBL", Me.IdBon, "comRetro", newCoef)
+                slCommun.SqlUtils.ExecSimpleProc("UpdateBLComRetro", "idBL", Me.IdBon, "comRetro", newCoef)
 
                 If Me.typeDeBon = TypeBon.RetroProd Then
                     ' Mise à jour des stocks
@@ -269,18 +269,18 @@ Public Class frmDetailBLInterne
                         ' coefRemiseMarge already holds newCoef here, so the stock is adjusted by
                         ' the difference only: old 1.10 and new 1.25 pass 0.15. It runs only when
                         ' the destination stock was already applied (IsPointe).
-                        ExecSimpleProc("UpdateStockFromBLI", "idBon", Me.idBon, "diffComRetro", Me.coefRemiseMarge - oldCoef)
+                        slCommun.SqlUtils.ExecSimpleProc("UpdateStockFromBLI", "idBon", Me.idBon, "diffComRetro", Me.coefRemiseMarge - oldCoef)
                     End If
 
                     ' Mise à jour du stat ach...
-                    ExecSimpleProc("DeleteStatFromBL", "idBL", Me.idBon)
+                    slCommun.SqlUtils.ExecSimpleProc("DeleteStatFromBL", "idBL", Me.idBon)
                     ' The stats for the slip are deleted first and then rebuilt with the new
                     ' margin. Keep this order, or the stat rows would be counted twice.
-                    ExecSimpleProc("AddStatAFromBL", "idBL", Me.idBon, "sortieStock", True, "applyMagDest", Me.IsPointe)
+                    slCommun.SqlUtils.ExecSimpleProc("AddStatAFromBL", "idBL", Me.idBon, "sortieStock", True, "applyMagDest", Me.IsPointe)
 
                     ' Mise à jour du stat valo...
                     If Utils.CanUsePR AndAlso CType(Me.dvBon(0)("idMag"), Integer) = gIdDepot Then
-                        ExecSimpleProc("AddStatVFromBL", "idBL", Me.IdBon, "sortieStock", True)
+                        slCommun.SqlUtils.ExecSimpleProc("AddStatVFromBL", "idBL", Me.IdBon, "sortieStock", True)
                     End If
                 End If
 
@@ -344,11 +344,11 @@ Public Class frmDetailBLInterne
         MyBase.UpdateStats()
 
         ' Mise à jour du stat ach...
-        ExecSimpleProc("AddStatAFromBL", "idBL", Me.idBon, "sortieStock", True, "applyMagDest", Me.IsPointe)
+        slCommun.SqlUtils.ExecSimpleProc("AddStatAFromBL", "idBL", Me.idBon, "sortieStock", True, "applyMagDest", Me.IsPointe)
 
         ' Mise à jour du stat valo...
         If Utils.CanUsePR AndAlso CType(Me.dvBon(0)("idMag"), Integer) = gIdDepot Then
-            ExecSimpleProc("AddStatVFromBL", "idBL", Me.IdBon, "sortieStock", True)
+            slCommun.SqlUtils.ExecSimpleProc("AddStatVFromBL", "idBL", Me.IdBon, "sortieStock", True)
         End If
     End Sub
 

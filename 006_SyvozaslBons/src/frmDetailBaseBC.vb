@@ -303,13 +303,13 @@ Public Class frmDetailBaseBC
             row(colDef.totRec) = CDbl(row(colDef.totCom)) - CDbl(row(colDef.totRest))
             If qteCom <> 0 Then 'On affiche pas les prix venant d'une vente
                 'Le PAM express
-                row(colDef.PAExp) = CMoney(PAExp / qteCom)
+                row(colDef.PAExp) = slCommun.CV.CMoney(PAExp / qteCom)
                 'Le PAM brut
-                row(colDef.PABrut) = CMoney(CDbl(dr("totalPrixAchat")) / qteCom)
+                row(colDef.PABrut) = slCommun.CV.CMoney(CDbl(dr("totalPrixAchat")) / qteCom)
                 'Le PAM net
-                row(colDef.PANet) = CMoney(CDbl(row(colDef.totCom)) / qteCom)
+                row(colDef.PANet) = slCommun.CV.CMoney(CDbl(row(colDef.totCom)) / qteCom)
                 'Le PVM net
-                row(colDef.pvm) = CMoney(CDbl(dr("pvtcom")) / qteCom)
+                row(colDef.pvm) = slCommun.CV.CMoney(CDbl(dr("pvtcom")) / qteCom)
             Else
                 'Le PAM express
                 row(colDef.PAExp) = 0
@@ -339,7 +339,7 @@ Public Class frmDetailBaseBC
             colPAExp = colDef.PAExp
             mGainglobal = CDbl(fgResult(totalRow, colDef.totCom)) - totalPAExp
             Me.lblGainGlobal.Value = mGainglobal
-            Me.lblMargeGlobale.Value = CMoney(CDbl(fgResult(totalRow, colDef.totCom)) / totalPAExp)
+            Me.lblMargeGlobale.Value = slCommun.CV.CMoney(CDbl(fgResult(totalRow, colDef.totCom)) / totalPAExp)
         Else
             lblGainGlobal.Visible = False
             lblMargeGlobale.Visible = False
@@ -369,8 +369,8 @@ Public Class frmDetailBaseBC
         'Ajout d'une ligne de commande
         Dim mdj As Long
         Dim code As String
-        Dim mmod As EBons.Article
-        Dim lastmod As EBons.StockMag
+        Dim mmod As Article
+        Dim lastmod As Invent.StockMag
         Dim dlgAddCode As frmAddCode
         Dim pbrut, PAExp, pvente As Double
         Dim q As Decimal
@@ -498,7 +498,7 @@ Public Class frmDetailBaseBC
             'inserer le total dans la base
             Try
                 Using tscope As New TransactionScope
-                    Using mydc As New Syvoza.slBons.EBons.dcBonsDataContext(gDBConfigMgr.cxString)
+                    Using mydc As New dcBonsDataContext(gDBConfigMgr.cxString)
 
                         'insert dans ligneCom
                         mydc.AddLigneCom(IdBon, mmod.id, q, pbrut, pvente, PAExp)
@@ -681,7 +681,7 @@ Public Class frmDetailBaseBC
             If PrintOpt.printListArt Then
 
                 If gDBConfigMgr.IsToto And PrintOpt.printEntrepot Then
-                    PrintListArtBCIEntrepotToto(False, PrintOpt.printPAM, PrintOpt.printPVM, True, True, 1, PrintOpt.printDescriptionCols)
+                    PrintListArtBCIEntrepotObberex(False, PrintOpt.printPAM, PrintOpt.printPVM, True, True, 1, PrintOpt.printDescriptionCols)
                 Else
                     PrintListArt(False, PrintOpt.printPAM, PrintOpt.printPVM, True, PrintOpt.printEntrepot, 1, PrintOpt.printDescriptionCols)
                 End If

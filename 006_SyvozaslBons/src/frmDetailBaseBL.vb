@@ -729,15 +729,15 @@ Public Class frmDetailBaseBL
     Protected Overrides Sub AddCode()
         Dim l As Long
         Dim newCode As String = ""
-        Dim mdl As EBons.Article
-        Dim sm As EBons.StockMag
+        Dim mdl As Article
+        Dim sm As Invent.StockMag
         Dim pa As Double
         Dim paexp As Double
         Dim pv As Double
         Dim addStock As Boolean
         Dim line As EBons.LigneLivr
 
-        If slCommun.Utils.GetCode(l, newCode) Then
+        If Utils.GetCode(l, newCode) Then
             Using dc As New dcBonsDataContext(slConnect.defs.gDBConfigMgr.cxString)
                 line = (From li In dc.LigneLivrs Where (li.idLivr = Me.IdBon And li.idArt = l) Select li).FirstOrDefault
                 If line IsNot Nothing Then
@@ -852,7 +852,7 @@ Public Class frmDetailBaseBL
                                     dc.AddStatVFromBL(IdBon, SortieStockMode)
                                 End If
 
-                                If typeDeBon = TypeBon.enTR AndAlso slCommun.Utils.CanUsePR AndAlso idSource = slCommun.defs.gIdDepot Then
+                                If typeDeBon = TypeBon.enTR AndAlso Utils.CanUsePR AndAlso idSource = defs.gIdDepot Then
                                     dc.AddStatVFromBL(IdBon, SortieStockMode)
                                 End If
                             End If
@@ -878,7 +878,7 @@ Public Class frmDetailBaseBL
                     ' Flag de re-création de ligne
                     lineBonChanged = True
                     If cBaseEntrepotMgr.IsInUse Then
-                        slCommun.defs.gEntrepotMgr.ProcessEntrepotUpdate()
+                        defs.gEntrepotMgr.ProcessEntrepotUpdate()
                     End If
 
                 Catch ex As Exception
@@ -1046,7 +1046,7 @@ Public Class frmDetailBaseBL
                 End If
 
                 If cBaseEntrepotMgr.IsInUse Then
-                    slCommun.defs.gEntrepotMgr.ProcessEntrepotUpdate()
+                    defs.gEntrepotMgr.ProcessEntrepotUpdate()
                 End If
 
                 .TraceFunctionExit("True")

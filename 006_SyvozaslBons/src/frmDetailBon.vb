@@ -117,6 +117,14 @@ Public Class frmDetailBon
         Me.supportPrintingDetail = True
     End Sub
 
+    ''' <summary>
+    ''' A fiscal printer cannot print documents: the commands that print or send the detail are
+    ''' then hidden.
+    ''' </summary>
+    Private Sub HidePrintDetailCommand()
+        If Utils.UseFiscalPrinter() Then supportPrintingDetail = False
+    End Sub
+
     Public Overloads Function ShowDialog(ByVal idDuBon As Integer, ByVal aPrintMode As slBaseGrid.defs.AutoPrintMode) As System.Windows.Forms.DialogResult
         Me.IdBon = idDuBon
         Me.PrintMode = aPrintMode
@@ -429,7 +437,7 @@ Public Class frmDetailBon
             ' warehouse transfer when the user lacks LigneImmuable.
             If Me.ReadOnlyMode _
             OrElse Me.modeSaisieCB _
-            OrElse Not IsBonCommande(Me.typeDeBon) AndAlso Me.typeDeBon <> TypeBon.TransfertEntrepot AndAlso Not gAccessRights.HasAccess(UserAccess.LigneImmuable) Then
+            OrElse Not slBase.Utils.IsBonCommande(Me.typeDeBon) AndAlso Me.typeDeBon <> TypeBon.TransfertEntrepot AndAlso Not gAccessRights.HasAccess(UserAccess.LigneImmuable) Then
                 frm.SetMode(Me.typeDeBon, ModeVisualisation.ReadOnly_)
                 frm.NoChangeRequest = True
             Else
@@ -446,7 +454,7 @@ Public Class frmDetailBon
             End If
             If res = Windows.Forms.DialogResult.OK Then
                 lineBonChanged = True
-                If IsBonCommande(Me.typeDeBon) Then
+                If slBase.Utils.IsBonCommande(Me.typeDeBon) Then
                     Using db = New dcBonsDataContext(gDBConfigMgr.cxString)
                         db.CleanBC(Me.IdBon)
                     End Using
@@ -455,7 +463,7 @@ Public Class frmDetailBon
                 ' For documents other than delivery-of-order, WriteLog sees the stock and stats
                 ' flags for this one edit. The flags are then reset so later WriteLog calls do not
                 ' report the edit again.
-                If Not IsBonLivraisonDeCommande(Me.typeDeBon) Then
+                If Not slBase.Utils.IsBonLivraisonDeCommande(Me.typeDeBon) Then
                     stocksUpdated = frm.UpdateStockStat
                     statsUpdated = stocksUpdated
                     WriteLog()
@@ -493,7 +501,7 @@ Public Class frmDetailBon
             ' The supplier column's visibility is saved here and restored in EndProcessPrintGrid,
             ' so hiding it for print does not change the screen.
             showFourn = fgResult.Cols(colFourn).Visible
-            fgResult.Cols(colFourn).Visible = showFourn AndAlso CanShowFourn() AndAlso Not MyPoste.HideFournOnPrint
+            fgResult.Cols(colFourn).Visible = showFourn AndAlso slCommun.Utils.CanShowFourn() AndAlso Not MyPoste.HideFournOnPrint
         End If
 
 
@@ -1051,7 +1059,7 @@ Public Class frmDetailBon
     End Sub
 
     Protected Overrides Sub HandleCustomMenu2()
-        slCommun.Utils.ExportArticlesBon(IdBon, Me.typeDeBon)
+        Utils.ExportArticlesBon(IdBon, Me.typeDeBon)
     End Sub
 #End Region
 

@@ -357,7 +357,7 @@ Public Class frmDetailChanges
 
             Syvoza.slCommun.SqlUtils.ExecSimpleProc("DeleteStatFromBL", "idBL", Me.idBon)
             Syvoza.slCommun.SqlUtils.ExecSimpleProc("AddStatAFromBL", "idBL", Me.idBon, "sortieStock", 1, "applyMagDest", CBool(dvBon(0)("pointe")))
-            If Syvoza.slCommun.Utils.CanUsePR() AndAlso CInt(dvBon(0)("idMag")) = Syvoza.slCommun.defs.gIdDepot Then
+            If Utils.CanUsePR() AndAlso CInt(dvBon(0)("idMag")) = defs.gIdDepot Then
                 Syvoza.slCommun.SqlUtils.ExecSimpleProc("AddStatVFromBL", "idBL", Me.idBon, "sortieStock", 1)
             End If
 

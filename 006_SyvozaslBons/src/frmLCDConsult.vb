@@ -85,7 +85,7 @@ Public Class frmLCDConsult
         ' list, whatever the document type.
         If ModeCommande Then
             If CanViewPA() Then
-                If IsBonClient(typeDeBon) Then
+                If slBase.Utils.IsBonClient(typeDeBon) Then
                     cbDisplayType.DataSource = extendedDisplayModesGC
                 Else
                     cbDisplayType.DataSource = extendedDisplayModes
@@ -95,7 +95,7 @@ Public Class frmLCDConsult
             End If
         Else
             If CanViewPA() Then
-                If IsBonClient(typeDeBon) Then
+                If slBase.Utils.IsBonClient(typeDeBon) Then
                     cbDisplayType.DataSource = displayModesGC
                 Else
                     cbDisplayType.DataSource = displayModes

@@ -133,7 +133,7 @@ Public Class frmLigComDetail
     Private Sub ucCTLBon1_SelectionInfo(ByVal sender As Object, ByVal e As SelectionInfoEventArgs) Handles ucBon.SelectionInfo
         ' A multiple selection has no single row, so only colour, size and length are shown.
         If e.MultipleSel Then
-            ucDetArtBon1.RefreshInfo(e.Couleur, e.Taille, e.Longueur, Nothing, Nothing)
+            ucDetArtBon1.RefreshInfo(e.Couleur, e.Taille, e.Longueur)
         Else
             ucDetArtBon1.RefreshInfo(e.Row)
         End If

@@ -194,7 +194,7 @@ Partial Public Class frmMod
         tr.TraceFunctionEntry(True)
 
         'is there a limit set ?
-        If IsDemoMode() AndAlso dvModel.Count >= 30 Then
+        If slCommun.Utils.IsDemoMode() AndAlso dvModel.Count >= 30 Then
             ' Demo mode allows at most 30 models.
             SyvozaMessage.Show(My.Resources.TxtVotreApplicationEstEnModeDemo, My.Resources.TxtVousNePouvezPasCreerPlusDe30Modeles, "DEMO")
             Return False
@@ -344,7 +344,7 @@ Partial Public Class frmMod
         editing = True
         Using dlg As New frmModCrit
             If dlg.ShowDialog(lbModel.SelectedValue, lbModel.Text) = Windows.Forms.DialogResult.OK Then
-                tbCrit.Value = dlg.ModCritStr
+                tbCrit.Value = dlg.CriteresStr
                 tTip.SetToolTip(tbCrit, tbCrit.Value)
                 hasChanges = True
             End If
@@ -383,13 +383,109 @@ Partial Public Class frmMod
     End Sub
 #End Region
 
+#Region "Mise à jour du modèle"
+    Private Function GetCurrentModelId() As Integer
+        If lbModel.SelectedValue Is Nothing Then Return -1
+        Return CInt(lbModel.SelectedValue)
+    End Function
+
+    Private Function GetCurrentModelRow() As C1DataRow
+        Dim idMod As Integer = GetCurrentModelId()
+        For i As Integer = 0 To dvModel.Count - 1
+            If CInt(dvModel(i)("id")) = idMod Then Return dvModel(i)
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Writes one field of the selected model to the database. A failed update is undone and its
+    ''' error passed on to the caller.
+    ''' </summary>
+    Private Sub UpdateField(ByVal field As String, ByVal value As Object)
+        Dim dr As C1DataRow = GetCurrentModelRow()
+        If dr Is Nothing Then Exit Sub
+        dr.BeginEdit()
+        dr(field) = value
+        dr.EndEdit()
+        Try
+            DSModel.Update()
+        Catch
+            DSModel.RejectChanges()
+            Throw
+        End Try
+        hasChanges = True
+    End Sub
+
+    ''' <summary>
+    ''' Changes the supplier, the sub-category and the grids of the selected model through the
+    ''' info dialog; the change applies to all the articles of the model.
+    ''' </summary>
+    Private Sub ChangeModelInfo()
+        Dim dr As C1DataRow = GetCurrentModelRow()
+        If dr Is Nothing Then Exit Sub
+        If SyvozaMessage.Show(My.Resources.TxtLaModificationDesCaracteristiquesDUnModeleSApplique, My.Resources.TitleModificationDeModele, _
+                              SyvozaMessageBoxButtons.OKCancel, MessageBoxIcon.Warning) <> Windows.Forms.DialogResult.OK Then Exit Sub
+
+        If frmModEdit Is Nothing Then
+            frmModEdit = New frmModInfo
+            frmModEdit.Initialize()
+        End If
+        frmModEdit.IDFourn = CInt(dr("idFourn"))
+        frmModEdit.IDSCat = CInt(dr("idSCat"))
+        frmModEdit.IDGriT = CInt(dr("idGri1"))
+        frmModEdit.HasLong = dr("idGri2") IsNot DBNull.Value
+        frmModEdit.IDGriL = If(frmModEdit.HasLong, CInt(dr("idGri2")), -1)
+        If tbIdCat.Value IsNot DBNull.Value Then frmModEdit.IDCat = CInt(tbIdCat.Value)
+
+        If frmModEdit.ShowDialog(lbModel.Text, False, False) = Windows.Forms.DialogResult.OK Then
+            editing = True
+            dr.BeginEdit()
+            dr("idFourn") = frmModEdit.IDFourn
+            dr("idSCat") = frmModEdit.IDSCat
+            dr("idGri1") = frmModEdit.IDGriT
+            dr("idGri2") = If(frmModEdit.HasLong, CObj(frmModEdit.IDGriL), DBNull.Value)
+            dr.EndEdit()
+            Try
+                DSModel.Update()
+                hasChanges = True
+            Catch ex As Exception
+                DSModel.RejectChanges()
+                editing = False
+                If Not cTools.ExceptionContains(ex, "IX_Model") Then Throw New cTools.SyvozaException(My.Resources.ErrorImpossibleDeValiderCeModele, ex)
+                SyvozaMessage.Show(My.Resources.ErrorCeNomDeModeleExisteDejaPourCeFournisseurDansCetteCategorie, My.Resources.TxtModeles, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
+            editing = False
+            ChangeMod()
+            LongChanged()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A model that articles use cannot be deleted: it can only be hidden.
+    ''' </summary>
+    Private Sub DeleteModel()
+        Dim dr As C1DataRow = GetCurrentModelRow()
+        If dr Is Nothing Then Exit Sub
+        If SqlUtils.ExecReturnProc("CountArtMod", "idMod", GetCurrentModelId(), "cntArt", 0) <> 0 Then
+            SyvozaMessage.Show(My.Resources.TxtDesArticlesUtilisentCeModeleLeModeleNePeutEtreEffacer, My.Resources.TxtSiLesStocksSontA0LeModelePeutEtreMasqueDansLaFenetre, _
+                               My.Resources.TitleEffacementDeModele, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
+        If SyvozaMessage.Show(lbModel.Text, My.Resources.TitleEffacementDeModele, SyvozaMessageBoxButtons.YesNo, MessageBoxIcon.Question) <> Windows.Forms.DialogResult.Yes Then Exit Sub
+        dr.Delete()
+        DSModel.Update()
+        hasChanges = True
+        If dvModel.Count = 0 Then EnableButtons(False)
+    End Sub
+#End Region
+
 #Region "Images"
     Private Sub RefreshPicture()
         ' The previous bitmap is disposed before loading another one, which also releases its
         ' file.
         If Not myImage Is Nothing Then myImage.Dispose()
         Try
-            myImage = New Bitmap(ImageDirectory & "\" & tbPhotoFile.Value)
+            myImage = New Bitmap(ImageDirectory & "\" & CStr(tbPhotoFile.Value))
             pbImage.Image = myImage
             erp.SetError(tbPhotoFile, "")
         Catch ex As Exception

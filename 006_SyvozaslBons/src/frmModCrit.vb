@@ -60,6 +60,22 @@ Public Class frmModCrit
     End Function
 
     ''' <summary>
+    ''' Reads (id, name) pairs: the query returns the id in column 0 and the name in column 1.
+    ''' </summary>
+    Private Shared Function GetListOfListItemFromDB(ByVal request As String) As List(Of ListItem)
+        Dim l As New List(Of ListItem)
+        Using cx As New SqlClient.SqlConnection(gDBConfigMgr.cxString)
+            cx.Open()
+            Using cmd As New SqlClient.SqlCommand(request, cx), rd As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                While rd.Read()
+                    l.Add(New ListItem(rd.GetString(1), rd.GetInt32(0)))
+                End While
+            End Using
+        End Using
+        Return l
+    End Function
+
+    ''' <summary>
     ''' Joins the model's criteria with ";" for callers in list mode.
     ''' </summary>
     Public ReadOnly Property CriteresStr() As String

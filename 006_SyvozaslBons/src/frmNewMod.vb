@@ -49,13 +49,13 @@ Public Class frmNewMod
 
     Private Sub ChangeCrit()
         Using frmCrit As New frmModCrit
-            frmCrit.ModCritList = modCritList
+            Dim critList As List(Of ListItem) = (From c As cListItem In modCritList Select New ListItem(c.Value, c.ID)).ToList()
 
             ' On Cancel the current criteria and label stay unchanged.
-            If frmCrit.ShowDialog(-1, tbMod.Text) = Windows.Forms.DialogResult.OK Then
+            If frmCrit.ShowDialog(tbMod.Text, critList) = Windows.Forms.DialogResult.OK Then
                 modCritList.Clear()
-                modCritList.AddRange(frmCrit.ModCritList)
-                lblCrit.Text = frmCrit.ModCritStr
+                modCritList.AddRange((From c In critList Select New cListItem(c.Value, c.ID)).ToList())
+                lblCrit.Text = frmCrit.CriteresStr
             End If
         End Using
     End Sub

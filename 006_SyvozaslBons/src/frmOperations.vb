@@ -358,4 +358,34 @@ Partial Public Class frmOperations
                 New ListItem("Autres", slBase.TypeOperation.saoperNone)
                 }
 
+    ''' <summary>
+    ''' Writes the articles and quantities of the checked inventories to a file in the
+    ''' inventory format of the station (or of the global options).
+    ''' </summary>
+    Private Sub ExportInvent()
+        Dim artTable As New SortedList
+
+        For Each r As Row In CheckedRows()
+            If r(colDef.typeOp) Is Nothing OrElse CInt(r(colDef.typeOp)) <> slBase.TypeOperation.saInvent Then Continue For
+            Using p As New cProcExec("InventGetLog")
+                p.AddParam("idLog", CInt(r(colDef.idOperation)))
+                Using dr As SqlClient.SqlDataReader = p.ExecReader()
+                    While dr.Read()
+                        ' Reader columns: 0 article id, 1 quantity. An article in several
+                        ' inventories adds up.
+                        Dim idArt As Long = dr.GetInt64(0)
+                        artTable(idArt) = CInt(If(artTable.Contains(idArt), artTable(idArt), 0)) + CInt(dr.GetDecimal(1))
+                    End While
+                End Using
+            End Using
+        Next
+        If artTable.Count = 0 Then
+            SyvozaMessage.Show(My.Resources.TxtAucunBonNAEteSelectionnePourCetteOperation, My.Resources.ExportInventaires)
+            Exit Sub
+        End If
+        Using f As New cFormatInventaire
+            f.ExportTable(artTable)
+        End Using
+    End Sub
+
 End Class

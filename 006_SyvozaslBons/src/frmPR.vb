@@ -23,7 +23,7 @@ Public Class frmPR
 
         For i As Integer = 1 To 5
             tbList(i).Value = 0
-            If defs.gPrixReventeMgr.FormuleRevente(i).Dependency = 0 Then
+            If slCommun.defs.gPrixReventeMgr.FormuleRevente(i).Dependency = 0 Then
                 lastTextBox = tbList(i)
             Else
                 tbList(i).Enabled = False

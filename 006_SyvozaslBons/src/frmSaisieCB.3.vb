@@ -14,15 +14,9 @@ Partial Public Class frmSaisieCB
     Dim printCanceled As Boolean = False
     Dim updateStockColis As Integer = 0 '-1 si sortie, +1 si arrivée
     Dim typeDeBon As TypeBon
-    Public SuccessfullySaved As Boolean
-    Public TotalBon As Double
-    Public QteBon As Decimal
-    Public IdBon As Int32
     Dim stocksUpdated As Boolean = False
     Dim statsUpdated As Boolean = False
     Private lstColis As New Dictionary(Of Int64, Int32)
-
-    Private Property CodeFileName As String = Nothing
 
 
     Public Sub New()
@@ -252,7 +246,7 @@ case2:
         tbRemise.Visible = typeDeBon = TypeBon.BonCommande OrElse typeDeBon = TypeBon.BonLiv OrElse ClientMode
         lblRemise.Visible = tbRemise.Visible
         UcModeRetrocession1.Visible = (RetroMode OrElse ClientMode) AndAlso MyPoste.IsCentral
-        lblFournArt.Visible = Not slCommun.Utils.IsTypeBonFournisseur(typeDeBon) And slCommun.Utils.CanShowFourn()
+        lblFournArt.Visible = Not Utils.IsTypeBonFournisseur(typeDeBon) And slCommun.Utils.CanShowFourn()
         lblFournArtT.Visible = Me.lblFournArt.Visible
         lblStockDest.Visible = RetroMode
         lblStockDestT.Visible = lblStockDest.Visible

@@ -196,7 +196,7 @@ Partial Public Class frmSaisieCB
                     If Not readingFile Then
                         ' The PR number comes from the enum position: PR3 gives 3 - 1 + 1 = 3.
                         Dim numPR As Integer = UcModeRetrocession1.SelectedTypeRetro - TypeRetro.trPR1 + 1
-                        If SyvozaMessage.Show(String.Format(My.Resources.TxtFormatLePrixDeRevente0DeLArticle1NEstPasDefini, numPR, currentIdArt), My.Resources.TxtVoulezVousLeDefinirMaintenant, My.Resources.TitleSaisieDeCodes, SyvozaMessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes AndAlso EnterDoubleNumber(String.Format(My.Resources.TxtFormatPrixDeRevente0, numPR), prixRetro) Then
+                        If SyvozaMessage.Show(String.Format(My.Resources.TxtFormatLePrixDeRevente0DeLArticle1NEstPasDefini, numPR, currentIdArt), My.Resources.TxtVoulezVousLeDefinirMaintenant, My.Resources.TitleSaisieDeCodes, SyvozaMessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes AndAlso EnterDecimalNumber(String.Format(My.Resources.TxtFormatPrixDeRevente0, numPR), prixRetro) Then
                             Using prPVR As New cProcExec("UpdatePVR")
                                 prPVR.AddParam("idArt", currentIdArt)
                                 prPVR.AddParam("numPR", numPR)

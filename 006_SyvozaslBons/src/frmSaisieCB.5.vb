@@ -41,7 +41,7 @@ Partial Public Class frmSaisieCB
 
             Using frm As New frmCombo
                 ' A cancelled selection adds nothing.
-                If frm.ShowDialog(My.Resources.SélectionDuColis, listColis) = DialogResult.Cancel Then
+                If frm.ShowDialog(My.Resources.SélectionDuColis, listColis, "Value", "ID") = DialogResult.Cancel Then
                     Exit Sub
                 End If
                 If chkVarQtt.Checked Then

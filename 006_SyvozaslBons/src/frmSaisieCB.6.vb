@@ -221,14 +221,14 @@ Partial Public Class frmSaisieCB
                 ' stays.
                 If gGlobalOptions.AutoNumBC Then
                     tbNum.Text = CalculateNumBon(TypeNumerotationBon.BCPerso, IdMag)
-                    ExecSimpleProc("UpdateBC", "idBC", IdBon, "num", tbNum.Text)
+                    slCommun.SqlUtils.ExecSimpleProc("UpdateBC", "idBC", IdBon, "num", tbNum.Text)
                 End If
             Case typeBon.BCInterne
                 tbNum.Text = CalculateNumBon(TypeNumerotationBon.BCInterne, IdMag)
-                ExecSimpleProc("UpdateBC", "idBC", IdBon, "num", tbNum.Text)
+                slCommun.SqlUtils.ExecSimpleProc("UpdateBC", "idBC", IdBon, "num", tbNum.Text)
             Case typeBon.Retrocession
                 tbNum.Text = CalculateNumBon(TypeNumerotationBon.Retrocession, IdMag)
-                ExecSimpleProc("UpdateBC", "idBC", IdBon, "num", tbNum.Text)
+                slCommun.SqlUtils.ExecSimpleProc("UpdateBC", "idBC", IdBon, "num", tbNum.Text)
 
             Case Else
                 Select Case typeBL
@@ -262,9 +262,9 @@ Partial Public Class frmSaisieCB
 
     Private Sub SetNonTempStatus()
         If CommandeMode Then
-            ExecSimpleProc("UpdateBCStatusTempo", "idBC", IdBon)
+            slCommun.SqlUtils.ExecSimpleProc("UpdateBCStatusTempo", "idBC", IdBon)
         Else
-            ExecSimpleProc("UpdateBLStatusTempo", "idBL", IdBon)
+            slCommun.SqlUtils.ExecSimpleProc("UpdateBLStatusTempo", "idBL", IdBon)
         End If
     End Sub
 

@@ -216,7 +216,7 @@ Public Class frmSaisieColisArticle
 
 				Dim numBonSrt As String = CStr(Utils.CalculateNumBon(TypeNumerotationBon.ListeSortieStock, gIdDepot))
 
-				Dim newBon As New LivraisonRetour()
+				Dim newBon As New EBons.LivraisonRetour()
 				' A positive remainder is lost stock and goes out; a negative one is surplus and
 				' comes back in. The line quantity is always positive.
 				If qttReste > 0 Then
@@ -234,7 +234,7 @@ Public Class frmSaisieColisArticle
 				newBon.pointe = 1
 				newBon.comRetro = 1
 				newBon.totAtypique = 0
-				newBon.LigneLivrs.Add(New LigneLivr() With {.idArt = idArticle,
+				newBon.LigneLivrs.Add(New EBons.LigneLivr() With {.idArt = idArticle,
 				  .quantite = Math.Abs(qttReste),
 				  .prixAchat = prixAchat,
 				  .prixVente = prixVente,

@@ -31,7 +31,7 @@ Partial Public Class frmSelectCoul
         End Get
     End Property
 
-    Public ReadOnly Property Result(ByVal fullList As Boolean) As Hashtable
+    Default Public ReadOnly Property Result(ByVal fullList As Boolean) As Hashtable
         Get
             Dim iRow As Integer
             Dim ht As New Hashtable

@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 Imports System.Windows.Forms.Control
 Imports Syvoza.slBase
 Imports Syvoza.slTools
-Imports Syvoza.slCommun.cCategMonoArtMgr
+Imports Syvoza.slBons.cCategMonoArtMgr
 Imports Syvoza.slCommun.defs
 
 Public Class frmSelectModel

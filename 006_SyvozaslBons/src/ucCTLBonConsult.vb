@@ -32,7 +32,7 @@ Public Class ucCTLBonConsult
 
     Private ReadOnly Property SortieStock() As Boolean
         Get
-            Return slCommun.Utils.IsTypeBonSortieStock(typeDeBon)
+            Return Utils.IsTypeBonSortieStock(typeDeBon)
         End Get
     End Property
 
@@ -140,7 +140,7 @@ Public Class ucCTLBonConsult
         Me.idSource = idSource
         Me.idDest = idDest
     End Sub
-    Public Sub RefreshCtrl(ByRef isCTL As Boolean)
+    Public Sub RefreshCtrl(Optional ByRef isCTL As Boolean = False)
         RefreshControl(dvDetailLigneBon, isCTL)
     End Sub
     Private Overloads Sub RefreshControl(ByVal dv As C1DataView, ByRef isCTL As Boolean)
@@ -364,7 +364,7 @@ Public Class ucCTLBonConsult
                                                 ' supplier deliveries from the depot when PR is
                                                 ' enabled.
                                                 If (typeDeBon = TypeBon.TbConsignationAchat) OrElse (typeDeBon = TypeBon.TbSortieRepresentant) OrElse _
-                                                    (typeDeBon = TypeBon.TbLivraisonFourn AndAlso slCommun.Utils.CanUsePR AndAlso idSource = defs.gIdDepot) Then
+                                                    (typeDeBon = TypeBon.TbLivraisonFourn AndAlso Utils.CanUsePR AndAlso idSource = defs.gIdDepot) Then
                                                     dc.UpdateStatVFromLigneBL(CType(dvDetailLigneBon.Item(rowIndex).Item("id"), Long), qtt.qtt, qtt.pa * coefRemiseMarge)
                                                 End If
 
@@ -389,7 +389,7 @@ Public Class ucCTLBonConsult
                                                         ' In order mode the purchase price is set per model
                                                         ' and colour with key 0. Otherwise it is set per
                                                         ' article.
-                                                        If defs.gGlobalOptions.ModePAArt = ModeModifArticlePA.ArticleAlaCommande Then
+                                                        If slCommun.defs.gGlobalOptions.ModePAArt = ModeModifArticlePA.ArticleAlaCommande Then
                                                             dc.UpdatePACoul(0, CInt(dvDetailLigneBon.Item(rowIndex).Item("idMod")), CInt(dvDetailLigneBon.Item(rowIndex).Item("idCoul")), qtt.pa)
                                                         Else
                                                             dc.UpdatePACoul(ksEtiq, 0, 0, qtt.pa)
@@ -488,7 +488,7 @@ Public Class ucCTLBonConsult
             qtt = DirectCast(gridData(ListIndex, row - fixedRows, col - fixedCols), gridElemBonConsult)
             If slBase.Utils.IsBonCommande(typeDeBon) Then
                 If Not typeDeBon = TypeBon.TbDemandeDeCommande AndAlso _
-                   Not defs.gAdminOptMgr.HasRight(PosteAccess.AccesBonComValorises) Then
+                   Not slCommun.defs.gAdminOptMgr.HasRight(PosteAccess.AccesBonComValorises) Then
                     tmpQtt = CDec(fgDetail(row, col))
                     ' Without the priced-orders right (requests for order excepted), an order
                     ' cannot exceed available stock. The shortfall is added to MissingStock, the
@@ -513,7 +513,7 @@ Public Class ucCTLBonConsult
                 End If
             Else
                 ' With the priced-document right, any quantity is accepted without a stock check.
-                If defs.gAdminOptMgr.HasRight(PosteAccess.AccesBon_Valorise) Then
+                If slCommun.defs.gAdminOptMgr.HasRight(PosteAccess.AccesBon_Valorise) Then
                     qtt.qtt = CDec(fgDetail(row, col))
                 Else
                     Select Case typeDeBon

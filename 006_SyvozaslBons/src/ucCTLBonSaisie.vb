@@ -112,7 +112,7 @@ Public Class ucCTLBonSaisie
 
     Private ReadOnly Property ManagePR() As Boolean
         Get
-            Return modeVisu = ModeVisualisation.Creation AndAlso slCommun.Utils.CanUsePR() AndAlso slBase.defs.MyPoste.EnterPReventeOnNewArt
+            Return modeVisu = ModeVisualisation.Creation AndAlso Utils.CanUsePR() AndAlso slBase.defs.MyPoste.EnterPReventeOnNewArt
         End Get
     End Property
 
@@ -1165,7 +1165,7 @@ Public Class ucCTLBonSaisie
         If slCommun.defs.gGlobalOptions.UseEANFourn Then
             ' The placeholder code "NOUVEAU" plus the id is replaced only when a supplier code is
             ' entered.
-            Dim tmpEAN As String = slCommun.Utils.EnterEAN(nomCoul, CStr(Me.fgDetail(0, col)), NewArtMgr.NewEANList)
+            Dim tmpEAN As String = slCommun.Utils.EnterEAN(nomCoul, CStr(Me.fgDetail(0, col)), If(NewArtMgr.NewEANList Is Nothing, Nothing, New ArrayList(NewArtMgr.NewEANList)))
             If Not tmpEAN Is Nothing Then
                 newDetail.codeB_EAN = tmpEAN
                 NewArtMgr.AddEAN(tmpEAN)
@@ -1362,7 +1362,7 @@ Public Class ucCTLBonSaisie
     ''' <summary>
     ''' newval must convert to Double. what selects the field through gridElemBonSaisieEnum.
     ''' </summary>
-    Protected Overrides Sub ProcessCellHiddenChange(ByVal row As Integer, ByVal col As Integer, ByVal what As Integer, ByVal newval As Object)
+    Protected Overrides Sub ProcessCellHiddenChange(ByVal row As Integer, ByVal col As Integer, ByVal what As Integer, ByVal newval As Double)
 
         CType(Me.gridData(Me.ListIndex, row - Me.fixedRows, col - Me.fixedCols), gridElemBonSaisie).ChangeValue(CType(what, gridElemBonSaisieEnum), CDbl(newval))
 

@@ -339,7 +339,7 @@ Public Class ucCTLBonSaisieBLIG
     col = GetIndex(r, dataCol)
 
     If Me.isTree Then
-      line = line * (Me.nbElemCTL(ucCTLBon.dataDet) + 1) + 1 + Me.slMag.GetPosFromId(idDest)
+      line = line * (Me.nbElemCTL(dataDet) + 1) + 1 + Me.slMag.GetPosFromId(idDest)
     End If
 
     If line < 0 OrElse list < 0 OrElse col < 0 Then
@@ -382,7 +382,7 @@ Public Class ucCTLBonSaisieBLIG
 
     ' ReDim drops the previous contents. Cells with no stock row stay Nothing and show as empty
     ' in the sender row.
-    ReDim gridDataRetro(ListSize - 1, nbElemCTL(ucCTLBon.dataLigne) - 1, nbElemCTL(ucCTLBon.dataCol) - 1)
+    ReDim gridDataRetro(ListSize - 1, nbElemCTL(dataLigne) - 1, nbElemCTL(dataCol) - 1)
 
     For i As Integer = 0 To dvArtModRetro.Count - 1
       dvRow = dvArtModRetro.Item(i)
@@ -526,7 +526,7 @@ Public Class ucCTLBonSaisieBLIG
     End If
   End Sub
 
-  Protected Overloads Overrides Sub ProcessCellHiddenChange(ByVal row As Integer, ByVal col As Integer, ByVal what As Integer, ByVal newval As Object)
+  Protected Overloads Overrides Sub ProcessCellHiddenChange(ByVal row As Integer, ByVal col As Integer, ByVal what As Integer, ByVal newval As Double)
     Dim g As gridElemBonSaisie
     g = CType(gridData(ListIndex, row - fixedRows, col - fixedCols), gridElemBonSaisie)
     g.ChangeValue(CType(what, gridElemBonSaisieEnum), CDbl(newval))

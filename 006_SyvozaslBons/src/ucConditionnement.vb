@@ -3,8 +3,8 @@ Imports Syvoza.slCommun
 Imports Syvoza.slTools
 
 Public Class ucConditionnement
-    Private _colisDet As ColisDetail = Nothing
-    Private _colis As Coli = Nothing
+    Private _colisDet As EColis.ColisDetail = Nothing
+    Private _colis As EColis.Coli = Nothing
     Private _db As dcModelDataContext
     Private _typeColis As String = ""
     Private _idArt As Long = 0
@@ -55,11 +55,11 @@ Public Class ucConditionnement
             ' A pack is created only for a non-empty, non-zero quantity; otherwise nothing is
             ' saved.
             If tbQtt.Value IsNot DBNull.Value AndAlso CDbl(tbQtt.Value) <> 0 Then
-                _colisDet = New ColisDetail() With {.idArt = _idArt, .qtt = CType(tbQtt.Value, Decimal)}
+                _colisDet = New EColis.ColisDetail() With {.idArt = _idArt, .qtt = CType(tbQtt.Value, Decimal)}
                 _db.ColisDetails.InsertOnSubmit(_colisDet)
                 ' The new pack takes its id from the value CreateArticleBidon leaves in idBidon.
                 _db.CreateArticleBidon(idBidon)
-                _colis = New Coli() With {.id = idBidon, .qtt = 0, .pv = pv, .grille = _typeColis}
+                _colis = New EColis.Coli() With {.id = idBidon, .qtt = 0, .pv = pv, .grille = _typeColis}
                 _colisDet.Coli = _colis
 
                 If String.IsNullOrEmpty(tbNom.Text) Then

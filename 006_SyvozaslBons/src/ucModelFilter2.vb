@@ -103,7 +103,7 @@ Public Class ucModelFilter2
     <System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
     Public ReadOnly Property IsMonoArt() As Boolean
         Get
-            Return slCommun.defs.gCategMonoArtMgr.IsCatMonoArt(idCurrentCat)
+            Return defs.gCategMonoArtMgr.IsCatMonoArt(idCurrentCat)
         End Get
     End Property
 

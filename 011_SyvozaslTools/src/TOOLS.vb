@@ -526,6 +526,22 @@ Public NotInheritable Class cTools
         Return Nothing
     End Function
 
+    ''' <summary>
+    ''' The dialog starts in initialDir (the application folder when empty) with fileName proposed.
+    ''' </summary>
+    Public Shared Function GetSaveFileName(ByVal filter As String, ByVal title As String, ByVal initialDir As String, ByVal fileName As String) As String
+        Using dlg As New SaveFileDialog
+            dlg.InitialDirectory = If(String.IsNullOrEmpty(initialDir), Application.StartupPath, initialDir)
+            dlg.Filter = filter
+            dlg.Title = title
+            dlg.FileName = fileName
+            If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
+                Return dlg.FileName
+            End If
+        End Using
+        Return Nothing
+    End Function
+
     Public Shared Function GetSaveFileName(ByVal title As String) As String
         Return GetSaveFileName("Tous les fichiers|*.*", title)
     End Function
@@ -610,6 +626,11 @@ Public NotInheritable Class cTools
         smContains
         LIKE_ANY = smContains
         containing = smContains
+        ' The names that 006 gives these modes
+        Contains = smContains
+        BeginContains = smContains
+        LeadingWildcard = smContains
+        smAll = smContains
     End Enum
 
     ''' <summary>
@@ -619,6 +640,15 @@ Public NotInheritable Class cTools
     Public Shared Function PrepareDataviewLikeSearch(ByVal field As String, ByVal mode As SearchMode, ByVal value As String) As String
         Dim v As String = Regex.Replace(value, "[\[\]\*%]", "[$0]").Replace("'", "''")
         Return String.Format("{0} LIKE '{1}{2}*'", field, If(mode = SearchMode.smContains, "*", ""), v)
+    End Function
+
+    ''' <summary>
+    ''' Filtre SQL "champ LIKE 'texte%'" (ou '%texte%'): les quotes du texte saisi sont doublées et
+    ''' les caractères spéciaux du LIKE ([, %, _) mis entre crochets.
+    ''' </summary>
+    Public Shared Function PrepareSQLLikeSearch(ByVal field As String, ByVal mode As SearchMode, ByVal value As String) As String
+        Dim v As String = Regex.Replace(value, "[\[%_]", "[$0]").Replace("'", "''")
+        Return String.Format("{0} LIKE '{1}{2}%'", field, If(mode = SearchMode.smContains, "%", ""), v)
     End Function
 
     ''' <summary>Saisie d'une date (frmEnterDate): Faux si l'utilisateur annule, result inchangé.</summary>

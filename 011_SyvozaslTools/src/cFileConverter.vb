@@ -84,6 +84,22 @@ Public Class cFileConverter
         StartTransform("AddToDict", dict, format)
     End Sub
 
+    ''' <summary>
+    ''' With addToValueIfExists, a key read again adds its value to the stored one (AddToDict3).
+    ''' </summary>
+    Public addToValueIfExists As Boolean
+
+    Public Sub ProcessOutput(ByRef dict As Dictionary(Of String, Decimal), format() As String)
+        StartTransform("AddToDict3", dict, format)
+    End Sub
+
+    Public Sub AddToDict3(ByVal dict As Dictionary(Of String, Decimal), ByVal format() As String)
+        Dim key As String = itemList(format(0)).value
+        Dim v As Decimal = CDec(itemList(format(1)).value)
+        If addToValueIfExists AndAlso dict.ContainsKey(key) Then v += dict(key)
+        dict(key) = v
+    End Sub
+
     Public Sub ProcessOutput(ByRef dict As Dictionary(Of Long, Integer), format() As String)
         StartTransform("AddToDict2", dict, format)
     End Sub

@@ -4,6 +4,7 @@ Imports System.Text
 ''' Collects values with a separator after each one, and Build removes the last separator.
 ''' </summary>
 Public Class cStringSeparator
+    Implements IDisposable
     Private strList As New StringBuilder
     Private separator As String
     Private _count As Integer = 0
@@ -26,6 +27,18 @@ Public Class cStringSeparator
         strList.Append(initialValue)
     End Sub
 
+
+    ''' <summary>
+    ''' Adds the text of each item.
+    ''' </summary>
+    Public Sub AddElementsFromValue(ByVal items As IEnumerable(Of ListItem))
+        For Each i As ListItem In items
+            AddElement(i.Value)
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
 
     Public Sub AddElement(ByVal value As Object)
         AddElement(value.ToString)

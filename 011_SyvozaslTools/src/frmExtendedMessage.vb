@@ -11,6 +11,9 @@ Partial Public Class frmExtendedMessage
         Information = 2
         Title = 3
         Trace = 4
+        ' The names that 006 gives the levels
+        Erreur = Fatal
+        Warning = Attention
     End Enum
 #End Region
 #Region "Champs"

@@ -1442,6 +1442,28 @@ Namespace C1.Win.C1FlexGrid
 			End Get
 		End Property
 
+		''' <summary>
+		''' The column layout that the designer keeps in the form's resources:
+		''' "count,fixedCols,...,Columns:0{Caption:"Code";}" followed by one such entry per column.
+		''' It sets the number of columns, the fixed ones and the captions given.
+		''' </summary>
+		Public Property ColumnInfo As String
+			Get
+				Return _columnInfo
+			End Get
+			Set(ByVal value As String)
+				_columnInfo = value
+				Dim head As String() = value.Split(","c)
+				Cols.Count = CInt(head(0))
+				Cols.Fixed = CInt(head(1))
+				For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(value, "(\d+)\{([^}]*)\}")
+					Dim cap As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(m.Groups(2).Value, "Caption:""([^""]*)""")
+					If cap.Success Then Cols(CInt(m.Groups(1).Value)).Caption = cap.Groups(1).Value
+				Next
+			End Set
+		End Property
+		Private _columnInfo As String = ""
+
 		''' <summary>The styles as text, Name{Key:Value;...} separated by tabs.</summary>
 		Public Property StyleInfo As String
 			Get

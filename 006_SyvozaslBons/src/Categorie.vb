@@ -1,0 +1,66 @@
+Imports System.Data.Linq
+Imports System.Data.Linq.Mapping
+Imports System.ComponentModel
+
+''' <summary>
+''' A product category (dbo.Categorie).
+''' </summary>
+<Table(Name:="dbo.Categorie")>  _
+Public Class Categorie
+    Implements INotifyPropertyChanging, INotifyPropertyChanged
+    
+    Private Shared emptyChangingEventArgs As PropertyChangingEventArgs = New PropertyChangingEventArgs(String.Empty)
+    
+    Private _id As Integer
+    
+    Private _nom As String
+    
+    Public Sub New()
+        MyBase.New
+    End Sub
+    
+    <Column(Storage:="_id", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=true, IsDbGenerated:=true)>  _
+    Public Property id() As Integer
+        Get
+            Return Me._id
+        End Get
+        Set
+            If ((Me._id = value)  _
+                        = false) Then
+                Me.SendPropertyChanging
+                Me._id = value
+                Me.SendPropertyChanged("id")
+            End If
+        End Set
+    End Property
+    
+    <Column(Storage:="_nom", DbType:="VarChar(50) NOT NULL", CanBeNull:=false)>  _
+    Public Property nom() As String
+        Get
+            Return Me._nom
+        End Get
+        Set
+            If (String.Equals(Me._nom, value) = false) Then
+                Me.SendPropertyChanging
+                Me._nom = value
+                Me.SendPropertyChanged("nom")
+            End If
+        End Set
+    End Property
+    
+    Public Event PropertyChanging As PropertyChangingEventHandler Implements INotifyPropertyChanging.PropertyChanging
+    
+    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
+    
+    Protected Overridable Sub SendPropertyChanging
+        If (Not (Me.PropertyChangingEvent) Is Nothing) Then
+            RaiseEvent PropertyChanging(Me, emptyChangingEventArgs)
+        End If
+    End Sub
+    
+    Protected Overridable Sub SendPropertyChanged(ByVal propertyName As [String])
+        If (Not (Me.PropertyChangedEvent) Is Nothing) Then
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
+        End If
+    End Sub
+End Class
