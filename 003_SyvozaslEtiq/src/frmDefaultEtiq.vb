@@ -185,7 +185,6 @@ Public Class frmDefaultEtiq
                 Case typeEtiqEnum.fidel
                     MyPoste.DefaultFidelEtiq = CInt(lstFormat.SelectedValue)
             End Select
-            validated = True
             Me.DialogResult = Windows.Forms.DialogResult.OK
         ElseIf UcPrinterPort1.CheckPort Then
             MyPoste.ProductEtiqFileFormatPort = UcPrinterPort1.PortName
@@ -193,21 +192,10 @@ Public Class frmDefaultEtiq
             MyPoste.TypeFormatEtiqProduct = TypeFormatEtiq.file
             ' Stores the full path (LongName), which is the list's value member.
             MyPoste.DefaultProductEtiqFileFormat = CStr(lstFormat.SelectedValue)
-            validated = True
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Else
             Me.DialogResult = Windows.Forms.DialogResult.None
         End If
-    End Sub
-
-    Private validated As Boolean
-
-    ''' <summary>
-    ''' Under Mono, btOK's DialogResult closes the dialog before btOK_Click has checked the port,
-    ''' so that close waits for ValidateForm.
-    ''' </summary>
-    Private Sub frmDefaultEtiq_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
-        If Me.DialogResult = DialogResult.OK AndAlso Not validated Then e.Cancel = True
     End Sub
 
     Private Sub btOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btOK.Click

@@ -62,7 +62,6 @@ Public Class frmEtiqArtSelection
     ''' </summary>
     Private Sub ValidateForm()
         If CheckResult() Then
-            validated = True
             Me.DialogResult = DialogResult.OK
         Else
             Me.DialogResult = DialogResult.None
@@ -136,16 +135,6 @@ Public Class frmEtiqArtSelection
 
     Private Sub rbRange_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbRange.CheckedChanged
         ChangeSelection()
-    End Sub
-
-    Private validated As Boolean
-
-    ''' <summary>
-    ''' Under Mono, btOK's DialogResult closes the dialog before btOK_Click has checked the entry,
-    ''' so that close waits for ValidateForm.
-    ''' </summary>
-    Private Sub frmEtiqArtSelection_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
-        If Me.DialogResult = DialogResult.OK AndAlso Not validated Then e.Cancel = True
     End Sub
 
     Private Sub btOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btOK.Click

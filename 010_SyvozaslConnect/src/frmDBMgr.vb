@@ -47,12 +47,4 @@ Public Class frmDBMgr
         tr.TraceFunctionExit()
 
     End Sub
-
-    ''' <summary>
-    ''' Under Mono, btOK's DialogResult closes the dialog before btOK_Click runs, so the close is
-    ''' refused here as well while a field is empty.
-    ''' </summary>
-    Private Sub frmDBMgr_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
-        If Me.DialogResult = Windows.Forms.DialogResult.OK AndAlso (tbServerName.Text.Length = 0 Or tbDBName.Text.Length = 0) Then e.Cancel = True
-    End Sub
 End Class
