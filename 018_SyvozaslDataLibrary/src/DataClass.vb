@@ -69,6 +69,7 @@ Public Class DataClass
         {"FournMagCom", "|id|id:I raison_sociale:S remise:D marge:D type_arrondi:I unite_arrondi:D formule_arrondi:S"},
         {"FournMagSimple", "|id|id:I raison_sociale:S type:I remise:D"},
         {"FournSCat", "||idFourn:I idCat:I idSCat:I nomSCat:S visible:I"},
+        {"Grille", "|id|id:I nom:S"},
         {"InventRechArt", "|idArt,idMag|idArt:L idMag:I idMod:I fourn:S nomMod:S cat:S SCat:S couleur:S taille:S longueur:S stoTheo:D stoInv:D prixAchatMoy:D dernierPA:D prixVente:D"},
         {"InventRechStock", "||idMod:I fourn:S nomMod:S cat:S SCat:S qtt:D PAM:D PAT:D PVM:D"},
         {"LigneCom", "|+id|id:I idCom:I idArt:L quantiteCom:D quantiteRest:D prixAchat:D prixAchatExpediteur:D prixVente:D ~_idMod:I ~_txTVA:D"},
@@ -82,7 +83,7 @@ Public Class DataClass
         {"Message", "|+id|id:I idPosteSend:I idPrevMessage:I dateMsg:T title:S message:S lu:B"},
         {"ModelCrit", "|id|id:I nom:S idFourn:I idCat:I idSCat:I crit:S nomFourn:S nomCat:S nomSCat:S observations:S"},
         {"ModelCritSimple", "|id|id:I nom:S idFourn:I idCat:I idSCat:I Crit:S visible:I"},
-        {"Model", "|+id|id:I nom:S idFourn:I idSCat:I idGri1:I idGri2:I observations:S visible:B PA:D PV:D poids:D volume:D"},
+        {"Model", "|+id|id:I nom:S idFourn:I idSCat:I idGri1:I idGri2:I observations:S visible:B PA:D PV:D poids:D volume:D unite:I imageFile:S"},
         {"ModGam", "||idFourn:I idMod:I idGam:I nomGam:S"},
         {"OptCompta", "|idMag,nomCompte|idMag:I nomCompte:S numCompte:S"},
         {"Poste", "|id|id:I idMag:I description:S assigned:I ~sel:B"},
@@ -113,10 +114,12 @@ Public Class DataClass
         {"ZoomLigneBL", ZoomLigne},
         {"ZoomLigneBLCom", ZoomLigne},
         {"ZoomStock", "|idArt,idMag|idArt:L idMag:I idMod:I idCoul:I idTail:I idLong:I codeB_EAN:S couleur:S taille:S longueur:S qtt:D PAM:D dernierPA:D PV:D PVSolde:D"},
+        {"_FournMagSimple", "FournMagSimple|id|id:I raison_sociale:S"},
         {"_VenteDiff", "|id|id:I codeB:S dateVente:T nomClient:S qte:D pVendu:D vendeurId:I vendeurStr:S"}
     }
 
-    ' DataSetDef: its table views, parents before children; then its relations "parent.field child.field".
+    ' DataSetDef: its table views, parents before children; then its relations "parent.field child.field",
+    ' each named "parent - child" ("_1" added to a second one between the same table views).
     Private Shared ReadOnly DataSetDefs As New Dictionary(Of String, String) From {
         {"DSArtSpePrint", "ArtSpePrintList EtiqPrintList FidelPrintList"},
         {"DSArtSpecial", "ArticleSpecial"},
@@ -148,7 +151,7 @@ Public Class DataClass
         {"DSMagSel", "magSel magSel_Mag|magSel.id magSel_Mag.idSel"},
         {"DSMail", "Mail"},
         {"DSMessage", "Poste Message"},
-        {"DSMod", "Model"},
+        {"DSMod", "Model SousCategorie Categorie Grille _FournMagSimple|SousCategorie.id Model.idSCat|Categorie.id SousCategorie.idCat|Grille.id Model.idGri1|Grille.id Model.idGri2|_FournMagSimple.id Model.idFourn"},
         {"DSModBonFilter", "FournCat FournSCat FournCrit ModelCrit ModGam"},
         {"DSModCTL", "CTModCoul CTModTail CTModLong"},
         {"DSModFilter", "FournMagSimple Categorie SousCategorie Critere ModelCritSimple"},
@@ -179,11 +182,13 @@ Public Class DataClass
         For Each tv As String In def(0).Split(" "c)
             ds.Tables.Add(NewTable(tv))
         Next
-        If def.Length > 1 Then
-            Dim parent As String() = def(1).Split(" "c)(0).Split("."c)
-            Dim child As String() = def(1).Split(" "c)(1).Split("."c)
-            ds.Relations.Add(parent(0) & "_" & child(0), ds.Tables(parent(0)).Columns(parent(1)), ds.Tables(child(0)).Columns(child(1)), False)
-        End If
+        For r As Integer = 1 To def.Length - 1
+            Dim parent As String() = def(r).Split(" "c)(0).Split("."c)
+            Dim child As String() = def(r).Split(" "c)(1).Split("."c)
+            Dim relName As String = parent(0) & " - " & child(0)
+            If ds.Relations.Contains(relName) Then relName &= "_1"
+            ds.Relations.Add(relName, ds.Tables(parent(0)).Columns(parent(1)), ds.Tables(child(0)).Columns(child(1)), False)
+        Next
         Return ds
     End Function
 

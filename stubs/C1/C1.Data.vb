@@ -14,6 +14,8 @@
 ' "Local" in its ExtendedProperties is the client's only: neither read nor written.
 ' C1DataView shows one table, filtered and sorted through a System.Data.DataView, as a list that
 ' grids, lists and bindings read (IBindingList/ITypedList); its items are SimpleTableRow.
+' Bound to as a whole (IListSource), a C1DataSet lists each table view as "_Name", its IsDefault
+' C1DataView; an item of a view lists each relation "parent - child" of it as its parent row.
 Imports System.Data
 Imports System.Data.SqlClient
 Imports System.Globalization
@@ -115,7 +117,7 @@ Namespace C1.Data
 	<DefaultEvent("BeforeFill")>
 	Public Class C1DataSet
 		Inherits Component
-		Implements ISupportInitialize
+		Implements ISupportInitialize, IListSource
 
 		Private _data As DataSet
 		Private _schemaType As Type
@@ -211,6 +213,55 @@ Namespace C1.Data
 				Return _schemaType
 			End Get
 		End Property
+
+		' Bindings to the dataset name a table view "_Name": its default C1DataView (IsDefault).
+		Friend ReadOnly DefaultViews As New Dictionary(Of String, C1DataView)
+
+		Private ReadOnly Property ContainsListCollection() As Boolean Implements IListSource.ContainsListCollection
+			Get
+				Return True
+			End Get
+		End Property
+
+		Private Function GetList() As IList Implements IListSource.GetList
+			Return New ViewList(Me)
+		End Function
+
+		Friend Function DefaultView(ByVal name As String) As C1DataView
+			If Not DefaultViews.ContainsKey(name) Then DefaultViews(name) = New C1DataView With {.DataSet = Me, .TableViewName = name}
+			Return DefaultViews(name)
+		End Function
+
+		''' <summary>The dataset as bindings see it: one item whose properties are its table views.</summary>
+		Private Class ViewList
+			Inherits ArrayList
+			Implements ITypedList
+
+			Private ReadOnly _ds As C1DataSet
+
+			Public Sub New(ByVal ds As C1DataSet)
+				_ds = ds
+				Add(ds)
+			End Sub
+
+			Public Function GetItemProperties(ByVal listAccessors As PropertyDescriptor()) As PropertyDescriptorCollection Implements ITypedList.GetItemProperties
+				If listAccessors IsNot Nothing AndAlso listAccessors.Length > 0 Then
+					Return _ds.DefaultView(listAccessors(0).Name.Substring(1)).GetItemProperties(listAccessors.Skip(1).ToArray())
+				End If
+				Dim props As New List(Of PropertyDescriptor)
+				If _ds.Data IsNot Nothing Then
+					For Each t As DataTable In _ds.Data.Tables
+						Dim name As String = t.TableName
+						props.Add(New ListDescriptor("_" & name, GetType(C1DataSet), Function(o) _ds.DefaultView(name)))
+					Next
+				End If
+				Return New PropertyDescriptorCollection(props.ToArray())
+			End Function
+
+			Public Function GetListName(ByVal listAccessors As PropertyDescriptor()) As String Implements ITypedList.GetListName
+				Return _ds.DataSetDef
+			End Function
+		End Class
 
 		Friend Function Table(ByVal name As String) As DataTable
 			If Data Is Nothing OrElse String.IsNullOrEmpty(name) Then Return Nothing
@@ -882,6 +933,7 @@ Namespace C1.Data
 		End Sub
 
 		Public Sub EndInit() Implements ISupportInitialize.EndInit
+			If IsDefault AndAlso _ds IsNot Nothing Then _ds.DefaultViews(ViewName) = Me
 			HookCurrency()
 		End Sub
 
@@ -1053,10 +1105,18 @@ Namespace C1.Data
 		End Sub
 
 		Public Function GetItemProperties(ByVal listAccessors As PropertyDescriptor()) As PropertyDescriptorCollection Implements ITypedList.GetItemProperties
+			If listAccessors IsNot Nothing AndAlso listAccessors.Length > 0 Then
+				Return ParentView(View.Table.ParentRelations(listAccessors(0).Name), Nothing).GetItemProperties(listAccessors.Skip(1).ToArray())
+			End If
 			Dim props As New List(Of PropertyDescriptor)
 			If View IsNot Nothing Then
 				For Each col As DataColumn In View.Table.Columns
 					props.Add(New FieldDescriptor(Me, col))
+				Next
+				' A relation "parent - child" of a child view lists the parent row of each item.
+				For Each rel As DataRelation In View.Table.ParentRelations
+					Dim r As DataRelation = rel
+					props.Add(New ListDescriptor(rel.RelationName, GetType(SimpleTableRow), Function(o) ParentView(r, CType(o, SimpleTableRow))))
 				Next
 			End If
 			Return New PropertyDescriptorCollection(props.ToArray())
@@ -1064,6 +1124,16 @@ Namespace C1.Data
 
 		Public Function GetListName(ByVal listAccessors As PropertyDescriptor()) As String Implements ITypedList.GetListName
 			Return ViewName
+		End Function
+
+		''' <summary>The parent table view of the relation, limited to the parent of the item.</summary>
+		Private Function ParentView(ByVal rel As DataRelation, ByVal item As SimpleTableRow) As C1DataView
+			Dim v As New C1DataView With {.DataSet = _ds, .TableViewName = rel.ParentTable.TableName, .ReadOnly = True}
+			If item IsNot Nothing Then
+				Dim value As Object = item.DataRow.Row(rel.ChildColumns(0))
+				v.RowFilter = String.Format(CultureInfo.InvariantCulture, "[{0}] = {1}", rel.ParentColumns(0).ColumnName, If(value Is DBNull.Value, "NULL", value))
+			End If
+			Return v
 		End Function
 
 		''' <summary>A field of the view's items, read and written through their row.</summary>
@@ -1119,4 +1189,54 @@ Namespace C1.Data
 		End Class
 	End Class
 
+
+	''' <summary>A property of a list item that is itself a list: a table view or a relation.</summary>
+	Friend Class ListDescriptor
+		Inherits PropertyDescriptor
+
+		Private ReadOnly _componentType As Type
+		Private ReadOnly _getList As Func(Of Object, C1DataView)
+
+		Public Sub New(ByVal name As String, ByVal componentType As Type, ByVal getList As Func(Of Object, C1DataView))
+			MyBase.New(name, Nothing)
+			_componentType = componentType
+			_getList = getList
+		End Sub
+
+		Public Overrides ReadOnly Property ComponentType() As Type
+			Get
+				Return _componentType
+			End Get
+		End Property
+
+		Public Overrides ReadOnly Property PropertyType() As Type
+			Get
+				Return GetType(C1DataView)
+			End Get
+		End Property
+
+		Public Overrides ReadOnly Property IsReadOnly() As Boolean
+			Get
+				Return True
+			End Get
+		End Property
+
+		Public Overrides Function GetValue(ByVal component As Object) As Object
+			Return _getList(component)
+		End Function
+
+		Public Overrides Sub SetValue(ByVal component As Object, ByVal value As Object)
+		End Sub
+
+		Public Overrides Function CanResetValue(ByVal component As Object) As Boolean
+			Return False
+		End Function
+
+		Public Overrides Sub ResetValue(ByVal component As Object)
+		End Sub
+
+		Public Overrides Function ShouldSerializeValue(ByVal component As Object) As Boolean
+			Return False
+		End Function
+	End Class
 End Namespace

@@ -589,6 +589,8 @@ Namespace C1.Win.C1Input
 		<Bindable(True), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
 		Public Property Value As Object
 			Get
+				' A number label not yet given a value reads as 0, as its callers cast it.
+				If _value Is DBNull.Value AndAlso DataType IsNot Nothing AndAlso DataType.IsValueType Then Return Activator.CreateInstance(DataType)
 				Return _value
 			End Get
 			Set(ByVal v As Object)

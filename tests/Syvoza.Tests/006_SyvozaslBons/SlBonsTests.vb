@@ -136,6 +136,37 @@ Namespace SyvozaslBons
             End Using
         End Sub
 
+        <Fact>
+        Public Sub StockCreationByCode_OpensThroughItsEntryPointWithoutServer()
+            ' the till's menu at a shop's station whose user level may enter stock
+            MyPoste.posteInfo.m_idMag = 2
+            Syvoza.slCommun.defs.gGlobalOptions = New Syvoza.slCommun.cGlobalOptions()
+            gAccessRights.ForceUserLevel()
+            gAccessRights.RightsTable(gAccessRights.GetLevel) = UserAccess.Stocks
+            Try
+                Using f As New frmSaisieCB
+                    Dim shownText As String = Nothing
+                    AddHandler f.Shown, Sub()
+                                            shownText = f.Text
+                                            f.Close()
+                                        End Sub
+                    Assert.Equal(DialogResult.Cancel, f.ShowDialog(TypeBon.BonStockDiff))
+                    Assert.Equal("Saisie de Bon de création de stock", shownText)
+                End Using
+            Finally
+                MyPoste.posteInfo.m_idMag = 0
+                gAccessRights.RightsTable.Remove(gAccessRights.GetLevel)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub OrderEntry_DiscountBeforeAnyLineLeavesTotalsAlone()
+            Using f As New frmCommande
+                Invoke(f, "UpdateRemise")
+                Assert.Equal(0.0, CDbl(Member(Of C1.Win.C1Input.C1Label)(f, "lblTotal").Value))
+            End Using
+        End Sub
+
         ' ---- Rules ----
 
         <Fact>
