@@ -183,7 +183,7 @@ Public Class cCaisseBackup : Inherits cBaseCaisseBackup : Implements IDisposable
                     art.model = CStr(vwArticle.Item(i)("nomMod"))
                     art.categ = CStr(vwArticle.Item(i)("nomCat"))
                     art.designation = CStr(vwArticle.Item(i)("designation"))
-                    art.tva = Utils.GetTVALocale(CDbl(vwArticle.Item(i)("tva")))
+                    art.tva = slCaisse.Utils.GetTVALocale(CDbl(vwArticle.Item(i)("tva")))
 
                     ' If an idArt or EAN is already present, the first entry is kept and later
                     ' rows with the same key are skipped.

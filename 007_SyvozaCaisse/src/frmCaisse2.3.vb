@@ -27,7 +27,7 @@ Partial Public Class frmCaisse2
         defs.caisseOptMgr = New cCaisseOptMgr
         defs.caisseOptMgr.LoadOptions()
 
-        defs.gDateShortcutMgr.Initialize()
+        slCommun.defs.gDateShortcutMgr.Initialize()
 
         mnuClotureServiceHC.Visible = False
 
@@ -58,7 +58,7 @@ Partial Public Class frmCaisse2
         If My.Application.CommandLineArgs.Contains("-S") AndAlso My.Application.CommandLineArgs.Contains("-d") Then
             ' Saving options to file is turned off while server and database come from the
             ' command line.
-            defs.gDBConfigMgr.saveOptionsToFile = False
+            slConnect.defs.gDBConfigMgr.saveOptionsToFile = False
             Dim index As Integer = My.Application.CommandLineArgs.IndexOf("-S")
             commandLineServerName = My.Application.CommandLineArgs.Item(index + 1)
             index = My.Application.CommandLineArgs.IndexOf("-d")
@@ -80,7 +80,7 @@ Partial Public Class frmCaisse2
 
         SetSplashScreenMessage(My.Resources.Resources.StartupChargementDesOptions)
 
-        Utils.LoadAccessRights()
+        slCommun.Utils.LoadAccessRights()
 
         gAccessRights.LevelChangesCallback = New LevelChanges(AddressOf LevelChangesHandler)
         gAccessRights.ForceUserLevel()
@@ -125,7 +125,7 @@ Partial Public Class frmCaisse2
             End If
 
             SetSplashScreenMessage(My.Resources.Resources.StartupVerificationDeMiseAJour)
-            myTransferMgr = New cTransferMgr(gGlobalOptions.ServerName, Utils.ImageDirectory)
+            myTransferMgr = New cTransferMgr(gGlobalOptions.ServerName, slCommun.Utils.ImageDirectory)
             ' As with a failed connection, Exit alone would let Load carry on, so it returns
             ' right away.
             If CheckForUpdate() Then
@@ -141,7 +141,7 @@ Partial Public Class frmCaisse2
             End If
 
 
-            If Not Utils.CanShowFourn Then
+            If Not slCommun.Utils.CanShowFourn Then
                 rbTabBons.Enabled = False
                 mnuStockCreaMod.Enabled = False
                 mnuStockSortieMod.Enabled = False
@@ -166,7 +166,7 @@ Partial Public Class frmCaisse2
         gVendeurMgr = New cVendeurMgr
         caisseDataMgr = New cCaisseDataMgr(MyPoste.IdMag)
 
-        Utils.InitLocalTVA()
+        slCaisse.Utils.InitLocalTVA()
 
         gTicketOptMgr = New cTicketOptMgr
         gTicketOptMgr.LoadOptions()
@@ -195,7 +195,7 @@ Partial Public Class frmCaisse2
 
             InitListMagBloques()
 
-            mnuEtiqPrint.Enabled = slEtiq.Utils.HasDefaultEtiq(typeEtiqEnum.kCaisseEtiq)
+            mnuEtiqPrint.Enabled = slEtiq.Utils.HasDefaultEtiq(typeEtiqEnum.product)
 
             SetStatusMessage(cTransferMgr.CheckMessage)
 
@@ -231,7 +231,7 @@ Partial Public Class frmCaisse2
             SyvozaMessage.Show(My.Resources.Resources.TxtDebutDeLaPeriodeDesSoldes, My.Resources.Resources.TxtPeriodeDeSolde)
         End If
 
-        idCaisse = Utils.GetIdCaisse(Nothing)
+        idCaisse = slCaisse.Utils.GetIdCaisse(Nothing)
 
         ' Till id codes: 0 means no till yet today (one is created), -2 means closed, -1 means
         ' offline, and above 0 means an existing till. Any other value aborts startup.
@@ -250,7 +250,7 @@ Partial Public Class frmCaisse2
                 InitPointeuse()
 
                 ' Framework detection runs on its own thread, so Load does not wait for it.
-                Dim myThread As New System.Threading.Thread(AddressOf Utils.DetectFramework)
+                Dim myThread As New System.Threading.Thread(AddressOf slCommun.Utils.DetectFramework)
                 myThread.Start()
 
             Case -2
@@ -324,7 +324,7 @@ Partial Public Class frmCaisse2
         MyBase.SetVisualStyle()
 
 
-        Dim logoImage As Image = Utils.GetLogoImage()
+        Dim logoImage As Image = slCommun.Utils.GetLogoImage()
         ' Without a logo, the current background image stays.
         If logoImage IsNot Nothing Then
             BackgroundPicture.Image = logoImage
@@ -402,7 +402,7 @@ Partial Public Class frmCaisse2
                                                      Now.Year \ 100,
                                                      fileName.Substring(2, 2))
 
-            Dim id As Integer = GetIdCaisse(dateString)
+            Dim id As Integer = slCaisse.Utils.GetIdCaisse(dateString)
 
             ' A closed till cannot take these sales. The user is told and the loop moves on to
             ' the next file.
@@ -426,7 +426,7 @@ Partial Public Class frmCaisse2
 
                     If v.SaveLocaDataToDB(f) Then
                         processedFiles.Add(f)
-                        Utils.LogOperation(MyPoste.IdMag, "Synchro des ventes du " & dateString & " effectuée.", 0, 0, TypeOperation.SyncVente, id, False, False)
+                        slCommun.Utils.LogOperation(MyPoste.IdMag, "Synchro des ventes du " & dateString & " effectuée.", 0, 0, TypeOperation.SyncVente, id, False, False)
                     End If
 
                 End Using
@@ -456,7 +456,7 @@ Partial Public Class frmCaisse2
                                                      Now.Year \ 100,
                                                      fileName.Substring(3, 2))
 
-            Dim id As Integer = GetIdCaisse(dateString)
+            Dim id As Integer = slCaisse.Utils.GetIdCaisse(dateString)
 
             If id = -2 Then
                 'Caisse cloturee

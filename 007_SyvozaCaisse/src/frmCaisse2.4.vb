@@ -165,9 +165,9 @@ Partial Public Class frmCaisse2
                 row.Height = 30
                 row(0) = idVendeur
                 row(1) = gVendeurMgr.VendeurName(idVendeur)
-                ' Only a last status of P_Departure counts as absent; any other status counts
+                ' Only a last status of Depart counts as absent; any other status counts
                 ' as present.
-                If gVendeurMgr.VendeurStatusPointage(idVendeur, MyPoste.IdMag) = cVendeurMgr.typePointage.P_Departure Then
+                If gVendeurMgr.VendeurStatusPointage(idVendeur, MyPoste.IdMag) = cVendeurMgr.typePointage.Depart Then
                     row(2) = False
                 Else
                     row(2) = True
@@ -216,11 +216,11 @@ Partial Public Class frmCaisse2
         ' The status toggles. A present seller gets a departure and an absent one gets an
         ' arrival. The grid flag changes only after AddPointage has returned.
         If fgPointeuse.Item(row, 2) Then
-            gVendeurMgr.AddPointage(idVendeur, cVendeurMgr.typePointage.P_Departure)
+            gVendeurMgr.AddPointage(idVendeur, cVendeurMgr.typePointage.Depart)
             fgPointeuse.Item(row, 2) = False
             Return
         End If
-        gVendeurMgr.AddPointage(idVendeur, cVendeurMgr.typePointage.P_Arrival)
+        gVendeurMgr.AddPointage(idVendeur, cVendeurMgr.typePointage.Arrivee)
         fgPointeuse.Item(row, 2) = True
     End Sub
 
@@ -504,7 +504,7 @@ Partial Public Class frmCaisse2
 
                     Dim strArt As String = codeBarre
                     Dim idArt As Long = -1
-                    Utils.DisplayStockArt(strArt, idArt)
+                    slStock.Utils.DisplayStockArt(strArt, idArt)
                 End If
                 codeBarre = GetInput(My.Resources.EntrezLeCodeBarre, 13)
             Catch ex As Exception
@@ -552,7 +552,7 @@ Partial Public Class frmCaisse2
     Private Sub mnuEtiqSelectModel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEtiqSelectModel.Click
         Using frmDefaultEtiq As New frmDefaultEtiq
             ' Label printing is enabled only after a model has been chosen with OK.
-            If frmDefaultEtiq.ShowDialog(typeEtiqEnum.Article) = DialogResult.OK Then mnuEtiqPrint.Enabled = True
+            If frmDefaultEtiq.ShowDialog(typeEtiqEnum.product) = DialogResult.OK Then mnuEtiqPrint.Enabled = True
         End Using
     End Sub
 

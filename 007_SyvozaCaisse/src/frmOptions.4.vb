@@ -15,9 +15,9 @@ Partial Public Class frmOptions
     ''' </summary>
     Private Sub SetFormatFactureOpt(ByVal i As Integer)
         Using frmFmt As New frmTicketLineFormat
-            frmFmt.Init(defs.gTicketOptMgr.FmtFacture(i))
+            frmFmt.Init(slCommun.defs.gTicketOptMgr.FmtFacture(i))
             If frmFmt.ShowDialog = Windows.Forms.DialogResult.OK Then
-                defs.gTicketOptMgr.FmtFacture(i) = frmFmt.Result
+                slCommun.defs.gTicketOptMgr.FmtFacture(i) = frmFmt.Result
             End If
         End Using
     End Sub
@@ -66,7 +66,7 @@ Partial Public Class frmOptions
         ' The dialog opens on the saved workstation colour rather than on the label's current
         ' colour, so a second pick in one session starts from the saved value. Here the choice
         ' only changes the label.
-        ColorDialog1.Color = Color.FromArgb(defs.MyPoste.MainWindowBackColor)
+        ColorDialog1.Color = Color.FromArgb(slBase.defs.MyPoste.MainWindowBackColor)
         If ColorDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             lblBackColor.BackColor = ColorDialog1.Color
         End If
@@ -78,7 +78,7 @@ Partial Public Class frmOptions
     ''' </summary>
     Private Sub CopyTicketOptionsToFactOptions()
         For i As Integer = 1 To 10
-            defs.gTicketOptMgr.FmtFacture(i) = defs.gTicketOptMgr.FmtTicket(i)
+            slCommun.defs.gTicketOptMgr.FmtFacture(i) = slCommun.defs.gTicketOptMgr.FmtTicket(i)
         Next
         tbHeaderFacture1.Text = tbHeader1.Text
         tbHeaderFacture2.Text = tbHeader2.Text
@@ -209,9 +209,10 @@ Partial Public Class frmOptions
     ''' Line callback for the sample print. It is asked for line i = 0, 1, ... and returns False
     ''' past the second line. txTVA is a fraction (19.6 / 100 = 0.196), not a percentage.
     ''' </summary>
-    Private Function GetTicketLineTest(ByVal tp As cTicketPrinter, ByVal i As Integer, ByRef idArt As Long, _
+    Private Function GetTicketLineTest(ByVal i As Integer, ByRef idArt As Long, _
                                        ByRef catStr As String, ByRef sCatStr As String, ByRef modStr As String, _
-                                       ByRef qte As Integer, ByRef pv As Double, ByRef remise As Double, _
+                                       ByRef fournStr As String, ByRef coulStr As String, ByRef tailStr As String, _
+                                       ByRef qte As Double, ByRef pv As Double, ByRef pvHT As Double, ByRef remise As Double, _
                                        ByRef motifRemise As String, ByRef txTVA As Double) As Boolean
         Select Case i
             Case 0
@@ -219,7 +220,7 @@ Partial Public Class frmOptions
                 modStr = "Modele1"
                 catStr = "Categ1"
                 sCatStr = "SS Categ11"
-                pv = 10.0#
+                pv = 20.0#
                 motifRemise = ""
                 txTVA = 19.6 / 100.0#
                 ' 2 × 10.00 + 115.35 − 10.00 discount = 125.35, which matches t.total in
@@ -232,7 +233,7 @@ Partial Public Class frmOptions
                 modStr = "Modele2"
                 catStr = "Categ2"
                 sCatStr = "Categ21"
-                pv = 115.35
+                pv = 105.35
                 motifRemise = "Solde"
                 txTVA = 19.6 / 100.0#
                 qte = 1
@@ -258,7 +259,7 @@ Partial Public Class frmOptions
             Case 1
                 ' Only this mode follows ForceASCIIPrinter. Its label carries a due date one month
                 ' from today.
-                mode = slBase.Utils.GetTypeReglStr(TypeRegl.APayer, defs.gTicketOptMgr.ForceASCIIPrinter) _
+                mode = slBase.Utils.GetTypeReglStr(TypeRegl.APayer, slCommun.defs.gTicketOptMgr.ForceASCIIPrinter) _
                     & " (" & Now.AddMonths(1).ToShortDateString & ")"
                 montant = 75.35
 
@@ -270,7 +271,7 @@ Partial Public Class frmOptions
 
     Private Sub TestPrint(ByVal isFact As Boolean)
         ' Using disposes the print object even if Print throws.
-        Using t = New cVentePrint(New defs.GetTicketLine(AddressOf GetTicketLineTest), New defs.GetTicketRegl(AddressOf GetTicketReglTest))
+        Using t = New cVentePrint(New slCommun.defs.GetTicketLine(AddressOf GetTicketLineTest), New slCommun.defs.GetTicketRegl(AddressOf GetTicketReglTest))
 
             t.dateStr = Now.ToShortDateString
             t.timeStr = Now.ToShortTimeString
@@ -286,7 +287,7 @@ Partial Public Class frmOptions
             ' Invoice fields and invoice mode are set only for the invoice sample. The ticket
             ' sample keeps the object's own defaults.
             If isFact = True Then
-                t.factureMode = True
+                t.factureModeTicket = True
                 t.factNum = "num facture"
                 t.factNom = "nom client"
                 t.factPrenom = "prenom"

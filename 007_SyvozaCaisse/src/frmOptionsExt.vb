@@ -31,22 +31,22 @@ Public Class frmOptionsExt
 
         ' When loyalty is shared across stores, the panel stays hidden and ValidateForm saves no
         ' formula.
-        If defs.gGlobalOptions.ShareFidelInMags Then
+        If slCommun.defs.gGlobalOptions.ShareFidelInMags Then
             pnlFidel.Visible = False
         Else
             chkUseFidel.Checked = slFidele.utils.UseFidelite
             UcFormuleFidel1.Initialize(slFidele.utils.GetFormuleFidelite())
         End If
 
-        tbDrawerPass.Text = defs.gTicketOptMgr.OpenDrawerPass
+        tbDrawerPass.Text = slCommun.defs.gTicketOptMgr.OpenDrawerPass
 
         If slCommun.cMaxRemise.CaisseAllowMagChange Then
             ' The workstation's own maximum-discount formula wins. The global one is used only
             ' when the workstation's is empty.
-            If defs.MyPoste.OptMaxRemise.Length Then
-                ucMaxRemise1.Initialize(defs.MyPoste.OptMaxRemise)
+            If slBase.defs.MyPoste.OptMaxRemise.Length Then
+                ucMaxRemise1.Initialize(slBase.defs.MyPoste.OptMaxRemise)
             Else
-                ucMaxRemise1.Initialize(defs.gGlobalOptions.OptMaxRemise)
+                ucMaxRemise1.Initialize(slCommun.defs.gGlobalOptions.OptMaxRemise)
             End If
         Else
             ucMaxRemise1.Visible = False
@@ -56,9 +56,9 @@ Public Class frmOptionsExt
     End Function
 
     Private Sub ValidateForm()
-        If Not defs.gGlobalOptions.ShareFidelInMags Then
-            If defs.gGlobalOptions.FormuleFidel <> UcFormuleFidel1.GetFormule() _
-                    OrElse (defs.gGlobalOptions.UseFidel <> chkUseFidel.Checked) Then
+        If Not slCommun.defs.gGlobalOptions.ShareFidelInMags Then
+            If slCommun.defs.gGlobalOptions.FormuleFidel <> UcFormuleFidel1.GetFormule() _
+                    OrElse (slCommun.defs.gGlobalOptions.UseFidel <> chkUseFidel.Checked) Then
                 ' The Boolean concatenates as text, giving for example "True|" followed by the
                 ' formula.
                 SaveFormuleFidel(chkUseFidel.Checked & "|" & UcFormuleFidel1.GetFormule)
@@ -69,27 +69,27 @@ Public Class frmOptionsExt
 
         ' The maximum discount is saved only when its control was shown.
         If ucMaxRemise1.Visible = True Then
-            defs.MyPoste.OptMaxRemise = ucMaxRemise1.Formule
+            slBase.defs.MyPoste.OptMaxRemise = ucMaxRemise1.Formule
         End If
 
-        defs.gTicketOptMgr.OpenDrawerPass = tbDrawerPass.Text
-        defs.gTicketOptMgr.SaveOptions()
+        slCommun.defs.gTicketOptMgr.OpenDrawerPass = tbDrawerPass.Text
+        slCommun.defs.gTicketOptMgr.SaveOptions()
 
         DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub SaveFormuleFidel(ByVal formule As String)
-        defs.MyPoste.FormuleFideliteLocale = formule
+        slBase.defs.MyPoste.FormuleFideliteLocale = formule
 
-        SqlUtils.ExecSimpleProc("SaveFormuleFidel", "idMag", defs.MyPoste.IdMag, _
+        SqlUtils.ExecSimpleProc("SaveFormuleFidel", "idMag", slBase.defs.MyPoste.IdMag, _
             "formule", formule)
     End Sub
 
     Private Sub btDefaultFidel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDefaultFidel.Click
         ' The local formula is cleared at once, even if the dialog is later cancelled.
-        defs.MyPoste.FormuleFideliteLocale = ""
-        UcFormuleFidel1.Initialize(defs.gGlobalOptions.FormuleFidel)
-        chkUseFidel.Checked = defs.gGlobalOptions.UseFidel
+        slBase.defs.MyPoste.FormuleFideliteLocale = ""
+        UcFormuleFidel1.Initialize(slCommun.defs.gGlobalOptions.FormuleFidel)
+        chkUseFidel.Checked = slCommun.defs.gGlobalOptions.UseFidel
         cleanFormule = True
     End Sub
 

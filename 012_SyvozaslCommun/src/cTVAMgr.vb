@@ -10,6 +10,8 @@ Public Class cTVAMgr
     Private Sub Load()
         If rates IsNot Nothing Then Exit Sub
         rates = New SortedList(Of Integer, Double)
+        ' Offline no rate can be read: the rates stay empty.
+        If Not slConnect.defs.gTxMgr.isConnected Then Exit Sub
         Using Proc As New cProcExec("GetTVA")
             Dim reader As SqlClient.SqlDataReader = Proc.ExecReader()
             While reader.Read

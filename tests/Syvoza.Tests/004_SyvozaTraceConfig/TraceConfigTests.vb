@@ -83,7 +83,12 @@ Public Class TraceConfigTests
     Public Sub Listener_ShowsTheTraceOfARunningCaisse_NotThatOfOtherPrograms()
         ' A copy of this program named Caisse, whose .exe.config turns its trace on and sends it to
         ' the listener, stands for the till.
-        Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
+        ' In a folder of its own, with the libraries: the test folder holds the real Caisse.exe.
+        Dim bin As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "tc")
+        Directory.CreateDirectory(bin)
+        For Each f In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory).Where(Function(x) x.EndsWith(".dll") OrElse x.EndsWith("SyvozaTraceConfig.exe"))
+            File.Copy(f, Path.Combine(bin, Path.GetFileName(f)), True)
+        Next
         Dim exe As String = Path.Combine(bin, "Caisse.exe")
         File.Copy(Path.Combine(bin, "SyvozaTraceConfig.exe"), exe, True)
         File.WriteAllText(exe & ".config", String.Format(CaisseConfig, -1))
@@ -111,9 +116,7 @@ Public Class TraceConfigTests
         Finally
             Trace.Listeners.Remove(sender)
             If caisse IsNot Nothing Then caisse.Kill()
-            File.Delete(exe)
-            File.Delete(exe & ".config")
-            File.Delete(Path.Combine(bin, "Trace.Config.xml"))
+            Directory.Delete(bin, True)
         End Try
     End Sub
 

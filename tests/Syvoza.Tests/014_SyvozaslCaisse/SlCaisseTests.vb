@@ -184,7 +184,7 @@ Namespace SyvozaslCaisse
                            NewTicket(3, 0, Ligne(1, -10, 0), Regl(TypeRegl.Especes, -10)),
                            NewTicket(4, TicketOptions.Annule, Ligne(1, 10, 0), Regl(TypeRegl.Especes, 10))}
             Dim deps = {New Depense With {.montant = 5, .motif = "99 timbres"}, New Depense With {.montant = 3, .motif = "café"}}
-            Using ci As New cCaisseInfo(New Caisse With {.id = 1, .idMag = 1, .[date] = New Date(2026, 3, 2)})
+            Using ci As New cCaisseInfo(New ECaisse.Caisse With {.id = 1, .idMag = 1, .[date] = New Date(2026, 3, 2)})
                 ci.ComputeData(tickets, deps, 150)
                 Assert.Equal({10.0, 6.0, 8.0, 6.0}, {ci.esp, ci.chq, ci.cb, ci.av})
                 Assert.Equal(8.0, CDbl(ci.hashCB("VISA")))
@@ -207,7 +207,7 @@ Namespace SyvozaslCaisse
             Assert.Equal(t.empreinte, cFootprint.ComputeTicketEmpreinte(NewTicket(1, 0, Ligne(2, 20, 0), Regl(TypeRegl.Especes, 20))))
             t.TicketLignes(0).pVente = 2
             Assert.NotEqual(t.empreinte, cFootprint.ComputeTicketEmpreinte(t))
-            Dim c As New Caisse With {.id = 1, .idMag = 1, .[date] = New Date(2026, 3, 2)}
+            Dim c As New ECaisse.Caisse With {.id = 1, .idMag = 1, .[date] = New Date(2026, 3, 2)}
             Assert.NotEqual(cFootprint.ComputeCaisseEmpreinte(c, {1, 2}), cFootprint.ComputeCaisseEmpreinte(c, {1}))
         End Sub
 
