@@ -38,25 +38,6 @@ Public Module defs
     End Property
 
     ''' <summary>
-    ''' Display modes of the customer documents: quantities and sale prices, as at the till.
-    ''' </summary>
-    Public ReadOnly Property displayModesGC() As slTools.cListItem()
-        Get
-            Return slStVt.defs.displayModesCaisse
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' Display modes of the customer orders: remaining, ordered and delivered quantities, and
-    ''' sale prices.
-    ''' </summary>
-    Public ReadOnly Property extendedDisplayModesGC() As slTools.cListItem()
-        Get
-            Return slStVt.defs.extendedDisplayModesCaisse
-        End Get
-    End Property
-
-    ''' <summary>
     ''' The text cut to at most length characters.
     ''' </summary>
     <System.Runtime.CompilerServices.Extension()> _

@@ -275,7 +275,7 @@ Partial Public Class frmCommande
             lblTMontant.Visible = False
         Else
             If ClientMode Then
-                cbDisplayType.DataSource = displayModesGC
+                cbDisplayType.DataSource = slStVt.defs.displayModesCaisse
             Else
                 cbDisplayType.DataSource = displayModes
             End If

@@ -86,7 +86,7 @@ Public Class frmLCDConsult
         If ModeCommande Then
             If CanViewPA() Then
                 If slBase.Utils.IsBonClient(typeDeBon) Then
-                    cbDisplayType.DataSource = extendedDisplayModesGC
+                    cbDisplayType.DataSource = slStVt.defs.extendedDisplayModesCaisse
                 Else
                     cbDisplayType.DataSource = extendedDisplayModes
                 End If
@@ -96,7 +96,7 @@ Public Class frmLCDConsult
         Else
             If CanViewPA() Then
                 If slBase.Utils.IsBonClient(typeDeBon) Then
-                    cbDisplayType.DataSource = displayModesGC
+                    cbDisplayType.DataSource = slStVt.defs.displayModesCaisse
                 Else
                     cbDisplayType.DataSource = displayModes
                 End If
