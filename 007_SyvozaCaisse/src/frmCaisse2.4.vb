@@ -320,7 +320,7 @@ Partial Public Class frmCaisse2
                 ' The deposit's barcode, amount and note are passed to the sale form for this
                 ' shop and cash session.
                 Using frmVente As New frmVente(MyPoste.IdMag, idCaisse)
-                    frmVente.ShowDialog(frmAcomptes.CodeBarre, frmAcomptes.Montant, frmAcomptes.Obs)
+                    frmVente.ShowDialog(frmAcomptes.CodeBarre, frmAcomptes.Montant, frmAcomptes.Obs, frmAcomptes.IsCarteCadeau)
                 End Using
             End If
         End Using

@@ -73,6 +73,13 @@ Public Class cStringSeparator
     End Function
 
     ''' <summary>
+    ''' Build(True) renvoie la chaine sans le séparateur final, comme Build(); Build(False) le garde.
+    ''' </summary>
+    Public Function Build(ByVal removeLastSeparator As Boolean) As String
+        Return If(removeLastSeparator, Build(), strList.ToString)
+    End Function
+
+    ''' <summary>
     ''' construit la chaine et ajoute une chaine de fin formatée 
     ''' permet de faire les where facilement 
     ''' </summary>

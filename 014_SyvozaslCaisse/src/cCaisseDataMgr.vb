@@ -247,6 +247,10 @@ Public Class cCaisseDataMgr
         nvRow.EndEdit()
 
         If slConnect.defs.gTxMgr.isConnected Then
+            ' On the sale's connection and in its transaction, as frmCommande does, so the row
+            ' commits or rolls back with the ticket.
+            Me.DSOptions.Schema.Connections(0).DbConnection = slConnect.defs.gTxMgr.cx
+            Me.DSOptions.Schema.Connections(0).DbTransaction = slConnect.defs.gTxMgr.CurrentTransaction
             Me.DSOptions.Update()
 
             'Sauvegarde des datas de consultation
@@ -291,6 +295,8 @@ Public Class cCaisseDataMgr
         Me.SaveDBData()
 
         If slConnect.defs.gTxMgr.isConnected Then
+            Me.DSOptions.Schema.Connections(0).DbConnection = slConnect.defs.gTxMgr.cx
+            Me.DSOptions.Schema.Connections(0).DbTransaction = slConnect.defs.gTxMgr.CurrentTransaction
             Me.DSOptions.Update()
         Else
             Using cpExec As New cProcExec("UseAvAc")

@@ -100,7 +100,7 @@ Friend Class cVenteInfo
             End If
         Next bon
 
-        Return builder.Build()
+        Return builder.Build(True)
 
     End Function
 

@@ -18,6 +18,7 @@ Partial Class frmAcompte
     Friend WithEvents tbCodeBarre As System.Windows.Forms.TextBox
     Friend WithEvents tbMontant As C1.Win.C1Input.C1TextBox
     Friend WithEvents tbObs As System.Windows.Forms.TextBox
+    Friend WithEvents chkCarteCadeau As System.Windows.Forms.CheckBox
     Friend WithEvents btCancel As System.Windows.Forms.Button
     Friend WithEvents btOK As System.Windows.Forms.Button
     'REMARQUE : la procédure suivante est requise par le Concepteur Windows Form
@@ -32,6 +33,7 @@ Partial Class frmAcompte
         Me.tbCodeBarre = New System.Windows.Forms.TextBox
         Me.tbMontant = New C1.Win.C1Input.C1TextBox
         Me.tbObs = New System.Windows.Forms.TextBox
+        Me.chkCarteCadeau = New System.Windows.Forms.CheckBox
         Me.btCancel = New System.Windows.Forms.Button
         Me.btOK = New System.Windows.Forms.Button
         CType(Me.tbMontant, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -70,6 +72,11 @@ Partial Class frmAcompte
         resources.ApplyResources(Me.tbObs, "tbObs")
         Me.tbObs.Name = "tbObs"
         '
+        'chkCarteCadeau
+        '
+        resources.ApplyResources(Me.chkCarteCadeau, "chkCarteCadeau")
+        Me.chkCarteCadeau.Name = "chkCarteCadeau"
+        '
         'btCancel
         '
         Me.btCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
@@ -86,6 +93,7 @@ Partial Class frmAcompte
         resources.ApplyResources(Me, "$this")
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.CancelButton = Me.btCancel
+        Me.Controls.Add(Me.chkCarteCadeau)
         Me.Controls.Add(Me.btOK)
         Me.Controls.Add(Me.btCancel)
         Me.Controls.Add(Me.tbObs)

@@ -1,9 +1,9 @@
 Imports Syvoza.slTools
 
 ''' <summary>
-''' Saisie d'un acompte: code barre de la carte d'acompte, montant versé et observation. Sur OK,
-''' l'appelant ouvre la saisie de vente avec ces trois valeurs (frmVente.ShowDialog(codeB, montant,
-''' obs)), qui enregistre l'acompte avec la vente.
+''' Saisie d'un acompte ou d'une carte cadeau: code barre de la carte, montant versé et observation.
+''' Sur OK, l'appelant ouvre la saisie de vente avec ces valeurs (frmVente.ShowDialog(codeB, montant,
+''' obs, isCarteCadeau)), qui enregistre l'acompte ou la carte cadeau avec la vente.
 ''' </summary>
 Public Class frmAcompte
 
@@ -27,6 +27,13 @@ Public Class frmAcompte
     Public ReadOnly Property Obs() As String
         Get
             Return tbObs.Text.Trim
+        End Get
+    End Property
+
+    ''' <summary>Vrai pour la vente d'une carte cadeau, faux pour un acompte</summary>
+    Public ReadOnly Property IsCarteCadeau() As Boolean
+        Get
+            Return chkCarteCadeau.Checked
         End Get
     End Property
 

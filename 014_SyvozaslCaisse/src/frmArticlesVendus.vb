@@ -10,7 +10,7 @@ Imports Syvoza.slConnect
 ''' <summary>
 ''' Liste des articles vendus par les magasins choisis sur la période: les lignes de ticket des
 ''' caisses de ces jours (la vue CaisseListeArt de l'édition de caisse), sans les lignes des ventes
-''' modifiées depuis.
+''' modifiées depuis ou annulées.
 ''' </summary>
 Public Class frmArticlesVendus
     Inherits Syvoza.slBaseGrid.frmBaseRech
@@ -125,6 +125,8 @@ Public Class frmArticlesVendus
         ' As in the till edit screen: the lines of sales modified since are left out.
         e.Filter.Add(New FilterCondition(DSCaisseJour, dvCaisseListeArt.TableViewName, "idPreviousTicket IS NULL"))
         e.Filter.Add(New FilterCondition(DSCaisseJour, dvCaisseListeArt.TableViewName, "idCaisse IN (" & String.Join(",", idCaisses) & ")"))
+        ' Nor are the lines of cancelled sales, as in the till's figures (cCaisseInfo).
+        e.Filter.Add(New FilterCondition(DSCaisseJour, dvCaisseListeArt.TableViewName, "(ISNULL(optionTicket, 0) & " & CInt(slBase.TicketOptions.Annule) & ") = 0"))
     End Sub
 
     Protected Overrides Sub PrepareHeaders()

@@ -309,8 +309,8 @@ Partial Public Class frmCaisseEdit
 #Region "Event handlers"
     Private Sub hScrollVente_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles hScrollVente.ValueChanged
         ' Every change to Value goes through here, so handlers that set hScrollVente.Value also
-        ' redisplay the sale. Mono raises it too when Minimum or Maximum move Value, before any sale is loaded.
-        If lstVentes Is Nothing OrElse Not lstVentes.ContainsKey(hScrollVente.Value) Then Return
+        ' redisplay the sale. Mono raises it too when the designer sets Value, before lstVentes exists.
+        If lstVentes Is Nothing Then Return
         Me.DisplayVente(hScrollVente.Value)
         lblCurVente.Text = CStr(hScrollVente.Value)
 

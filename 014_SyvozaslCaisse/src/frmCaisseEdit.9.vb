@@ -259,11 +259,13 @@ Partial Public Class frmCaisseEdit
             c.closed = False
             dc.SubmitChanges()
          End Using
+         If idCaisseCloture = csInfo.idCaisse Then idCaisseCloture = 0
       Else
          If csInfo.nbrVentes = 0 AndAlso Not Utils.FakeVente(csInfo.dateCaisse) Then Return
          Using frm As New frmClotureInfo
             If frm.ShowDialog(csInfo.FondDeCaisse, csInfo.RemiseBanqueEspeces) <> DialogResult.OK Then Return
-            csInfo.CaisseCloseCaisse(CDec(frm.FondDeCaisse), CDec(frm.RemiseEspecesBanque))
+            ' idCaisseCloture dit à la fenêtre principale quelle caisse vient d'être clôturée.
+            If csInfo.CaisseCloseCaisse(CDec(frm.FondDeCaisse), CDec(frm.RemiseEspecesBanque)) Then idCaisseCloture = csInfo.idCaisse
          End Using
       End If
       RefreshChangesInProgress()

@@ -347,7 +347,7 @@ Partial Public Class frmVente
    ''' opens.
    ''' </summary>
    Public Overloads Function ShowDialog(ByVal codeB As Int64, ByVal montant As Double,
-                                        ByVal obs As String, Optional ByVal isCarteCadeau As Boolean = False) As System.Windows.Forms.DialogResult
+                                        ByVal obs As String, ByVal isCarteCadeau As Boolean) As System.Windows.Forms.DialogResult
       If isCarteCadeau Then
          Return Me.ShowDialogCreateCarteCadeau(codeB, montant, obs)
       Else

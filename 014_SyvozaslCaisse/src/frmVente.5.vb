@@ -78,6 +78,7 @@ Partial Public Class frmVente
    Private Const kProcRegl As String = "AddReglementTicket"
    Private Const kProcStock As String = "UpdateStockFromTicket"
    Private Const kProcFidel As String = "AddVenteFidel"
+   Private Const kProcVenteDiff As String = "AddVenteDiff"
 
    ''' <summary>Règlements de la vente en cours: libellé, montant et mode.</summary>
    Private lstRegl As New List(Of cCaisseInfo.reglement)
@@ -761,7 +762,8 @@ Partial Public Class frmVente
             Me.tbReglAvAc.Value = Me.SumRegl(TypeRegl.Avoir) + Me.SumRegl(TypeRegl.Acompte)
             Me.lblReglCompose.Text = String.Join(" / ", Me.lstRegl.Select(Function(x) ReglStr(x) & " " & x.montant.ToString("c")))
          Case TypeRegl.Differe, TypeRegl.Devis
-            Me.AddRegl(Me.typeRegl, total, "")
+            ' Nommés comme les boutons de frmRegl: GetTypeReglStr ne connaît pas ces modes.
+            Me.AddRegl(Me.typeRegl, total, If(Me.typeRegl = TypeRegl.Differe, "Différé", "Devis"))
       End Select
       Me.NomReglement = If(Me.lstRegl.Count = 1, ReglStr(Me.lstRegl(0)), My.Resources.TxtReglements)
       Me.SwitchToReglMode()
@@ -950,6 +952,22 @@ Partial Public Class frmVente
       Return p
    End Function
 
+   ''' <summary>Ligne d'une vente différée, avec les paramètres de cVenteDiffOld.SaveToDB.</summary>
+   Private Function NewVenteDiffProc() As cProcExec
+      Dim p As New cProcExec(kProcVenteDiff)
+      p.AddParam("id", 0, ParameterDirection.InputOutput)
+      p.AddParam("idMag", Me.currentMag)
+      p.AddParam("dateVente", Me.dateTicket)
+      p.AddParam("nomVendeur", If(Me.vendeurStr, ""))
+      p.AddParam("idVendeur", Me.vendeurId)
+      p.AddParam("nomClient", If(Me.nomClient, ""))
+      p.AddParam("idArt", 0L)
+      p.AddParam("qte", 0)
+      p.AddParam("pv", 0D)
+      p.AddParam("skipStock", 1)
+      Return p
+   End Function
+
    Private Shared Function NewFidelProc() As cProcExec
       Dim p As New cProcExec(kProcFidel)
       p.AddParam("id", 0)
@@ -986,6 +1004,24 @@ Partial Public Class frmVente
             If File.Exists(journal) Then slBase.Utils.DecryptFile(journal)
             Me.swVente = New StreamWriter(journal, True, System.Text.Encoding.Default)
             caisseDataMgr.StreamWriter = Me.swVente
+         End If
+
+         If Me.idVenteDifferee <> 0 Then Me.SoldeVenteDiff()
+         If Me.typeRegl = TypeRegl.Differe Then
+            ' Vente différée: ses lignes attendent leur règlement dans la liste des ventes
+            ' différées (frmVentesDiff); le ticket et la sortie du stock viennent avec ce règlement.
+            Using p As cProcExec = Me.NewVenteDiffProc()
+               For Each r In Me.ArtRows()
+                  p.ChangeParamValue("idArt", CLng(Me.fgTicket(r, colDef.idArt)))
+                  p.ChangeParamValue("qte", CInt(Me.fgTicket(r, colDef.qte)))
+                  p.ChangeParamValue("pv", CDec(Me.fgTicket(r, colDef.pVenduUnit)))
+                  Me.RunProc(p)
+               Next
+               Me.IdTicket = If(Me.swVente Is Nothing, p.IntParamValue("id"), -1)
+            End Using
+            If started Then gTxMgr.CommitTransaction()
+            If File.Exists(Me.vtSaveFile) AndAlso Me.loadingFile Then File.Delete(Me.vtSaveFile)
+            Return True
          End If
 
          Using p As cProcExec = Me.NewTicketProc()
@@ -1090,6 +1126,29 @@ Partial Public Class frmVente
       End If
    End Sub
 
+   ''' <summary>
+   ''' La vente différée réglée quitte la liste: ses lignes (celles de sa date, que frmVentesDiff
+   ''' regroupe en une vente) sont retirées du fichier local quand la liste en vient, sinon de la
+   ''' base, dans la transaction de la vente.
+   ''' </summary>
+   Private Sub SoldeVenteDiff()
+      Dim vdFile As String = Application.StartupPath & "\Data\VentesDiff.xml"
+      Using ds As New C1.Data.C1DataSet With {.DataLibrary = "slDataLibrary", .DataSetDef = "_DSVenteDiff", .SchemaClassName = "Syvoza.slDataLibrary.DataClass"}
+         Using dv As New C1.Data.C1DataView With {.DataSet = ds, .TableViewName = "_VenteDiff", .Sort = "id"}
+            ds.Schema.Connections(0).DbConnection = gTxMgr.cx
+            ds.Schema.Connections(0).DbTransaction = gTxMgr.CurrentTransaction
+            If File.Exists(vdFile) Then slCommun.Utils.ReadCryptedXML(ds, vdFile) Else ds.Fill()
+            Dim k As Integer = dv.Find(Me.idVenteDifferee)
+            If k < 0 Then Return
+            Dim d As String = CStr(dv(k)("dateVente"))
+            For i As Integer = dv.Count - 1 To 0 Step -1
+               If CStr(dv(i)("dateVente")) = d Then dv(i).Delete()
+            Next
+            If File.Exists(vdFile) Then slCommun.Utils.WriteCryptedXML(ds, vdFile) Else ds.Update()
+         End Using
+      End Using
+   End Sub
+
    ''' <summary>Rejoue le journal ouvert par ventesHC, dans la transaction de SaveVente.</summary>
    Private Sub ReplayJournal()
       Dim procs As New Dictionary(Of String, cProcExec)
@@ -1098,6 +1157,7 @@ Partial Public Class frmVente
       procs(kProcRegl) = NewReglProc()
       procs(kProcStock) = NewStockProc()
       procs(kProcFidel) = NewFidelProc()
+      procs(kProcVenteDiff) = Me.NewVenteDiffProc()
       Dim pAvAc As New cProcExec("AddAvAc")
       ' Mêmes paramètres, dans le même ordre, que cCaisseDataMgr.SaveAvAc hors ligne.
       pAvAc.AddParam("idMag", 0)
@@ -1115,6 +1175,7 @@ Partial Public Class frmVente
       pUse.AddParam("idTicketUtil", 0)
       procs("UseAvAc") = pUse
       Dim lastId As Integer = 0
+      Dim lastDiffId As Integer = 0, lastDiffDate As Date
       Try
          Me.ventesHC.FirstLine()
          While Not Me.ventesHC.IsFinished
@@ -1123,6 +1184,9 @@ Partial Public Class frmVente
             p.ReadProcValues(Me.ventesHC.CurrentLine)
             If name = kProcTicket Then
                p.ChangeParamValue("idCaisse", Me.idCaisse)
+            ElseIf name = kProcVenteDiff Then
+               ' Comme cVenteDiffOld.SaveToDB: les lignes de même date reprennent l'id de la vente créée par la première.
+               If p.DateParamValue("dateVente") = lastDiffDate Then p.ChangeParamValue("id", lastDiffId)
             ElseIf name = "UseAvAc" Then
                If lastId <> 0 Then p.ChangeParamValue("idTicketUtil", lastId)
             ElseIf name <> kProcFidel AndAlso lastId <> 0 Then
@@ -1130,6 +1194,7 @@ Partial Public Class frmVente
             End If
             If Not p.Exec() Then Throw New cTools.SyvozaException(My.Resources.ErrorErreurDecritureDuFichierDeSynchronisation)
             If name = kProcTicket Then lastId = p.IntParamValue("idTicket") : Me.IdTicket = lastId
+            If name = kProcVenteDiff Then lastDiffId = p.IntParamValue("id") : lastDiffDate = p.DateParamValue("dateVente")
             Me.ventesHC.NextLine()
          End While
       Finally
