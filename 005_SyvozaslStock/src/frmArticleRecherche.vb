@@ -226,6 +226,7 @@ Public Class frmArticleRecherche
     ''' Filter built by frmStockFilter; it is only added to searches without cumul.
     ''' </summary>
     Private extFilter As String = ""
+    Private extFilterValues As Object() = {}
 
     ''' <summary>
     ''' StoreValueChange, ProcessRevente and ProcessPVRThread all share this field, and the worker
@@ -1220,7 +1221,7 @@ Public Class frmArticleRecherche
     Private Sub SelectExtendedFilter()
         Using sf As New frmStockFilter
             If sf.ShowDialog() = DialogResult.OK Then
-                extFilter = sf.GetFilter(lblExtFilter.Text)
+                extFilter = sf.GetFilter(lblExtFilter.Text, extFilterValues)
                 tTip.SetToolTip(lblExtFilter, lblExtFilter.Text)
 
                 EnableActionButtons(False)
@@ -1645,7 +1646,7 @@ Public Class frmArticleRecherche
             End If
 
             If extFilter.Length Then
-                e.Filter.Add(New C1.Data.FilterCondition(DSStockArt, currentDV.TableViewName, extFilter))
+                e.Filter.Add(New C1.Data.FilterCondition(DSStockArt, currentDV.TableViewName, extFilter, extFilterValues))
             End If
         End If
     End Sub

@@ -37,23 +37,26 @@ Public Class frmStockFilter
     End Function
 
     ''' <summary>
-    ''' Retourne la condition SQL sur la vue de recherche (vide sans filtre) et, dans text, une
-    ''' ligne par critère pour l'affichage.
+    ''' Retourne la condition SQL sur la vue de recherche (vide sans filtre), dans values les valeurs
+    ''' de ses paramètres {n} et, dans text, une ligne par critère pour l'affichage.
     ''' </summary>
-    Public Function GetFilter(ByRef text As String) As String
+    Public Function GetFilter(ByRef text As String, ByRef values As Object()) As String
         Dim columns() As String = {"couleur", "taille", "longueur"}
         Dim conditions As New List(Of String)
         Dim lines As New List(Of String)
+        Dim params As New List(Of Object)
         Dim i As Integer = 0
         For Each field As KeyValuePair(Of String, TextBox) In Fields()
             Dim value As String = field.Value.Text.Trim
             If value.Length <> 0 Then
-                conditions.Add(String.Format("[{0}] like '{1}%'", columns(i), Replace(value, "'", "''")))
+                conditions.Add(String.Format("[{0}] like {{{1}}} + '%'", columns(i), params.Count))
+                params.Add(value)
                 lines.Add(field.Key & " : " & value)
             End If
             i += 1
         Next
         text = String.Join(vbNewLine, lines)
+        values = params.ToArray()
         Return String.Join(" AND ", conditions)
     End Function
 

@@ -175,19 +175,19 @@ Public Class frmSaisieBLIG
 #Region "Evènements"
     Private Sub DSSaisieBL_BeforeFill(ByVal sender As Object, ByVal e As C1.Data.FillEventArgs) Handles DSSaisieBL.BeforeFill
         ' The ids are those that CopyBCToBL has just returned.
-        Dim ids As String = String.Join(",", lstBCI.Select(Function(b) b.idBLTemp.ToString()))
-        e.Filter.Add(New C1.Data.FilterCondition(DSSaisieBL, dvBL.TableViewName, "id IN (" & ids & ")"))
-        e.Filter.Add(New C1.Data.FilterCondition(DSSaisieBL, dvLigneBon.TableViewName, "idLivr IN (" & ids & ")"))
+        Dim ids As List(Of Integer) = lstBCI.Select(Function(b) b.idBLTemp).ToList()
+        e.Filter.Add(New C1.Data.FilterCondition(DSSaisieBL, dvBL.TableViewName, "id IN ({0})", ids))
+        e.Filter.Add(New C1.Data.FilterCondition(DSSaisieBL, dvLigneBon.TableViewName, "idLivr IN ({0})", ids))
     End Sub
 
     Private Sub DSSaisieBon_BeforeFill(ByVal sender As Object, ByVal e As C1.Data.FillEventArgs) Handles DSSaisieBon.BeforeFill
         ' The articles of the model with their stock in the sender and in the destination stores.
-        Dim mags As String = String.Join(",", lstBCI.Select(Function(b) b.idMag.ToString()).Concat({idExp.ToString()}))
-        e.Filter.Add(New C1.Data.FilterCondition(DSSaisieBon, dvArtMod2.TableViewName, "idMod=" & idCurMod))
+        Dim mags As List(Of Integer) = lstBCI.Select(Function(b) b.idMag).Concat({idExp}).ToList()
+        e.Filter.Add(New C1.Data.FilterCondition(DSSaisieBon, dvArtMod2.TableViewName, "idMod={0}", idCurMod))
         e.Filter.Add(New C1.Data.FilterCondition(DSSaisieBon, dvArtMod2.TableViewName, "article.visible = 1"))
-        e.Filter.Add(New C1.Data.FilterCondition(DSSaisieBon, dvArtMod2.TableViewName, "idMag IN (" & mags & ")"))
-        e.Filter.Add(New C1.Data.FilterCondition(DSSaisieBon, dvArtModRetro.TableViewName, "idMod=" & idCurMod))
-        e.Filter.Add(New C1.Data.FilterCondition(DSSaisieBon, dvArtModRetro.TableViewName, "idMag=" & idExp))
+        e.Filter.Add(New C1.Data.FilterCondition(DSSaisieBon, dvArtMod2.TableViewName, "idMag IN ({0})", mags))
+        e.Filter.Add(New C1.Data.FilterCondition(DSSaisieBon, dvArtModRetro.TableViewName, "idMod={0}", idCurMod))
+        e.Filter.Add(New C1.Data.FilterCondition(DSSaisieBon, dvArtModRetro.TableViewName, "idMag={0}", idExp))
     End Sub
 
     Private Sub modelFilter_StartEnterModel(ByVal sender As Object, ByVal e As StartEnterModelEventArgs) Handles modelFilter.StartEnterModel

@@ -24,45 +24,80 @@ Public Class frmToolsBase
         BackColor = CType(gDialogsBackColor, System.Drawing.Color)
     End Sub
 
-    ' Under Mono a modal form closes as soon as its DialogResult is set, by a button before its
-    ' Click handlers have run. As on .NET, that close waits here until they have run (or the next
-    ' message, when no button set it) and takes the DialogResult they leave: None keeps it open.
-    Private pendingResult As System.Windows.Forms.DialogResult
-    Private closePending As Boolean
+    ' Under Mono a modal form closes before its buttons' Click handlers have run: cModalClose.
+    Private ReadOnly modalClose As New cModalClose(Me)
     Public Shadows Property DialogResult() As System.Windows.Forms.DialogResult
         Get
-            Return If(closePending, pendingResult, MyBase.DialogResult)
+            Return modalClose.DialogResult
         End Get
         Set(ByVal value As System.Windows.Forms.DialogResult)
-            If closePending Then pendingResult = value Else MyBase.DialogResult = value
+            modalClose.DialogResult = value
         End Set
     End Property
     Protected Overrides Sub OnClosing(ByVal e As System.ComponentModel.CancelEventArgs)
+        If modalClose.Closing(e) Then MyBase.OnClosing(e)
+    End Sub
+    Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+        If Not modalClose.Pending Then MyBase.OnFormClosing(e)
+    End Sub
+
+End Class
+
+''' <summary>
+''' Under Mono a modal form closes as soon as its DialogResult is set, by a button before its
+''' Click handlers have run. As on .NET, that close waits here until they have run (or the next
+''' message, when no button set it) and takes the DialogResult they leave: None keeps it open.
+''' A dialog base (frmToolsBase, frmBaseDlg) hands its DialogResult and OnClosing to it and skips
+''' OnFormClosing while the close is Pending.
+''' </summary>
+Public Class cModalClose
+    Private ReadOnly form As Form
+    Private pendingResult As System.Windows.Forms.DialogResult
+    Private closePending As Boolean
+
+    Public Sub New(ByVal form As Form)
+        Me.form = form
+    End Sub
+
+    Public ReadOnly Property Pending() As Boolean
+        Get
+            Return closePending
+        End Get
+    End Property
+
+    Public Property DialogResult() As System.Windows.Forms.DialogResult
+        Get
+            Return If(closePending, pendingResult, form.DialogResult)
+        End Get
+        Set(ByVal value As System.Windows.Forms.DialogResult)
+            If closePending Then pendingResult = value Else form.DialogResult = value
+        End Set
+    End Property
+
+    ''' <summary>False when the close waits for the Click handlers (e is cancelled).</summary>
+    Public Function Closing(ByVal e As System.ComponentModel.CancelEventArgs) As Boolean
         If closePending Then
             closePending = False
-            MyBase.DialogResult = pendingResult
-        ElseIf Me.Modal AndAlso MyBase.DialogResult <> System.Windows.Forms.DialogResult.None Then
+            form.DialogResult = pendingResult
+        ElseIf form.Modal AndAlso form.DialogResult <> System.Windows.Forms.DialogResult.None Then
             e.Cancel = True
-            pendingResult = MyBase.DialogResult
+            pendingResult = form.DialogResult
             closePending = True
-            Dim ctl As System.Windows.Forms.Control = GetNextControl(Me, True)
+            Dim ctl As System.Windows.Forms.Control = form.GetNextControl(form, True)
             Do While ctl IsNot Nothing
                 RemoveHandler ctl.Click, AddressOf CloseAfterClick
                 If TypeOf ctl Is Button AndAlso CType(ctl, Button).DialogResult = pendingResult Then AddHandler ctl.Click, AddressOf CloseAfterClick
-                ctl = GetNextControl(ctl, True)
+                ctl = form.GetNextControl(ctl, True)
             Loop
-            BeginInvoke(New EventHandler(AddressOf CloseAfterClick), Me, EventArgs.Empty)
-            Return
+            form.BeginInvoke(New EventHandler(AddressOf CloseAfterClick), form, EventArgs.Empty)
+            Return False
         End If
-        MyBase.OnClosing(e)
-    End Sub
-    Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
-        If Not closePending Then MyBase.OnFormClosing(e)
-    End Sub
+        Return True
+    End Function
+
     Private Sub CloseAfterClick(ByVal sender As Object, ByVal e As EventArgs)
         ' Not Enabled: a Click handler has a dialog of its own open; the button calls again.
-        If Not closePending OrElse Not Me.Enabled Then Return
-        If pendingResult = System.Windows.Forms.DialogResult.None Then closePending = False Else MyBase.DialogResult = pendingResult
+        If Not closePending OrElse Not form.Enabled Then Return
+        If pendingResult = System.Windows.Forms.DialogResult.None Then closePending = False Else form.DialogResult = pendingResult
     End Sub
-
 End Class

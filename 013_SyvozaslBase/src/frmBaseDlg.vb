@@ -287,45 +287,21 @@ Protected Property RevertToOldLevel() As Boolean
         CloseForm()
     End Sub
 
-    ' Under Mono a modal form closes as soon as its DialogResult is set, by a button before its
-    ' Click handlers have run. As on .NET, that close waits here until they have run (or the next
-    ' message, when no button set it) and takes the DialogResult they leave: None keeps it open.
-    Private pendingResult As System.Windows.Forms.DialogResult
-    Private closePending As Boolean
+    ' Under Mono a modal form closes before its buttons' Click handlers have run: cModalClose.
+    Private ReadOnly modalClose As New cModalClose(Me)
     Public Shadows Property DialogResult() As System.Windows.Forms.DialogResult
         Get
-            Return If(closePending, pendingResult, MyBase.DialogResult)
+            Return modalClose.DialogResult
         End Get
         Set(ByVal value As System.Windows.Forms.DialogResult)
-            If closePending Then pendingResult = value Else MyBase.DialogResult = value
+            modalClose.DialogResult = value
         End Set
     End Property
     Protected Overrides Sub OnClosing(ByVal e As System.ComponentModel.CancelEventArgs)
-        If closePending Then
-            closePending = False
-            MyBase.DialogResult = pendingResult
-        ElseIf Me.Modal AndAlso MyBase.DialogResult <> System.Windows.Forms.DialogResult.None Then
-            e.Cancel = True
-            pendingResult = MyBase.DialogResult
-            closePending = True
-            Dim ctl As System.Windows.Forms.Control = GetNextControl(Me, True)
-            Do While ctl IsNot Nothing
-                RemoveHandler ctl.Click, AddressOf CloseAfterClick
-                If TypeOf ctl Is Button AndAlso CType(ctl, Button).DialogResult = pendingResult Then AddHandler ctl.Click, AddressOf CloseAfterClick
-                ctl = GetNextControl(ctl, True)
-            Loop
-            BeginInvoke(New EventHandler(AddressOf CloseAfterClick), Me, EventArgs.Empty)
-            Return
-        End If
-        MyBase.OnClosing(e)
+        If modalClose.Closing(e) Then MyBase.OnClosing(e)
     End Sub
     Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
-        If Not closePending Then MyBase.OnFormClosing(e)
-    End Sub
-    Private Sub CloseAfterClick(ByVal sender As Object, ByVal e As EventArgs)
-        ' Not Enabled: a Click handler has a dialog of its own open; the button calls again.
-        If Not closePending OrElse Not Me.Enabled Then Return
-        If pendingResult = System.Windows.Forms.DialogResult.None Then closePending = False Else MyBase.DialogResult = pendingResult
+        If Not modalClose.Pending Then MyBase.OnFormClosing(e)
     End Sub
     Public Overridable Function HandleApplicationKey(ByVal key As System.Windows.Forms.Keys, ByVal modifier As System.Windows.Forms.Keys) As Boolean
         Return False

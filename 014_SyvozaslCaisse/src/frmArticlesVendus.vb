@@ -124,7 +124,7 @@ Public Class frmArticlesVendus
     Private Sub DSCaisseJour_BeforeFill(ByVal sender As Object, ByVal e As C1.Data.FillEventArgs) Handles DSCaisseJour.BeforeFill
         ' As in the till edit screen: the lines of sales modified since are left out.
         e.Filter.Add(New FilterCondition(DSCaisseJour, dvCaisseListeArt.TableViewName, "idPreviousTicket IS NULL"))
-        e.Filter.Add(New FilterCondition(DSCaisseJour, dvCaisseListeArt.TableViewName, "idCaisse IN (" & String.Join(",", idCaisses) & ")"))
+        e.Filter.Add(New FilterCondition(DSCaisseJour, dvCaisseListeArt.TableViewName, "idCaisse IN ({0})", idCaisses))
     End Sub
 
     Protected Overrides Sub PrepareHeaders()

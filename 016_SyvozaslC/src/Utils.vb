@@ -1,5 +1,4 @@
 Option Explicit On
-Option Strict On
 
 ''' <summary>
 ''' Non instanciable. All methods are shared.

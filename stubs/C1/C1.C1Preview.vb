@@ -2,10 +2,10 @@
 ' callers in this code base: only the members they use. A C1PrintDocument holds render objects
 ' (RenderTable, RenderText, RenderArea, RenderImage, RenderRichText) with their styles; Generate
 ' lays them out into pages in millimetres (text measured with System.Drawing, tables split
-' between rows, page footers with [PageNo] and [PageCount]); the pages are drawn on a Graphics for
-' the preview, printed through System.Drawing.Printing, and exported by file extension: .pdf (each
-' page as an image), .jpg/.png/.bmp/.gif (page images), .htm/.html (the texts and tables) and .xls
-' (the texts and tables as an XML spreadsheet).
+' between rows, their header rows repeated, page footers with [PageNo] and [PageCount]); the
+' pages are drawn on a Graphics for the preview, printed through System.Drawing.Printing, and
+' exported by file extension: .pdf (each page as an image), .jpg/.png/.bmp/.gif (page images),
+' .htm/.html (the texts and tables) and .xls (the texts and tables as an XML spreadsheet).
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Imaging
 Imports System.Drawing.Printing
@@ -345,7 +345,6 @@ Namespace C1.C1Preview
 	End Class
 
 	Public Class ImageAlign
-		Public Property AlignHorz() As AlignHorzEnum = AlignHorzEnum.Center
 		Public Property AlignVert() As ImageAlignVertEnum = ImageAlignVertEnum.Center
 		Public Property StretchHorz() As Boolean
 		Public Property StretchVert() As Boolean
@@ -1031,6 +1030,8 @@ Namespace C1.C1Preview
 		Private _cols As New TableColCollection()
 		Private _cellStyle As New Style()
 		Private _rowGroups As New TableVectorGroupCollection()
+		''' <summary>The first rows, drawn again at the top of each page the table runs onto.</summary>
+		Friend HeaderRows As Integer
 
 		Public Sub New()
 			_cells = New TableCellCollection(Me)
@@ -1188,6 +1189,8 @@ Namespace C1.C1Preview
 		Public Height As Double
 		Public Draw As BandDrawer
 		Public BreakBefore As Boolean
+		''' <summary>Drawn first on a page that this band starts (its table's header rows).</summary>
+		Public Header As Band
 		Public ReadOnly Texts As New List(Of String)
 
 		Public Sub New(ByVal height As Double, ByVal draw As BandDrawer)
@@ -1306,6 +1309,7 @@ Namespace C1.C1Preview
 				borders(i) = TryCast(own.Side("Borders", i), LineDef)
 			Next
 			Dim result As New List(Of Band)
+			Dim heads As New Dictionary(Of Band, Band)
 			For k As Integer = 0 To content.Count - 1
 				Dim inner As Band = content(k)
 				Dim first As Boolean = (k = 0)
@@ -1329,6 +1333,13 @@ Namespace C1.C1Preview
 											 If last AndAlso borders(3) IsNot Nothing Then borders(3).Draw(g, bx, by + boxH, bx + w, by + boxH)
 										 End Sub)
 				b.Texts.AddRange(inner.Texts)
+				b.BreakBefore = inner.BreakBefore
+				Dim ih As Band = inner.Header
+				If ih IsNot Nothing AndAlso Not heads.ContainsKey(ih) Then
+					heads(ih) = New Band(ih.Height, Sub(g, x, y, page) ih.Draw(g, x + offX + pd(0), y, page))
+					heads(ih).Texts.AddRange(ih.Texts)
+				End If
+				If ih IsNot Nothing Then b.Header = heads(ih)
 				result.Add(b)
 			Next
 			If ro.BreakBefore = BreakEnum.Page Then result(0).BreakBefore = True
@@ -1472,7 +1483,9 @@ Namespace C1.C1Preview
 			Next
 			' Row groups joined by a spanning cell.
 			Dim r0 As Integer = 0
+			Dim headBands As Integer = 0
 			While r0 < nRows
+				If r0 <= t.HeaderRows AndAlso t.HeaderRows < nRows Then headBands = result.Count
 				Dim r1 As Integer = spanEnd(r0)
 				Dim rr As Integer = r0
 				While rr <= r1
@@ -1540,6 +1553,12 @@ Namespace C1.C1Preview
 				End If
 				r0 = r1 + 1
 			End While
+			If headBands > 0 Then
+				Dim head As Band = Band.Join(result.GetRange(0, headBands))
+				For i As Integer = headBands To result.Count - 1
+					result(i).Header = head
+				Next
+			End If
 			Return result
 		End Function
 
@@ -1660,7 +1679,6 @@ Namespace C1.C1Preview
 
 	Public Class DocumentInfo
 		Public Property Title() As String = ""
-		Public Property Author() As String = ""
 	End Class
 
 	''' <summary>A page made by Generate: the bands placed on it and their tops in millimetres.</summary>
@@ -1767,6 +1785,10 @@ Namespace C1.C1Preview
 						pages.Add(New LaidPage())
 						y = 0
 						RaiseEvent PageChanged(Me, New PageEventArgs(pages.Count - 1))
+						If b.Header IsNot Nothing Then
+							pages(pages.Count - 1).Items.Add(New KeyValuePair(Of Band, Double)(b.Header, 0))
+							y = b.Header.Height
+						End If
 					End If
 					pages(pages.Count - 1).Items.Add(New KeyValuePair(Of Band, Double)(b, y))
 					y += b.Height

@@ -19,12 +19,6 @@ Namespace C1.C1Zip
 				Return Entry.FullName
 			End Get
 		End Property
-
-		Public ReadOnly Property SizeUncompressed() As Long
-			Get
-				Return Entry.Length
-			End Get
-		End Property
 	End Class
 
 	''' <summary>The entries of an open zip file.</summary>

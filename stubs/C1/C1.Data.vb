@@ -78,15 +78,35 @@ Namespace C1.Data
 		End Sub
 	End Class
 
-	''' <summary>A WHERE fragment, in the server's SQL, for one table view of a dataset.</summary>
+	''' <summary>A WHERE fragment, in the server's SQL, for one table view of a dataset. Given
+	''' values, each {n} of it stands for the n-th value, sent as an SqlParameter (a list that
+	''' is not a string as one parameter per item, comma separated).</summary>
 	Public Class FilterCondition
 		Friend ReadOnly TableName As String
 		Friend ReadOnly Condition As String
+		Friend ReadOnly Values As Object()
 
-		Public Sub New(ByVal ds As C1DataSet, ByVal tableName As String, ByVal condition As String)
+		Public Sub New(ByVal ds As C1DataSet, ByVal tableName As String, ByVal condition As String, ByVal ParamArray values As Object())
 			Me.TableName = tableName
 			Me.Condition = condition
+			Me.Values = values
 		End Sub
+
+		''' <summary>The condition as sent by cmd, its values bound to cmd's parameters.</summary>
+		Friend Function Bind(ByVal cmd As SqlCommand) As String
+			If Values.Length = 0 Then Return Condition
+			Dim names As New List(Of String)
+			For Each v As Object In Values
+				Dim items As IEnumerable = If(TypeOf v Is String, Nothing, TryCast(v, IEnumerable))
+				Dim list As New List(Of String)
+				For Each item As Object In If(items, {v})
+					list.Add("@f" & cmd.Parameters.Count)
+					cmd.Parameters.AddWithValue(list.Last, item)
+				Next
+				names.Add(String.Join(",", list))
+			Next
+			Return String.Format(Condition, names.ToArray())
+		End Function
 
 		Public Sub New(ByVal tableView As TableView, ByVal condition As String)
 			Me.New(tableView.DataSet, tableView.Name, condition)
@@ -326,11 +346,12 @@ Namespace C1.Data
 					Next
 					Dim sql As String = "SELECT " & String.Join(", ", fields) & " FROM " & CStr(t.ExtendedProperties("Source"))
 					Dim where As New List(Of String)
-					For Each c As FilterCondition In e.Filter
-						If String.Equals(c.TableName, t.TableName, StringComparison.OrdinalIgnoreCase) AndAlso Not String.IsNullOrEmpty(c.Condition) Then where.Add("(" & c.Condition & ")")
-					Next
-					If where.Count > 0 Then sql &= " WHERE " & String.Join(" AND ", where)
-					Using cmd As SqlCommand = cx.Command(sql)
+					Using cmd As SqlCommand = cx.Command("")
+						For Each c As FilterCondition In e.Filter
+							If String.Equals(c.TableName, t.TableName, StringComparison.OrdinalIgnoreCase) AndAlso Not String.IsNullOrEmpty(c.Condition) Then where.Add("(" & c.Bind(cmd) & ")")
+						Next
+						If where.Count > 0 Then sql &= " WHERE " & String.Join(" AND ", where)
+						cmd.CommandText = sql
 						Using rd As SqlDataReader = cmd.ExecuteReader()
 							If Not merge Then t.Clear()
 							t.BeginLoadData()

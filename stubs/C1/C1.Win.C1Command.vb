@@ -6,14 +6,11 @@ Namespace C1.Win.C1Command
 
 	Public Enum VisualStyle
 		Custom = 0
-		System = 1
 		Classic = 2
 		Office2007Blue = 3
 		Office2007Silver = 4
 		Office2007Black = 5
 		Office2010Blue = 6
-		Office2010Silver = 7
-		Office2010Black = 8
 	End Enum
 
 	Public Enum TabStyleEnum
@@ -120,19 +117,6 @@ Namespace C1.Win.C1Command
 
 	Public Class ClickEventArgs
 		Inherits EventArgs
-
-		Private ReadOnly _link As C1CommandLink
-
-		Public Sub New(ByVal link As C1CommandLink)
-			_link = link
-		End Sub
-
-		''' <summary>The link that was clicked, if the command was clicked through one.</summary>
-		Public ReadOnly Property CallerLink() As C1CommandLink
-			Get
-				Return _link
-			End Get
-		End Property
 	End Class
 
 	Public Delegate Sub ClickEventHandler(ByVal sender As Object, ByVal e As ClickEventArgs)
@@ -368,7 +352,7 @@ Namespace C1.Win.C1Command
 
 		Private Sub Button_Click(ByVal sender As Object, ByVal e As EventArgs)
 			Dim l As C1CommandLink = CType(CType(sender, ToolStripItem).Tag, C1CommandLink)
-			l.Command.Invoke(New ClickEventArgs(l))
+			l.Command.Invoke(New ClickEventArgs())
 		End Sub
 	End Class
 

@@ -187,6 +187,8 @@ Namespace C1.Win.C1FlexGrid
 		Office2007Black
 	End Enum
 
+	''' <summary>A printed cell's text wraps: Wrap as the grid shows it (in rows higher than the
+	''' default), WrapOverflow wherever it is wider than its column.</summary>
 	Public Enum WrapTextEnum
 		Wrap
 		WrapOverflow
@@ -3046,14 +3048,42 @@ Namespace C1.Win.C1FlexGrid
 			End Get
 		End Property
 
-		''' <summary>A table of the document holding the source grid's shown rows and columns as displayed.</summary>
+		''' <summary>A table of the document holding the source grid's shown rows and columns as
+		''' displayed, its fixed rows on top of each page (RepeatFixedRows). Wider than the page within
+		''' the margins, it is laid out by column ranges, each from a new page (ByColAndRow); broken by
+		''' rows only, it is Nothing on a portrait page and narrowed to the page on a landscape one.</summary>
 		Public Function PrepareTable(ByVal doc As Global.C1.C1Preview.C1PrintDocument) As Global.C1.C1Preview.RenderTable
+			If _printInfo.ShowProgressForm Then Global.System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 			Dim src = _source
 			Dim hidden = src.GetLayout().Hidden
 			Dim rows = Enumerable.Range(0, src.Rows.Count).Where(Function(r) Not hidden(r)).ToList()
 			Dim cols = Enumerable.Range(0, src.Cols.Count).Where(Function(c) src.Cols(c).Visible).ToList()
-			Dim table As New Global.C1.C1Preview.RenderTable(doc)
+			Dim fit = (_printParameters.PrintGridFlags And PrintGridFlags.FitToPageWidth) <> 0 OrElse _printInfo.FillAreaWidth = FillEmptyEnum.FillInner
+			Dim m = _printInfo.PageSettings.Margins
+			Dim room = doc.PageSizeMm.Width - (m.Left + m.Right) * 0.254
+			Dim mm As Func(Of Integer, Double) = Function(c) src.Cols(c).WidthDisplayOrSize() * 25.4 / 96.0
+			If fit OrElse cols.Sum(mm) <= room Then Return Fill(New Global.C1.C1Preview.RenderTable(doc), rows, cols, fit)
+			If _printInfo.PageBreak = PageBreaksEnum.ByAutoRow Then
+				If Not doc.PageLayout.PageSettings.Landscape Then Return Nothing
+				Return Fill(New Global.C1.C1Preview.RenderTable(doc), rows, cols, True)
+			End If
+			Dim paged = CType(Fill(New ColumnPagesTable, rows, cols, False), ColumnPagesTable)
+			Dim part As New List(Of Integer)
+			For Each c In cols
+				If part.Count > 0 AndAlso part.Sum(mm) + mm(c) > room Then
+					paged.Parts.Add(Fill(New Global.C1.C1Preview.RenderTable(doc), rows, part, False))
+					part = New List(Of Integer)
+				End If
+				part.Add(c)
+			Next
+			paged.Parts.Add(Fill(New Global.C1.C1Preview.RenderTable(doc), rows, part, False))
+			Return paged
+		End Function
+
+		Private Function Fill(ByVal table As Global.C1.C1Preview.RenderTable, ByVal rows As List(Of Integer), ByVal cols As List(Of Integer), ByVal fit As Boolean) As Global.C1.C1Preview.RenderTable
+			Dim src = _source
 			table.Style.GridLines.All = Global.C1.C1Preview.LineDef.Default
+			If _printInfo.RepeatFixedRows Then table.HeaderRows = rows.Where(Function(r) r < src.Rows.Fixed).Count()
 			For i = 0 To rows.Count - 1
 				For j = 0 To cols.Count - 1
 					Dim r = rows(i), c = cols(j)
@@ -3064,6 +3094,7 @@ Namespace C1.Win.C1FlexGrid
 					If r >= src.Rows.Fixed AndAlso src.Cols(c).DataType Is GetType(Boolean) Then text = If(v IsNot Nothing AndAlso CBool(v), "X", "")
 					Dim cell = table.Cells(i, j)
 					cell.Text = text
+					If _printInfo.WrapText = WrapTextEnum.Wrap AndAlso src.Rows(r).Height <= src.Rows.DefaultSize Then cell.Style.WordWrap = False
 					Dim st = src.EffectiveStyle(r, c, HighLight = HighLightEnum.Always)
 					cell.Style.Font = st.Font
 					If st.BackColor.ToArgb() <> src.Styles.Normal.BackColor.ToArgb() Then cell.Style.BackColor = st.BackColor
@@ -3078,7 +3109,6 @@ Namespace C1.Win.C1FlexGrid
 					End If
 				Next
 			Next
-			Dim fit = (_printParameters.PrintGridFlags And PrintGridFlags.FitToPageWidth) <> 0 OrElse _printInfo.FillAreaWidth = FillEmptyEnum.FillInner
 			Dim total = Math.Max(1, cols.Sum(Function(c) src.Cols(c).WidthDisplayOrSize()))
 			For j = 0 To cols.Count - 1
 				Dim w = src.Cols(cols(j)).WidthDisplayOrSize()
@@ -3089,6 +3119,28 @@ Namespace C1.Win.C1FlexGrid
 				End If
 			Next
 			Return table
+		End Function
+	End Class
+
+	''' <summary>A grid printout wider than the page: the whole grid (for the exports), laid out
+	''' as its column ranges (Parts) one after the other, each from a new page.</summary>
+	Friend Class ColumnPagesTable
+		Inherits Global.C1.C1Preview.RenderTable
+
+		Friend ReadOnly Parts As New List(Of Global.C1.C1Preview.RenderTable)
+
+		Friend Overrides Function LayoutContent(ByVal ctx As Global.C1.C1Preview.LayoutContext, ByVal chain As Global.C1.C1Preview.StyleChain, ByVal width As Double, ByVal height As Double) As List(Of Global.C1.C1Preview.Band)
+			Dim bands As New List(Of Global.C1.C1Preview.Band)
+			For Each p In Parts
+				Dim pb = p.LayoutContent(ctx, chain, width, height)
+				If bands.Count > 0 AndAlso pb.Count > 0 Then pb(0).BreakBefore = True
+				bands.AddRange(pb)
+			Next
+			Return bands
+		End Function
+
+		Friend Overrides Function NaturalWidth(ByVal ctx As Global.C1.C1Preview.LayoutContext, ByVal chain As Global.C1.C1Preview.StyleChain, ByVal avail As Double) As Double
+			Return Parts.Max(Function(p) p.NaturalWidth(ctx, chain, avail))
 		End Function
 	End Class
 

@@ -67,7 +67,6 @@ Namespace C1.Win.C1List
 	Public Class MismatchEventArgs
 		Inherits EventArgs
 		Public ReadOnly Property NewEntry As String
-		Public Property Reposition As Boolean
 		Public Sub New(ByVal text As String)
 			NewEntry = text
 		End Sub

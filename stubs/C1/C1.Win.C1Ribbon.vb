@@ -7,14 +7,10 @@ Namespace C1.Win.C1Ribbon
 
 	Public Enum VisualStyle
 		Custom = 0
-		System = 1
 		Office2007Blue = 2
 		Office2007Silver = 3
 		Office2007Black = 4
 		Office2010Blue = 5
-		Office2010Silver = 6
-		Office2010Black = 7
-		Windows7 = 8
 	End Enum
 
 	''' <summary>Colours standing for each visual style.</summary>
@@ -23,9 +19,9 @@ Namespace C1.Win.C1Ribbon
 			Select Case style
 				Case VisualStyle.Office2007Blue, VisualStyle.Office2010Blue
 					Return Color.FromArgb(191, 219, 255)
-				Case VisualStyle.Office2007Silver, VisualStyle.Office2010Silver
+				Case VisualStyle.Office2007Silver
 					Return Color.FromArgb(221, 225, 230)
-				Case VisualStyle.Office2007Black, VisualStyle.Office2010Black
+				Case VisualStyle.Office2007Black
 					Return Color.FromArgb(150, 150, 150)
 				Case Else
 					Return SystemColors.Control
@@ -934,12 +930,6 @@ Namespace C1.Win.C1Ribbon
 				If value IsNot Nothing Then value.Owner = Me
 				RebuildTopBar()
 			End Set
-		End Property
-
-		Public ReadOnly Property ConfigToolBar() As RibbonConfigToolBar
-			Get
-				Return _config
-			End Get
 		End Property
 
 		Public Property ConfigToolBarHolder() As RibbonConfigToolBar

@@ -39,12 +39,14 @@ Namespace SyvozaslStock
             combo.DataSource = form.GetType().GetField(listField, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
         End Sub
 
-        ''' <summary>Runs the screen's FillGrid and returns the conditions its dataset's Fill got.</summary>
+        ''' <summary>Runs the screen's FillGrid and returns the conditions its dataset's Fill got, each
+        ''' with its parameter values after a "|".</summary>
         Private Shared Function FillConditions(form As Form, ds As C1.Data.C1DataSet) As List(Of String)
             Dim conditions As New List(Of String)
             AddHandler ds.BeforeFill, Sub(s, e)
                                           For Each c In e.Filter
-                                              conditions.Add(CStr(GetType(C1.Data.FilterCondition).GetField("Condition", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(c)))
+                                              Dim values = CType(GetType(C1.Data.FilterCondition).GetField("Values", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(c), Object())
+                                              conditions.Add(CStr(GetType(C1.Data.FilterCondition).GetField("Condition", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(c)) & If(values.Length = 0, "", " | " & String.Join(",", values)))
                                           Next
                                       End Sub
             Dim ex = Assert.Throws(Of TargetInvocationException)(Sub() form.GetType().GetMethod("FillGrid", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing))
@@ -79,7 +81,7 @@ Namespace SyvozaslStock
                 Assert.Equal("Couleur : ROUGE", f.lblExtFilter.Text)
 
                 Dim conditions = FillConditions(f, f.DSStockArt)
-                Assert.Equal({"qtt <= 5", "qtt <> 0", "id >= 100", "[couleur] like 'ROUGE%'"}, conditions)
+                Assert.Equal({"qtt <= 5", "qtt <> 0", "id >= 100", "[couleur] like {0} + '%' | ROUGE"}, conditions)
             End Using
         End Sub
 

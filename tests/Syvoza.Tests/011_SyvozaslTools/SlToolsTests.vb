@@ -6,16 +6,12 @@ Imports Syvoza.slConfigMgr
 <Collection("slTools trace")>
 Public Class SlToolsTraceTests
 
-    ' The line that SyvozaTraceConfig's frmTraceCfg serializes into defs.gTraceFileName.
-    Public Class cLine
-        Public className As String
-        Public value As Int32
-    End Class
-
+    ' The lines that SyvozaTraceConfig's frmTraceCfg serializes into defs.gTraceFileName.
     Private Shared Function SaveLevels(ByVal className As String, ByVal level As Integer) As String
         Dim fileName As String = Path.GetTempFileName
+        Dim lines As New List(Of Syvoza.TraceConfig.frmTraceCfg.cLine) From {New Syvoza.TraceConfig.frmTraceCfg.cLine With {.className = className, .value = level}}
         Using fs As New FileStream(fileName, FileMode.Create)
-            Call New XmlSerializer(GetType(List(Of cLine))).Serialize(fs, New List(Of cLine) From {New cLine With {.className = className, .value = level}})
+            Call New XmlSerializer(lines.GetType()).Serialize(fs, lines)
         End Using
         Return fileName
     End Function

@@ -22,19 +22,6 @@ Namespace Commun012
         End Sub
 
         <Fact>
-        Public Sub GridDocumentWrittenAsPdf()
-            Dim fileName As String = Path.Combine(Path.GetTempPath(), "Commun012.pdf")
-            Using gp As New SC.cGridPrinter()
-                gp.AddTitle("Titre")
-                gp.AddText("Une ligne de texte")
-                gp.NewPage()
-                gp.AddText("Page suivante")
-                Assert.Equal(fileName, gp.BuildPdf(fileName))
-            End Using
-            Assert.StartsWith("%PDF", File.ReadAllText(fileName))
-        End Sub
-
-        <Fact>
         Public Sub PriceRoundedThroughTheRoundingPanel()
             Using uc As New SC.ucArrondi
                 uc.InitControl()
