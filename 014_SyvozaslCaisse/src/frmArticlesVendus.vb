@@ -124,9 +124,9 @@ Public Class frmArticlesVendus
     Private Sub DSCaisseJour_BeforeFill(ByVal sender As Object, ByVal e As C1.Data.FillEventArgs) Handles DSCaisseJour.BeforeFill
         ' As in the till edit screen: the lines of sales modified since are left out.
         e.Filter.Add(New FilterCondition(DSCaisseJour, dvCaisseListeArt.TableViewName, "idPreviousTicket IS NULL"))
-        e.Filter.Add(New FilterCondition(DSCaisseJour, dvCaisseListeArt.TableViewName, "idCaisse IN (" & String.Join(",", idCaisses) & ")"))
+        e.Filter.Add(New FilterCondition(DSCaisseJour, dvCaisseListeArt.TableViewName, "idCaisse IN ({0})", idCaisses))
         ' Nor are the lines of cancelled sales, as in the till's figures (cCaisseInfo).
-        e.Filter.Add(New FilterCondition(DSCaisseJour, dvCaisseListeArt.TableViewName, "(ISNULL(optionTicket, 0) & " & CInt(slBase.TicketOptions.Annule) & ") = 0"))
+        e.Filter.Add(New FilterCondition(DSCaisseJour, dvCaisseListeArt.TableViewName, "(ISNULL(optionTicket, 0) & {0}) = 0", CInt(slBase.TicketOptions.Annule)))
     End Sub
 
     Protected Overrides Sub PrepareHeaders()

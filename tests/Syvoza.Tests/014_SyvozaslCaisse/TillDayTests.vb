@@ -179,7 +179,7 @@ Namespace SyvozaslCaisse
                 Dim e As New C1.Data.FillEventArgs(New C1.Data.FilterConditions)
                 [Call](f, "DSCaisseJour_BeforeFill", f.DSCaisseJour, e)
                 Dim conditions = e.Filter.Select(Function(c) CStr(GetType(C1.Data.FilterCondition).GetField("Condition", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(c)))
-                Assert.Contains(conditions, Function(c) c = "(ISNULL(optionTicket, 0) & " & CInt(TicketOptions.Annule) & ") = 0")
+                Assert.Contains(conditions, Function(c) c = "(ISNULL(optionTicket, 0) & {0}) = 0")
             End Using
         End Sub
 
