@@ -216,6 +216,9 @@ Public Class frmTraceActivation
         Dim opt As CTraceOpt
 
         opt = CType(traceOpt(prog), CTraceOpt)
+        ' Names differ by case under Mono, where Save would make a new file beside the program's own:
+        ' a file named in another case (Etiq.exe.config for "etiq.exe.config") is the one written.
+        If Not File.Exists(filename) Then filename = If(Array.Find(Directory.GetFiles("."), Function(f) String.Compare(Path.GetFileName(f), filename, True) = 0), filename)
         doc.XmlResolver = Nothing
         Try
             doc.Load(filename)

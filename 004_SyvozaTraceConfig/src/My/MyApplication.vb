@@ -45,6 +45,13 @@ Namespace My
 			Dim localSyvozaException As New SyvozaException( "Exception Générale TraceConfig", e.Exception )
 			exceptionHandler.OnThreadException( New Threading.ThreadExceptionEventArgs( localSyvozaException ) )
 			tr.TraceFunctionExit
+			' As on .NET, the program ends after the error dialog, whichever button is pressed. Under Mono
+			' the Application.Exit that follows would end only the loop of the dialog open at the time
+			' (F5 in frmTraceCfg) and leave the process running with no window.
+			If e.ExitApplication Then
+				OnShutdown
+				End
+			End If
 		End Sub
 	End Class
 
