@@ -122,7 +122,7 @@ Public Class frmModifPrix
 
         ' Users above the Directeur level cannot change the average purchase price;
         ' rbPrixVenteSolde stays the default choice.
-        If gAccessRights.GetLevel > AccessLevel.Admin Then Me.rbPAM.Visible = False
+        If gAccessRights.GetLevel > AccessRightsLevel.Directeur Then Me.rbPAM.Visible = False
         ' Hidden at start because the default choice is rbPrixVenteSolde; SetPAM shows it.
         pnlPAM.Visible = False
 

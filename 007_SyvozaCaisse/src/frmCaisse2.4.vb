@@ -620,7 +620,7 @@ Partial Public Class frmCaisse2
     Private Sub mnuOptLevel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOptLevel.Click
         ' ChangeLevel returns the level now in force, and that level is shown to the user.
         Dim accLev As AccessLevel = gAccessRights.ChangeLevel()
-        SyvozaMessage.Show(String.Format(My.Resources.TxtFormatVousEtesEnNiveauDUtilisation0, accLev), My.Resources.TitleNiveauUtilisateur)
+        SyvozaMessage.Show(String.Format(My.Resources.TxtFormatVousEtesEnNiveauDUtilisation0, CInt(accLev)), My.Resources.TitleNiveauUtilisateur)
     End Sub
 
     Protected Overrides Sub OpenMessages()

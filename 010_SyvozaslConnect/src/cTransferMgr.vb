@@ -167,7 +167,7 @@ Public Class cTransferMgr
 
     Public Enum transferType As Integer
         image
-        fullTransfer
+        fullTransfer = image
     End Enum
 
     ''' <summary>

@@ -16,6 +16,11 @@ Public Enum AccessLevel As Integer
     RESPMAG = L4
 End Enum
 
+''' <summary>Directeur: le niveau Admin (L1).</summary>
+Public Enum AccessRightsLevel As Integer
+    Directeur = AccessLevel.L1
+End Enum
+
 Public Enum DestType As Integer
     None = 0
     Fourn
@@ -131,22 +136,22 @@ Public Enum PosteAccess As Integer
     ' bloquer le détail des comptes lorsque fermeture de caisse
     HideFourn = 1 << 8
     ' 	masquer les fournisseurs dans les produits sur ce pdv ?
-    AccesBon_Valorise = 1 << 9
-    AccesBonComValorises = 1 << 10
-    BonReceptionStock = 1 << 11
+    AccesBon_Valorise = AllowQteNeg
+    AccesBonComValorises = AllowComQteNeg
+    BonReceptionStock = AllowQteNeg
     BonVenteStock = 1 << 12
-    Caisse = 1 << 13
+    Caisse = AllowArtDivers
     DisableRegPaiementCheque = 1 << 14
-    InfoStock = 1 << 15
+    InfoStock = PeriodeSolde
     ModifPR = 1 << 16
     peBonRetourDEPOTOrDEPOTRETOUR = 1 << 17
-    peBonsSortie = 1 << 18
-    slAdmin = 1 << 19
-    Stock = 1 << 20
-    TicketR = 1 << 21
-    UserMag = 1 << 22
-    VisualiseSolde = 1 << 23
-    wManageFournPrices = 1 << 24
+    peBonsSortie = AllowQteNeg
+    slAdmin = PeriodeSolde
+    Stock = AllowQteNeg
+    TicketR = AllowQteNeg
+    UserMag = AllowArtDivers
+    VisualiseSolde = PeriodeSolde
+    wManageFournPrices = AllowChangePV
     AccDroitPointageVendeur = HasPointeuse
     AdminModifPV = AllowChangePV
     AutorisationStocks0 = AllowQteNeg
@@ -179,7 +184,7 @@ Public Enum FilterTableType As Integer
     DateFilter
     Client
     CliMag
-    Magasinier
+    Magasinier = Magasin
     ClientMag2 = CliMag
     fctClient = Client
     fctCliMag = CliMag
@@ -197,7 +202,6 @@ Public Enum ModeVisualisation
     Modification
     Saisie
     Normal
-    ReadOnly_
     Stock
     TypeDeBon
     VisualisationMulti
@@ -209,6 +213,7 @@ Public Enum ModeVisualisation
     ModeEdition = Modification
     Modify = Modification
     [ReadOnly] = Consultation
+    ReadOnly_ = Consultation
     Visualisation = Consultation
 End Enum
 
@@ -483,8 +488,8 @@ Public Enum TypeMail As Byte
     Interne = 3
     Fidelite = 4
     Liste = 5
-    Téléphone
     DERNIER
+    Téléphone
 End Enum
 
 Public Enum ModeModifArticlePA As Integer

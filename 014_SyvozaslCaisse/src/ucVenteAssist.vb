@@ -66,8 +66,8 @@ Public Class ucVenteAssist
         Next
 
         If gAdminOptMgr.HasRight(PosteAccess.Caisse) Then
-            ' Id 0 stands for the miscellaneous item. It is offered only to staff with till
-            ' rights.
+            ' Id 0 stands for the miscellaneous item. It is offered only where the poste may
+            ' enter miscellaneous items.
             AddButton(My.Resources.TxtArtDivers, TypeButton.Article, 0L)
         End If
     End Sub

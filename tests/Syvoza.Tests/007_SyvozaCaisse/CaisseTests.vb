@@ -147,7 +147,7 @@ Namespace SyvozaCaisse
                         End Sub)
                     till.mnuOptLevel.PerformClick()
                     Assert.Equal(AccessLevel.Admin, slBase.defs.gAccessRights.GetLevel)
-                    Assert.Contains("Vous êtes en niveau d'utilisation " & AccessLevel.Admin.ToString(), driver.Messages.Single())
+                    Assert.Contains("Vous êtes en niveau d'utilisation 1", driver.Messages.Single())
                 End Using
             End Using
         End Sub
