@@ -289,10 +289,10 @@ Public NotInheritable Class Utils
 
     ''' <summary>
     ''' Un code de moins de 13 chiffres est l'id de l'article (ean vide); à partir de 13 chiffres c'est un
-    ''' EAN, rendu dans ean, et l'id est 0: GetArtInfo le retrouve, comme dans frmVente.CheckArtCode.
+    ''' EAN, rendu dans ean, et l'id est -1: GetArtInfo le retrouve, comme dans frmVente.CheckArtCode.
     ''' </summary>
     Public Shared Function GetIdArtFromCode(ByVal code As String, ByRef ean As String) As Long
-        If code.Trim.Length >= 13 Then ean = code.Trim : Return 0
+        If code.Trim.Length >= 13 Then ean = code.Trim : Return -1
         ean = ""
         Return CLng(code)
     End Function

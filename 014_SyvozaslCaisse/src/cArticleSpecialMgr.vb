@@ -19,6 +19,13 @@ Public Class cArticleSpecialMgr
         End Using
     End Sub
 
+    ''' <summary>Articles spéciaux proposés à la vente (F11)</summary>
+    Public ReadOnly Property Articles As List(Of ArticleSpecial)
+        Get
+            Return lstArtSpe.Values.ToList
+        End Get
+    End Property
+
     ''' <summary>Le prix d'un article spécial à prix nul (prix libre) se saisit à la vente</summary>
     Public Function CanChangePV(ByVal idArtSpe As Long) As Boolean
         Dim art As ArticleSpecial = Nothing

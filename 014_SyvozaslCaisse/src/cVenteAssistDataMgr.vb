@@ -21,6 +21,8 @@ Public Class cVenteAssistDataMgr
 
     Public ReadOnly Property categList As Dictionary(Of Integer, String)
         Get
+            ' Hors connexion, pas de catégories: seul l'article divers est proposé.
+            If Not slConnect.defs.gTxMgr.isConnected Then Return New Dictionary(Of Integer, String)
             If _categList Is Nothing Then
                 _categList = Query("SELECT CAST(id AS bigint) AS id, nom FROM dbo.Categorie ORDER BY nom").ToDictionary(Function(c) CInt(c.id), Function(c) c.nom)
             End If

@@ -316,10 +316,11 @@ Partial Public Class frmCaisseEdit
 #End Region
 
     ''' <summary>
-    ''' Returns the position of the sale holding this ticket, or -1 when it is not in the list.
+    ''' Returns the position of the sale this ticket replaced (the one whose idPreviousTicket is
+    ''' this ticket), or -1 when there is none in the list.
     ''' </summary>
     Private Function ModifiedFrom(idTicket As Integer) As Integer
-        Dim ticketInfo As cVenteInfo = lstVentes.Values.FirstOrDefault(Function(p) p.idTicket = idTicket)
+        Dim ticketInfo As cVenteInfo = lstVentes.Values.FirstOrDefault(Function(p) p.idPreviousTicket.GetValueOrDefault = idTicket)
         If ticketInfo Is Nothing Then
             Return -1
         Else

@@ -577,7 +577,7 @@ Partial Public Class frmVente
                         cancel = True
 
                     ElseIf GetRowStatus(e.Row) = ArtStatusEnum.ArticleSpecial Then
-                        If Not gArtSpecialDataMgr.CanChangePV(e.Row) Then
+                        If Not gArtSpecialDataMgr.CanChangePV(CLng(fgTicket(e.Row, colDef.idArt))) Then
                             cancel = True
                         End If
 

@@ -114,6 +114,9 @@ Partial Public Class frmVente
       Me.KeyPreview = True
       If gAfficheurOptMgr IsNot Nothing AndAlso gAfficheurOptMgr.UseDisplay Then Me.theDisplay = New cAfficheur
       Me.InitAssistanceSaisieModele()
+      ' Aide à la vente (option du poste): ses boutons ajoutent les articles (InsertArticle).
+      Me.UcVenteAssist1.Visible = MyPoste.ShowAssistVente
+      If MyPoste.ShowAssistVente Then Me.UcVenteAssist1.InitPanel(Me.UcVenteAssist1.Width)
    End Sub
 
    ''' <summary>Saisie d'un article par le nom de son modèle (colonne modèle), comme dans la saisie des bons.</summary>
@@ -298,12 +301,12 @@ Partial Public Class frmVente
       End If
       Dim isEAN As Boolean = code.Length >= 13
       If gTxMgr.isConnected Then
-         Me.prArt.ChangeParamValue("idArt", If(isEAN, 0L, id))
+         Me.prArt.ChangeParamValue("idArt", If(isEAN, -1L, id))
          Me.prArt.ChangeParamValue("codeEAN", If(isEAN, code, ""))
          Me.prArt.Exec()
          Me.currentIdArt = Me.prArt.LngParamValue("idArt")
       Else
-         Me.currentIdArt = caisseBackup(If(isEAN, 0L, id), If(isEAN, code, ""))
+         Me.currentIdArt = caisseBackup(If(isEAN, -1L, id), If(isEAN, code, ""))
       End If
       If Me.currentIdArt <= 0 Then
          Me.DisplayError(My.Resources.ErrorCodeBarreInvalide & " : " & code)
@@ -579,20 +582,49 @@ Partial Public Class frmVente
       If s IsNot Nothing Then Me.fgTicket(row, colDef.obs) = s
    End Sub
 
-   ''' <summary>Article hors stock (F11): prestation ou service, choisi dans la liste des articles spéciaux.</summary>
+   ''' <summary>
+   ''' Article hors stock (F11): chèque cadeau ou service, choisi dans la liste des articles spéciaux.
+   ''' Un service demande son détail (frmEnterService, l'article de la ligne précédente proposé comme
+   ''' article confié), gardé sur la ligne pour la ligne Service enregistrée avec la vente.
+   ''' </summary>
    Private Sub SelectArtSpecial()
-      If Not Me.modeVente OrElse Not Me.btArtHorsStocks.Enabled Then Return
-      Dim art As New cService
-      Using frm As New frmEnterService
-         If frm.ShowDialog(art, Me.nomClient, 0) <> DialogResult.OK Then Return
+      If Not Me.modeVente OrElse Not Me.btArtHorsStocks.Enabled OrElse gArtSpecialDataMgr.Articles.Count = 0 Then Return
+      Dim artSpe As ArticleSpecial
+      Using frm As New frmList
+         If frm.ShowDialog(My.Resources.TxtArtHorsStocks, gArtSpecialDataMgr.Articles, "libelle", "id") <> DialogResult.OK Then Return
+         artSpe = gArtSpecialDataMgr.Articles.First(Function(a) a.id = CLng(frm.ResultValue))
       End Using
       Dim i As Integer = Me.fgTicket.Rows.Count - 1
-      Me.SetLine(i, art.idArtService, art.lbl, art.pv, 0, 0, 0)
+      Dim art As New cService With {.lbl = artSpe.libelle, .pv = CDbl(artSpe.PV)}
+      If artSpe.type = TypeArticleSpecial.Service Then
+         Using frm As New frmEnterService
+            If frm.ShowDialog(art, Me.nomClient, If(i > 1, CLng(Me.fgTicket(i - 1, colDef.idArt)), -1)) <> DialogResult.OK Then Return
+         End Using
+         If Not String.IsNullOrEmpty(art.nomClient) Then Me.nomClient = art.nomClient
+         Me.fgTicket.Rows(i).UserData = art
+      End If
+      Me.SetLine(i, artSpe.id, art.lbl, art.pv, CDbl(artSpe.PA), gTVAMgr.GetValue(artSpe.idTVA) * 100, 0)
       Me.fgTicket(i, colDef.image) = ArtStatusEnum.ArticleSpecial
       Me.fgTicket(i, colDef.obs) = art.obs
-      If Not String.IsNullOrEmpty(art.nomClient) Then Me.nomClient = art.nomClient
+      Me.articleListHasChanged = True
       Me.NewEntryRow()
       Me.RefreshTotal()
+   End Sub
+
+   ''' <summary>Une ligne Service (consultation et clôture des services) par ligne de service du ticket enregistré.</summary>
+   Private Sub SaveServices()
+      Using dc As New dcCaisseDataContext(gTxMgr.cx)
+         dc.Transaction = gTxMgr.CurrentTransaction
+         Dim idLignes = (From l In dc.TicketLignes Where l.idTicket = Me.IdTicket Order By l.id Select l.id).ToList
+         For Each r In Me.ArtRows()
+            Dim s As cService = TryCast(Me.fgTicket.Rows(r).UserData, cService)
+            If s IsNot Nothing Then
+               dc.Services.InsertOnSubmit(New Service With {.idArtSpe = CLng(Me.fgTicket(r, colDef.idArt)), .idTicketLigne = idLignes(r - 1),
+                                                            .idArtService = s.idArtService, .observation = s.obs, .nomClient = s.nomClient, .dateLivr = s.dateLivr})
+            End If
+         Next
+         dc.SubmitChanges()
+      End Using
    End Sub
 
    ''' <summary>Ctrl+F12: passage des prix en prix soldés (et retour).</summary>
@@ -822,35 +854,41 @@ Partial Public Class frmVente
    End Sub
 
    Private Sub tbTotal_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles tbTotal.KeyDown
-      Select Case e.KeyCode
-         Case Keys.Return
-            Me.tbTotal.ValidateText()
-            Me.fgTicket.Select()
-            e.Handled = True
-         Case Keys.End
-            Me.tbTotal.ValidateText()
-            Me.GestionEnd()
-            e.Handled = True
-         Case Keys.Escape
-            Me.RefreshTotal()
-            Me.fgTicket.Select()
-            e.Handled = True
-      End Select
+      ' Fin et Echap vont à HandleKeyboard (KeyPreview).
+      If e.KeyCode = Keys.Return Then
+         Me.tbTotal.ValidateText()
+         Me.fgTicket.Select()
+         e.Handled = True
+      End If
    End Sub
 
-   ''' <summary>Le total saisi est réparti sur les lignes comme une remise globale.</summary>
+   ''' <summary>
+   ''' Le total saisi est réparti sur les lignes comme une remise globale. Quand le focus passe au
+   ''' bouton Remise (focus Windows sous .NET, contrôle actif sous Mono), btRemise_Click remise le total.
+   ''' </summary>
    Private Sub tbTotal_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles tbTotal.Validated
-      Me.totalHasFocus = False
+      Me.totalHasFocus = Me.btRemise.Focused OrElse Me.ActiveControl Is Me.btRemise
       If Me.modeVente AndAlso Me.fgTicket.Rows.Count > 2 Then Me.ChangePrixTotal(True)
+   End Sub
+
+   Private Sub btRemise_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles btRemise.Leave
+      Me.totalHasFocus = False
    End Sub
 
    Private Sub UcVenteAssist1_InsertArticle(ByVal sender As Object, ByVal e As InsertArticleEventArgs) Handles UcVenteAssist1.InsertArticle
       If Not Me.modeVente OrElse Not Me.fgTicket.Enabled Then Return
       Dim i As Integer = Me.fgTicket.Rows.Count - 1
-      Dim stock As Double
-      If Not Me.CheckArtCode(e.IdArt.ToString) Then Return
-      stock = If(gTxMgr.isConnected, Me.prArt.DblParamValue("qteStock"), caisseBackup.Qte)
-      If Me.CheckInitialQte(i, stock) Then
+      Dim pv As Double = 0
+      If e.IdArt = 0 Then
+         ' Article divers: ligne DIVERS (id 0, comme dans l'édition de caisse) au prix saisi.
+         If cTools.EnterCurrency(My.Resources.TxtArtDivers, pv) Then
+            Me.SetLine(i, 0, "DIVERS", pv, 0, Utils.TVADivers, 0)
+            Me.fgTicket(i, colDef.image) = Nothing
+            Me.articleListHasChanged = True
+            Me.NewEntryRow()
+            Me.RefreshTotal()
+         End If
+      ElseIf Me.CheckArtCode(e.IdArt.ToString) AndAlso Me.CheckInitialQte(i, If(gTxMgr.isConnected, Me.prArt.DblParamValue("qteStock"), caisseBackup.Qte)) Then
          Me.AjoutLigne(i)
       End If
       Me.fgTicket.Select()
@@ -901,6 +939,8 @@ Partial Public Class frmVente
    Private Function GetOptionTicket() As Integer
       Dim o As Integer = Me.GetTicketOpt() And (TicketOptions.Detaxe Or TicketOptions.Acompte Or TicketOptions.Retour)
       If Me.codeBCarteCadeau <> -1 Then o = o Or TicketOptions.CarteCadeau
+      ' Une vente d'articles (ni acompte, ni carte cadeau, ni devis): le zoom horaire de la caisse la compte.
+      If Me.IsVenteStandard AndAlso Me.typeRegl <> TypeRegl.Devis Then o = o Or TicketOptions.Vente
       Return o
    End Function
 
@@ -914,7 +954,6 @@ Partial Public Class frmVente
       p.AddParam("idFidel", If(Me.fidelMgr Is Nothing, 0, Me.fidelMgr.CurrentFidelId))
       p.AddParam("optionTicket", Me.GetOptionTicket())
       p.AddParam("obs", If(Me.observations, "").Replace(vbCrLf, "¤"), 255, ParameterDirection.Input)
-      p.AddParam("idPreviousTicket", If(Me.changeVTInfo Is Nothing, 0, Me.changeVTInfo.idTicket))
       p.AddParam("idTicket", 0, ParameterDirection.InputOutput)
       Return p
    End Function
@@ -943,10 +982,12 @@ Partial Public Class frmVente
       Return p
    End Function
 
+   ''' <summary>Comme l'édition de caisse: sans le droit Stock, la procédure refuse un stock négatif (-1 dans checkStockNeg).</summary>
    Private Shared Function NewStockProc() As cProcExec
       Dim p As New cProcExec(kProcStock)
       p.AddParam("idTicket", 0)
       p.AddParam("annulation", 0)
+      If Not gAdminOptMgr.HasRight(PosteAccess.Stock) Then p.AddParam("checkStockNeg", 1, ParameterDirection.InputOutput)
       Return p
    End Function
 
@@ -969,8 +1010,11 @@ Partial Public Class frmVente
       tr.TraceFunctionEntry(False)
       Dim journal As String = Nothing
       Dim started As Boolean = False
+      ' Comme l'édition de caisse, une vente du jour sur la caisse passe au récapitulatif rapide.
+      Dim recap As Boolean = MyPoste.IsCaisse AndAlso Me.changeVTInfo Is Nothing AndAlso Me.dateTicket.Date = Today
       Try
          If Me.ventesHC.IsActive Then
+            recap = False
             gTxMgr.StartTransaction()
             started = True
             Me.ReplayJournal()
@@ -1006,6 +1050,7 @@ Partial Public Class frmVente
                Me.RunProc(p)
             Next
          End Using
+         If Me.swVente Is Nothing AndAlso Me.ArtRows().Any(Function(r) TypeOf Me.fgTicket.Rows(r).UserData Is cService) Then Me.SaveServices()
          Using p As cProcExec = NewReglProc()
             For Each x In Me.lstRegl
                p.ChangeParamValue("idTicket", Me.IdTicket)
@@ -1020,11 +1065,20 @@ Partial Public Class frmVente
             Using p As cProcExec = NewStockProc()
                p.ChangeParamValue("idTicket", Me.IdTicket)
                Me.RunProc(p)
+               If Me.swVente Is Nothing AndAlso Not gAdminOptMgr.HasRight(PosteAccess.Stock) AndAlso p.IntParamValue("checkStockNeg") = -1 Then
+                  Throw New cTools.SyvozaException(My.Resources.TxtStocksInsuffisants)
+               End If
             End Using
          End If
          If Me.changeVTInfo IsNot Nothing AndAlso Me.swVente Is Nothing Then
             ' La vente modifiée est annulée, et ses articles rendus au stock, au profit de la nouvelle.
             SqlUtils.ExecSimpleProc("SetTicketAnnul", "idTicket", Me.changeVTInfo.idTicket)
+            ' La vente remplacée porte l'id de celle qui la remplace ("Modifiée par").
+            Using cmd As New SqlClient.SqlCommand("UPDATE dbo.Ticket SET idPreviousTicket = @idTicket WHERE id = @idRemplace", gTxMgr.cx, gTxMgr.CurrentTransaction)
+               cmd.Parameters.AddWithValue("@idTicket", Me.IdTicket)
+               cmd.Parameters.AddWithValue("@idRemplace", Me.changeVTInfo.idTicket)
+               cmd.ExecuteNonQuery()
+            End Using
             SqlUtils.ExecSimpleProc("SetTicketOpt", "idTicket", Me.changeVTInfo.idTicket, "opt", Me.changeVTInfo.options Or TicketOptions.Annule)
             Using p As cProcExec = NewStockProc()
                p.ChangeParamValue("idTicket", Me.changeVTInfo.idTicket)
@@ -1057,16 +1111,20 @@ Partial Public Class frmVente
          ElseIf Me.typeRegl = TypeRegl.Avoir AndAlso CDbl(Me.tbTotal.Value) < 0 Then
             Me.numAvAc = caisseDataMgr.SaveAvoir(Me.dateTicket, -CDbl(Me.tbTotal.Value), If(Me.nomClient, ""), Me.IdTicket, If(Me.obsAvoir, ""), False, Now.AddYears(1))
          End If
+         If recap Then Me.AddToRecap()
 
          If started Then
             gTxMgr.CommitTransaction()
             started = False
             If Me.ShouldSaveEmpreinteTicket OrElse Me.changeVTInfo Is Nothing Then cFootprint.SaveTicketEmpreinte(Me.IdTicket, Me.ShouldSaveEmpreinteCaisse)
+            If Me.ShouldSaveEmpreinteTicket AndAlso Me.changeVTInfo IsNot Nothing Then cFootprint.SaveTicketEmpreinte(Me.changeVTInfo.idTicket, False)
          End If
+         If recap Then gCaisseRecap.SaveDataToFile()
          If File.Exists(Me.vtSaveFile) AndAlso Me.loadingFile Then File.Delete(Me.vtSaveFile)
          Return True
       Catch ex As Exception
          If started Then gTxMgr.RollbackTransaction()
+         If recap Then gCaisseRecap.RollbackData()
          tr.TraceMsg(ex.ToString, TraceLevel.Error)
          If interactive Then SyvozaMessage.Show(My.Resources.TxtUneErreurSEstProduiteDurantLaModificationDeLaVente, cTools.GetFullExceptionText(ex), My.Resources.TitleSaisieDesVentes)
          Return False
@@ -1080,6 +1138,25 @@ Partial Public Class frmVente
          tr.TraceFunctionExit()
       End Try
    End Function
+
+   ''' <summary>La vente au récapitulatif rapide (gCaisseRecap): montant, articles ou acompte versé / carte cadeau achetée, règlements.</summary>
+   Private Sub AddToRecap()
+      Dim total As Double = CDbl(Me.tbTotal.Value)
+      gCaisseRecap.AddVente(total)
+      If Me.codeBAcompte <> -1 Then
+         gCaisseRecap.AddAcompteVerse(total)
+      ElseIf Me.codeBCarteCadeau <> -1 Then
+         gCaisseRecap.AddCarteCadeauAchetee(total)
+      Else
+         For Each r In Me.ArtRows()
+            gCaisseRecap.AddArticle(CDbl(Me.fgTicket(r, colDef.qte)))
+         Next
+      End If
+      ' Un règlement différé ou un devis n'encaisse rien.
+      For Each x In Me.lstRegl.Where(Function(y) y.type <> TypeRegl.Differe AndAlso y.type <> TypeRegl.Devis)
+         gCaisseRecap.AddRegl(x.type, x.montant, x.desc)
+      Next
+   End Sub
 
    ''' <summary>En ligne l'appel est exécuté; hors ligne il est écrit dans le journal.</summary>
    Private Sub RunProc(ByVal p As cProcExec)
