@@ -522,8 +522,8 @@ Public Enum TicketOptions
     Annule = 1 << 1
     Acompte = 1 << 2
     Retour = 1 << 3
-    CarteCadeau = 1 << 4
-    Vente = 1 << 5
+    CarteCadeau = 1 << 5
+    Vente = 1 << 4
     Annulation = Annule
 End Enum
 

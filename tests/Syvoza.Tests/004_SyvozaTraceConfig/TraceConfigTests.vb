@@ -102,7 +102,7 @@ Public Class TraceConfigTests
                 Trace.WriteLine("ligne du test")
                 caisse = Process.Start(New ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False, .WorkingDirectory = bin})
                 Dim limit As Date = Now.AddSeconds(30)
-                While Not f.rtbTrace.Text.Contains("-> MyApplication.MyApplication_Startup") AndAlso Now < limit
+                While Not f.rtbTrace.Text.Contains("<- MyApplication.MyApplication_Startup") AndAlso Now < limit
                     Application.DoEvents()
                 End While
                 Assert.Contains("-> MyApplication.MyApplication_Startup" & vbLf & "<- MyApplication.MyApplication_Startup", f.rtbTrace.Text)
