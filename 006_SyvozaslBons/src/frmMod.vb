@@ -53,6 +53,8 @@ Partial Public Class frmMod
         HelpIndex = Syvoza.slBase.HelpPage.ModUpdateModel
 
         With cbUniteVente
+            ' The units list binds apart from the models, which stay empty until ShowDialog fills them.
+            .BindingContext = New BindingContext
             .DisplayMember = "Value"
             .ValueMember = "ID"
             .DataSource = listUnitesVente

@@ -220,7 +220,7 @@ Partial Public Class frmOptions
                 modStr = "Modele1"
                 catStr = "Categ1"
                 sCatStr = "SS Categ11"
-                pv = 20.0#
+                pv = 10.0#
                 motifRemise = ""
                 txTVA = 19.6 / 100.0#
                 ' 2 × 10.00 + 115.35 − 10.00 discount = 125.35, which matches t.total in
@@ -233,7 +233,7 @@ Partial Public Class frmOptions
                 modStr = "Modele2"
                 catStr = "Categ2"
                 sCatStr = "Categ21"
-                pv = 105.35
+                pv = 115.35
                 motifRemise = "Solde"
                 txTVA = 19.6 / 100.0#
                 qte = 1

@@ -215,7 +215,7 @@ Public Class cTicketPrinter
                     Shell(cmd, AppWinStyle.Hide, True, -1)
                 Catch ex As Exception
 
-                    SyvozaMessage.Show(String.Format(My.Resources.TxtErreurDImpressionSurLePort10VerifiezQueLImprimanteEstBienConnecteeSurCePort02, vbCrLf, MyPoste.ProductEtiqFileFormatPort, ex.Message), My.Resources.TxtErreurDImpression, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Hand)
+                    SyvozaMessage.Show(String.Format(My.Resources.TxtErreurDImpressionSurLePort10VerifiezQueLImprimanteEstBienConnecteeSurCePort02, vbCrLf, gTicketOptMgr.PortName, ex.Message), My.Resources.TxtErreurDImpression, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Hand)
 
                 End Try
             End If
@@ -265,7 +265,7 @@ Public Class cTicketPrinter
                     Shell(cmd, AppWinStyle.Hide, True, -1)
                 Catch ex As Exception
 
-                    SyvozaMessage.Show(String.Format(My.Resources.TxtErreurDImpressionSurLePort10VerifiezQueLImprimanteEstBienConnecteeSurCePort02, vbCrLf, MyPoste.ProductEtiqFileFormatPort, ex.Message), My.Resources.TxtErreurDImpression, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Hand)
+                    SyvozaMessage.Show(String.Format(My.Resources.TxtErreurDImpressionSurLePort10VerifiezQueLImprimanteEstBienConnecteeSurCePort02, vbCrLf, gTicketOptMgr.PortName, ex.Message), My.Resources.TxtErreurDImpression, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Hand)
 
                 End Try
             End If

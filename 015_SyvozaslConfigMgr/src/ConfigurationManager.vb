@@ -6,8 +6,9 @@ Imports System.Xml.Serialization
 ''' Keeps the program's option objects (structures or classes with public fields, or a Hashtable)
 ''' under a key, in an XML file beside the program: "&lt;program&gt;Config.xml", and
 ''' "&lt;program&gt;DBConfig.xml" for the connection settings (key "DBConfig"). Each entry records the
-''' concrete type of its value, so Read gives back an object of that type. A missing key gives
-''' Nothing; a file that can't be read throws a ConfigurationErrorsException.
+''' concrete type of its value, so Read gives back an object of that type. A key never saved gives
+''' a new object of the caller's options type named "cs" and the key (CBOpt gives csCBOpt), or
+''' Nothing where the caller has none; a file that can't be read throws a ConfigurationErrorsException.
 ''' </summary>
 Public NotInheritable Class ConfigurationManager
     Private Shared ReadOnly lockObj As New Object
@@ -23,10 +24,17 @@ Public NotInheritable Class ConfigurationManager
     Private Sub New()
     End Sub
 
+    <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)>
     Public Shared Function Read(ByVal key As String) As Object
+        Dim caller As Reflection.Assembly = Reflection.Assembly.GetCallingAssembly
         SyncLock lockObj
             Dim node As XmlElement = FindEntry(LoadDoc(FileFor(key)), key)
-            If node Is Nothing Then Return Nothing
+            If node Is Nothing Then
+                For Each ct As Type In caller.GetTypes
+                    If ct.Name = "cs" & key Then Return Activator.CreateInstance(ct)
+                Next
+                Return Nothing
+            End If
             Dim t As Type = FindType(node.GetAttribute("type"))
             Using rd As XmlReader = XmlReader.Create(New StringReader(node.InnerXml))
                 If t Is GetType(Hashtable) Then
