@@ -51,6 +51,11 @@ Public Class frmRechBLInterne
         fgResult.Cols(colDef.nomFourn).Caption = My.Resources.LblDestinataire
     End Sub
 
+    Private Sub DSRechBL_BeforeFill(ByVal sender As Object, ByVal e As C1.Data.FillEventArgs) Handles DSRechBL.BeforeFill
+        ' In entry mode only the notes not received yet (pointe = 0) are listed for receiving.
+        If modeSaisie Then e.Filter.Add(New C1.Data.FilterCondition(DSRechBL, dvLivr.TableViewName, "pointe=0"))
+    End Sub
+
     Protected Overrides Sub ZoomGrid(ByVal gridRow As C1.Win.C1FlexGrid.Row)
         If CBool(gridRow.Item(colDef.isAty)) Then Exit Sub
 

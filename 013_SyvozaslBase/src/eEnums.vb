@@ -21,11 +21,11 @@ Public Enum DestType As Integer
     Fourn
     Mag
     Client
-    CCPeriode
-    cltCpt
-    daPuVers
-    DEST_GROS
-    daClient = Client
+    CCPeriode = Client
+    cltCpt = Mag
+    daPuVers = Client
+    DEST_GROS = Mag
+    daClient = Fourn
     daInterne = Mag
     daNone = None
     Fournisseur = Fourn
@@ -216,11 +216,11 @@ Public Enum ModeBon As Integer
     Fournisseur = 0
     Interne
     Client
-    Bon
-    Consultation
+    Bon = Interne
+    Consultation = 4
     eMoOutDepot
-    enByDepot
-    Entree
+    enByDepot = Interne
+    Entree = 7
     Facture
     Inventaire
     Rech
@@ -256,50 +256,50 @@ Public Enum TypeBonLivraison
     RetourClient
     Libre
     Temporaire
-    Avoir
-    BHFact
-    BLCB
-    BLCI
+    Avoir = CreationStockParRef
+    BHFact = 12
+    BLCB = CreationStockParRef
+    BLCI = Temporaire
     BLFact
-    BLI
-    BLInterne
-    BLQ
-    BLX
-    BonSortieStockDiff
-    BPF
-    ClientDirect
-    CommissionaireVersAcheteurFinal
-    enBE
-    enBL
-    enFR
-    enLD
-    enLDC
-    enLF
-    enLocationEnCours
-    enLR
-    enLRF
-    FournisseurClient
-    FournisseurClientReprise
-    LivraisonDeCommande
-    LivraisonDevis
-    PREInterne
-    PREInterneManu
-    Reception
-    RestockInterne
-    saBonLivCaisse
-    saBonRetourUC
-    saDepart
-    saLivAVide
-    saLivInterne
-    saLivVente
-    saRetourMarchandise
-    saTransfertInterne
-    Stock
-    TransfertClient
-    TransfertMagasin
-    Vente
+    BLI = Retrocession
+    BLInterne = Retrocession
+    BLQ = CreationStock
+    BLX = SortieStock
+    BonSortieStockDiff = SortieStock
+    BPF = Retour
+    ClientDirect = LivraisonClient
+    CommissionaireVersAcheteurFinal = RetourClient
+    enBE = CreationStock
+    enBL = Retrocession
+    enFR = RetourClient
+    enLD = SortieStock
+    enLDC = Temporaire
+    enLF = LivraisonClient
+    enLocationEnCours = CreationStockParRef
+    enLR = Livraison
+    enLRF = Retour
+    FournisseurClient = Livraison
+    FournisseurClientReprise = Retour
+    LivraisonDeCommande = Temporaire
+    LivraisonDevis = Retour
+    PREInterne = SortieStock
+    PREInterneManu = CreationStockParRef
+    Reception = Retrocession
+    RestockInterne = CreationStockParRef
+    saBonLivCaisse = LivraisonClient
+    saBonRetourUC = RetourClient
+    saDepart = SortieStock
+    saLivAVide = Retour
+    saLivInterne = Retrocession
+    saLivVente = Livraison
+    saRetourMarchandise = CreationStockParRef
+    saTransfertInterne = CreationStock
+    Stock = CreationStock
+    TransfertClient = SortieStock
+    TransfertMagasin = Retrocession
+    Vente = Livraison
     BL = Livraison
-    BonCreationDeStock = CreationStock
+    BonCreationDeStock = CreationStockParRef
     BonCreationStock = CreationStock
     bonLiv = Livraison
     BonLivClient = LivraisonClient
@@ -342,12 +342,12 @@ Public Enum TypeBon
     Gen_BonClient = LivraisonClient Or RetourClient Or CommandeClient Or FactureClient Or AvoirClient Or LivraisonDeCommandeClient
     Gen_Retro2Mag = Retro Or LivraisonDeCommandeRetro
     Achat = 1 << 17
-    AvoirAvecFacture = 2 << 17
+    AvoirAvecFacture = CreationStock
     AvoirFournisseur = 3 << 17
     AvoirSansFacture = 4 << 17
     BI = 5 << 17
-    BLInterne = 6 << 17
-    Bon = 7 << 17
+    BLInterne = Retro
+    Bon = LivraisonClient
     BonArticles = CreationStock
     BonCommandeDorsatecCLI = 9 << 17
     BonDemandeExternes = 10 << 17
@@ -356,7 +356,7 @@ Public Enum TypeBon
     BonInterne = CommandeRetro
     BonLivDorsatecBLC = 14 << 17
     BonLivraisonInterne = 15 << 17
-    BonNC = 16 << 17
+    BonNC = SortieStock
     BonReception = 17 << 17
     BonRetourDorsatecRetourC = 18 << 17
     BonRéception = 19 << 17
@@ -364,24 +364,24 @@ Public Enum TypeBon
     BonSortieStockDiff = SortieStock
     BonStockDiff = CreationStock
     BRCC = 23 << 17
-    brFournisseur = 24 << 17
+    brFournisseur = Retour
     clifct = 25 << 17
-    CommandeInterneExp = 26 << 17
-    CommandeInterneMag = 27 << 17
+    CommandeInterneExp = CommandeRetro
+    CommandeInterneMag = CommandeRetro
     ConsignationSortieStock = 28 << 17
-    CSE = 29 << 17
-    DestruicBL = 30 << 17
-    enBC = 31 << 17
+    CSE = CommandeRetro
+    DestruicBL = SortieStock
+    enBC = Livraison
     enEV = 32 << 17
-    enTR = 33 << 17
+    enTR = Retro
     ENV_FOURN = 34 << 17
     eTTypeBonCI = 35 << 17
     FI = 36 << 17
-    InterExp = 37 << 17
-    Inventaire = 38 << 17
-    Inventaire_excedent = 39 << 17
+    InterExp = SortieStock
+    Inventaire = CreationStock
+    Inventaire_excedent = Livraison
     LivraisonExterne = 40 << 17
-    LivraisonInterne = 41 << 17
+    LivraisonInterne = LivraisonDeCommandeRetro
     Perimes = 42 << 17
     PretClient = 43 << 17
     PretConsignationClient = 44 << 17
@@ -391,7 +391,7 @@ Public Enum TypeBon
     RetourCommercant = 48 << 17
     RetourInterne = 49 << 17
     RetourPrêt = 50 << 17
-    RetroProd = 51 << 17
+    RetroProd = Retro
     Sortie = 52 << 17
     SORTIE_PERTE = 53 << 17
     SortieInterneMagasin = 54 << 17
@@ -436,7 +436,7 @@ Public Enum TypeBon
     BonDeLivraisonClient = LivraisonClient
     BondeLivraisonFournisseur = Livraison
     BondeReception = Livraison
-    BondeRetour = Retour
+    BondeRetour = Retro
     BonDeRetourFourniClient = RetourClient
     BonDeRetourFourniFournisseur = Retour
     BonDeRetrocession = Retro
@@ -456,7 +456,7 @@ Public Enum TypeBon
     CommandeInterne = CommandeRetro
     CreationDeStock = CreationStock
     FactureAchat = Facture
-    Retrocession = Retro
+    Retrocession = CommandeRetro
     TbBAvoir = Avoir
     TbCommandeFourn = Commande
     TbFacture = Facture
@@ -612,18 +612,18 @@ Public Enum TypeRetro
     ColisageFournisseur
     Depot
     DernierPA
-    famar
-    newFAMar
-    noFAMar
-    PrixIdentique
+    famar = AvecMarge
+    newFAMar = SansChangerPAMDestinataire
+    noFAMar = NonDefini
+    PrixIdentique = 28
     PrixMarge
     RETRO_DIRECTE
     RetroParRajout
-    reventeMinus10
-    reventeMinus15
-    reventeMinus20
-    reventeMinus5
-    tMargeSurCoutVente
+    reventeMinus10 = PrixReventeExpediteur3
+    reventeMinus15 = PrixReventeExpediteur4
+    reventeMinus20 = PrixReventeExpediteur5
+    reventeMinus5 = PrixReventeExpediteur2
+    tMargeSurCoutVente = 36
     tPR6
     trPA
     tTextInside
@@ -641,7 +641,7 @@ Public Enum TypeRetro
     enPR5le = PrixReventeExpediteur5
     Marge = AvecMarge
     pas_retro = NonDefini
-    revente = PrixReventeDestinataire
+    revente = PrixReventeExpediteur1
     tPR1 = PrixReventeExpediteur1
     trDefaut = NonDefini
     trMarge = AvecMarge
@@ -662,20 +662,20 @@ Public Enum TypeOperation As Integer
     Inventaire
     SynchroCaisse
     Purge
-    Bon
-    Creation
-    CreationCommande
-    enModificationBon
-    mComClient
-    mLivrClient
-    ModifBL
-    MODIFIER
-    Modify
-    RecalPA
-    saAutomat
+    Bon = BL
+    Creation = BC
+    CreationCommande = BC
+    enModificationBon = BL
+    mComClient = BC
+    mLivrClient = BL
+    ModifBL = BL
+    MODIFIER = BL
+    Modify = BC
+    RecalPA = Divers
+    saAutomat = 17
     saClotureFiscale
     saPrint
-    suppressionBon
+    suppressionBon = BL
     BonDeCommande = BC
     BonDeLivraison = BL
     Commande = BC
@@ -756,10 +756,10 @@ Public Enum TypeNumerotationBon
     Inventaire
     ListeSortieStock
     ReglementClient
-    StandardBon
+    StandardBon = Retrocession
     BCInterne = CommandeInterne
     BLInterne = Retrocession
-    BonLivraison = LivraisonClient
+    BonLivraison = Retour
     CommandeInterneExp = CommandeInterne
     CommandeMagasin = CommandeInterne
     InternalOrderHead = CommandeInterne
