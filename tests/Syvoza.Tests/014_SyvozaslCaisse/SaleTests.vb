@@ -56,28 +56,16 @@ Namespace SyvozaslCaisse
             End Sub
         End Class
 
-        Private ReadOnly dataDir As String = Application.StartupPath & "\Data"
         Private ReadOnly journal As String = String.Format("{0}\Data\vt{1:yyMMdd}.dat", Application.StartupPath, Now)
 
         Public Sub New()
             slBase.defs.MyPoste = New Poste
             Syvoza.slCommun.defs.gAdminOptMgr = New AdminOpt
-            Syvoza.slConnect.defs.gDBConfigMgr.server = "127.0.0.1,1;Connect Timeout=1"
-            Syvoza.slConnect.defs.gTxMgr = New Syvoza.slConnect.TransactionMgr()
-            Syvoza.slCommun.defs.gGlobalOptions = New Syvoza.slCommun.cGlobalOptions
-            Syvoza.slCommun.defs.gGlobalOptions.SetOptions("")
-            Syvoza.slCommun.defs.gTicketOptMgr = New Syvoza.slCommun.cTicketOptMgr
-            Directory.CreateDirectory(dataDir)
-            For Each d In {"DSVendeursCaisse|DBVendeurs.xml", "DSCaisseOptions|DBMiscData.xml"}
-                Dim ds As New C1.Data.C1DataSet With {.DataLibrary = "slDataLibrary", .DataSetDef = d.Split("|"c)(0), .SchemaClassName = "Syvoza.slDataLibrary.DataClass"}
-                Syvoza.slCommun.Utils.WriteCryptedXML(ds, dataDir & "\" & d.Split("|"c)(1))
-            Next
+            Prepare()
             LocalArticles.Write(dataDir)
             For Each f In {journal, dataDir & "\recap.dat", dataDir & "\recap.old"}
                 File.Delete(f)
             Next
-            slCaisse.defs.gVendeurMgr = New cVendeurMgr
-            slCaisse.defs.caisseDataMgr = New cCaisseDataMgr(1)
             slCaisse.defs.caisseBackup = New cCaisseBackup
             slCaisse.defs.gCaisseRecap = New cCaisseRecap(-1)
         End Sub
@@ -89,14 +77,6 @@ Namespace SyvozaslCaisse
                 File.Delete(f)
             Next
         End Sub
-
-        Private Shared Function [Call](ByVal o As Object, ByVal name As String, ParamArray args() As Object) As Object
-            Return o.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic).Invoke(o, args)
-        End Function
-
-        Private Shared Function Grid(ByVal f As frmVente) As C1.Win.C1FlexGrid.C1FlexGrid
-            Return CType(GetType(frmVente).GetProperty("fgTicket", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), C1.Win.C1FlexGrid.C1FlexGrid)
-        End Function
 
         ''' <summary>A new ticket of till 7 with the codes scanned in the code column, as its Enter does.</summary>
         Private Shared Function NewSale(ParamArray codes() As String) As frmVente

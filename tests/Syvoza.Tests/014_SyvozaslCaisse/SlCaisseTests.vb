@@ -31,48 +31,13 @@ Namespace SyvozaslCaisse
             End Function
         End Class
 
-        ''' <summary>Offline backup that knows one article: 123, 10.00 incl. 20 % VAT, bought 4.00, 5 in stock.</summary>
-        Private Class OneArticleBackup
-            Inherits cBaseCaisseBackup
-            Default Public Overrides ReadOnly Property IdArt(ByVal artId As Long, ByVal codeEAN As String) As Long
-                Get
-                    If artId <> 123 Then Return -1
-                    currentArt.idArt = 123 : currentArt.model = "M1" : currentArt.tva = 20
-                    currentStock.qte = 5 : currentStock.pv = 10 : currentStock.pvs = 8 : currentStock.pa = 4
-                    Return 123
-                End Get
-            End Property
-        End Class
 
-        Private ReadOnly dataDir As String = Application.StartupPath & "\Data"
 
         Public Sub New()
             slBase.defs.MyPoste = New Poste
             Syvoza.slCommun.defs.gAdminOptMgr = New AdminOpt
-            Syvoza.slConnect.defs.gDBConfigMgr.server = "127.0.0.1,1;Connect Timeout=1"
-            Syvoza.slConnect.defs.gTxMgr = New Syvoza.slConnect.TransactionMgr()
-            Syvoza.slCommun.defs.gGlobalOptions = New Syvoza.slCommun.cGlobalOptions
-            Syvoza.slCommun.defs.gGlobalOptions.SetOptions("")
-            Syvoza.slCommun.defs.gTicketOptMgr = New Syvoza.slCommun.cTicketOptMgr
-            IO.Directory.CreateDirectory(dataDir)
-            For Each d In {"DSVendeursCaisse|DBVendeurs.xml", "DSCaisseOptions|DBMiscData.xml"}
-                Dim ds As New C1.Data.C1DataSet With {.DataLibrary = "slDataLibrary", .DataSetDef = d.Split("|"c)(0), .SchemaClassName = "Syvoza.slDataLibrary.DataClass"}
-                Syvoza.slCommun.Utils.WriteCryptedXML(ds, dataDir & "\" & d.Split("|"c)(1))
-            Next
-            slCaisse.defs.gVendeurMgr = New cVendeurMgr
-            slCaisse.defs.caisseDataMgr = New cCaisseDataMgr(1)
-            slCaisse.defs.caisseBackup = New OneArticleBackup
-            slCaisse.defs.gCaisseRecap = New cBaseCaisseRecap
+            Prepare()
         End Sub
-
-        Private Shared Function [Call](ByVal o As Object, ByVal name As String, ParamArray args() As Object) As Object
-            Dim t As Type = If(TypeOf o Is Type, CType(o, Type), o.GetType())
-            Return t.GetMethod(name, BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic).Invoke(If(TypeOf o Is Type, Nothing, o), args)
-        End Function
-
-        Private Shared Function Grid(ByVal f As frmVente) As C1.Win.C1FlexGrid.C1FlexGrid
-            Return CType(GetType(frmVente).GetProperty("fgTicket", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), C1.Win.C1FlexGrid.C1FlexGrid)
-        End Function
 
         ''' <summary>Types code 123 and adds it on the entry row, as the code column's Enter does.</summary>
         Private Shared Sub TypeArticle(ByVal f As frmVente)

@@ -20,36 +20,9 @@ Namespace SyvozaslCaisse
             End Sub
         End Class
 
-        ''' <summary>Offline backup that knows one article, 123, with no stock left.</summary>
-        Private Class OutOfStockBackup
-            Inherits cBaseCaisseBackup
-            Default Public Overrides ReadOnly Property IdArt(ByVal artId As Long, ByVal codeEAN As String) As Long
-                Get
-                    If artId <> 123 Then Return -1
-                    currentArt.idArt = 123 : currentArt.model = "M1" : currentArt.tva = 20
-                    currentStock.qte = 0 : currentStock.pv = 10 : currentStock.pvs = 8 : currentStock.pa = 4
-                    Return 123
-                End Get
-            End Property
-        End Class
-
         <Fact>
         Public Sub OutOfStockArticle_RefusedWithoutTheRight_SoldWithAutorisationStocks0()
-            Dim dataDir As String = Application.StartupPath & "\Data"
-            Syvoza.slConnect.defs.gDBConfigMgr.server = "127.0.0.1,1;Connect Timeout=1"
-            Syvoza.slConnect.defs.gTxMgr = New Syvoza.slConnect.TransactionMgr()
-            Syvoza.slCommun.defs.gGlobalOptions = New Syvoza.slCommun.cGlobalOptions
-            Syvoza.slCommun.defs.gGlobalOptions.SetOptions("")
-            Syvoza.slCommun.defs.gTicketOptMgr = New Syvoza.slCommun.cTicketOptMgr
-            IO.Directory.CreateDirectory(dataDir)
-            For Each d In {"DSVendeursCaisse|DBVendeurs.xml", "DSCaisseOptions|DBMiscData.xml"}
-                Dim ds As New C1.Data.C1DataSet With {.DataLibrary = "slDataLibrary", .DataSetDef = d.Split("|"c)(0), .SchemaClassName = "Syvoza.slDataLibrary.DataClass"}
-                Syvoza.slCommun.Utils.WriteCryptedXML(ds, dataDir & "\" & d.Split("|"c)(1))
-            Next
-            slCaisse.defs.gVendeurMgr = New cVendeurMgr
-            slCaisse.defs.caisseDataMgr = New cCaisseDataMgr(1)
-            slCaisse.defs.caisseBackup = New OutOfStockBackup
-            slCaisse.defs.gCaisseRecap = New cBaseCaisseRecap
+            Prepare(New OneArticleBackup(0))
 
             For Each allowed In {False, True}
                 slBase.defs.MyPoste = New Poste(If(allowed, PosteAccess.AutorisationStocks0, PosteAccess.None))

@@ -17,20 +17,6 @@ Namespace SyvozaslCaisse
     Public Class TillDayTests
         Implements IDisposable
 
-        ''' <summary>Offline backup that knows one article: 123, 10.00 incl. 20 % VAT, 5 in stock.</summary>
-        Private Class OneArticleBackup
-            Inherits cBaseCaisseBackup
-            Default Public Overrides ReadOnly Property IdArt(ByVal artId As Long, ByVal codeEAN As String) As Long
-                Get
-                    If artId <> 123 Then Return -1
-                    currentArt.idArt = 123 : currentArt.model = "M1" : currentArt.tva = 20
-                    currentStock.qte = 5 : currentStock.pv = 10 : currentStock.pa = 4
-                    Return 123
-                End Get
-            End Property
-        End Class
-
-        Private ReadOnly dataDir As String = Application.StartupPath & "\Data"
         Private ReadOnly journal As String = String.Format("{0}\Data\vt{1:yyMMdd}.dat", Application.StartupPath, Now)
         Private ReadOnly ventesDiff As String = Application.StartupPath & "\Data\VentesDiff.xml"
         Private ReadOnly savedRights As cAccessRightsMgr = slBase.defs.gAccessRights
@@ -40,21 +26,8 @@ Namespace SyvozaslCaisse
             Dim poste As New Syvoza.slCommun.cPoste(1)
             poste.Initialize(False)
             slBase.defs.MyPoste = poste
-            Syvoza.slConnect.defs.gDBConfigMgr.server = "127.0.0.1,1;Connect Timeout=1"
-            Syvoza.slConnect.defs.gTxMgr = New Syvoza.slConnect.TransactionMgr()
             Syvoza.slCommun.defs.gAdminOptMgr = New Syvoza.slCommun.cCaisseAdminOptMgr(1)
-            Syvoza.slCommun.defs.gGlobalOptions = New Syvoza.slCommun.cGlobalOptions
-            Syvoza.slCommun.defs.gGlobalOptions.SetOptions("")
-            Syvoza.slCommun.defs.gTicketOptMgr = New Syvoza.slCommun.cTicketOptMgr
-            Directory.CreateDirectory(dataDir)
-            For Each d In {"DSVendeursCaisse|DBVendeurs.xml", "DSCaisseOptions|DBMiscData.xml"}
-                Dim ds As New C1.Data.C1DataSet With {.DataLibrary = "slDataLibrary", .DataSetDef = d.Split("|"c)(0), .SchemaClassName = "Syvoza.slDataLibrary.DataClass"}
-                Syvoza.slCommun.Utils.WriteCryptedXML(ds, dataDir & "\" & d.Split("|"c)(1))
-            Next
-            slCaisse.defs.gVendeurMgr = New cVendeurMgr
-            slCaisse.defs.caisseDataMgr = New cCaisseDataMgr(1)
-            slCaisse.defs.caisseBackup = New OneArticleBackup
-            slCaisse.defs.gCaisseRecap = New cBaseCaisseRecap
+            Prepare()
             File.Delete(journal)
         End Sub
 
@@ -64,10 +37,6 @@ Namespace SyvozaslCaisse
             File.Delete(journal)
             File.Delete(ventesDiff)
         End Sub
-
-        Private Shared Function [Call](ByVal o As Object, ByVal name As String, ParamArray args() As Object) As Object
-            Return o.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, args)
-        End Function
 
         ''' <summary>The procedures the day's journal holds, in order.</summary>
         Private Function JournalProcs() As List(Of String)
