@@ -52,9 +52,16 @@ Partial Public Class frmMod
         C1Sizer1.AutoSizeMode = C1.Win.C1Sizer.AutoSizeEnum.Grid
         HelpIndex = Syvoza.slBase.HelpPage.ModUpdateModel
 
+        ' The list shows the model view itself (Mono's list box ignores the path of "_Model.nom"),
+        ' and the bindings of DSModel follow its current model in the form's BindingContext.
+        DSModel.BindingContextCtrl = Me
+        With lbModel
+            .DataSource = dvModel
+            .DisplayMember = "nom"
+            .ValueMember = "id"
+        End With
+
         With cbUniteVente
-            ' The units list binds apart from the models, which stay empty until ShowDialog fills them.
-            .BindingContext = New BindingContext
             .DisplayMember = "Value"
             .ValueMember = "ID"
             .DataSource = listUnitesVente

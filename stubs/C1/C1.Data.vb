@@ -137,7 +137,7 @@ Namespace C1.Data
 	<DefaultEvent("BeforeFill")>
 	Public Class C1DataSet
 		Inherits Component
-		Implements ISupportInitialize, IListSource
+		Implements ISupportInitialize, IListSource, ICurrencyManagerProvider
 
 		Private _data As DataSet
 		Private _schemaType As Type
@@ -244,8 +244,34 @@ Namespace C1.Data
 		End Property
 
 		Private Function GetList() As IList Implements IListSource.GetList
-			Return New ViewList(Me)
+			Return _list
 		End Function
+
+		Private ReadOnly _list As IList = New ViewList(Me)
+		Private ReadOnly _context As New BindingContext
+		Private ReadOnly _related As New Dictionary(Of String, C1DataView)
+
+		''' <summary>Bindings to the dataset share one currency manager per path, in the context of
+		''' BindingContextCtrl (else the dataset's own): "_Name" that of its default view, "_Name.parent -
+		''' child" that of the parent view limited to the parent of the current item, empty while there is
+		''' none (Mono's own related managers read the current item, and fail on an empty list).</summary>
+		Private Function GetRelatedCurrencyManager(ByVal dataMember As String) As CurrencyManager Implements ICurrencyManagerProvider.GetRelatedCurrencyManager
+			Dim context As BindingContext = If(BindingContextCtrl?.BindingContext, _context)
+			Dim dot As Integer = dataMember.LastIndexOf("."c)
+			If dataMember = "" Then Return CType(context(GetList()), CurrencyManager)
+			If dot < 0 Then Return CType(context(DefaultView(dataMember.Substring(1))), CurrencyManager)
+			If Not _related.ContainsKey(dataMember) Then
+				Dim parent As CurrencyManager = GetRelatedCurrencyManager(dataMember.Substring(0, dot))
+				_related(dataMember) = CType(parent.List, C1DataView).RelatedView(dataMember.Substring(dot + 1), parent)
+			End If
+			Return CType(context(_related(dataMember)), CurrencyManager)
+		End Function
+
+		Private ReadOnly Property CurrencyManager() As CurrencyManager Implements ICurrencyManagerProvider.CurrencyManager
+			Get
+				Return GetRelatedCurrencyManager("")
+			End Get
+		End Property
 
 		Friend Function DefaultView(ByVal name As String) As C1DataView
 			If Not DefaultViews.ContainsKey(name) Then DefaultViews(name) = New C1DataView With {.DataSet = Me, .TableViewName = name}
@@ -1145,6 +1171,16 @@ Namespace C1.Data
 
 		Public Function GetListName(ByVal listAccessors As PropertyDescriptor()) As String Implements ITypedList.GetListName
 			Return ViewName
+		End Function
+
+		''' <summary>The parent table view of the relation, limited to the parent of the item current in cm.</summary>
+		Friend Function RelatedView(ByVal relationName As String, ByVal cm As CurrencyManager) As C1DataView
+			Dim rel As DataRelation = View.Table.ParentRelations(relationName)
+			Dim v As C1DataView = ParentView(rel, Nothing)
+			Dim follow As EventHandler = Sub() v.RowFilter = If(cm.Position < 0, "0 = 1", ParentView(rel, CType(cm.Current, SimpleTableRow)).RowFilter)
+			AddHandler cm.CurrentChanged, follow
+			follow(cm, EventArgs.Empty)
+			Return v
 		End Function
 
 		''' <summary>The parent table view of the relation, limited to the parent of the item.</summary>

@@ -633,7 +633,7 @@ Namespace C1.Win.C1Ribbon
 			_strip.Dock = DockStyle.Fill
 			_strip.AutoSize = False
 			_strip.LayoutStyle = ToolStripLayoutStyle.HorizontalStackWithOverflow
-			AddHandler _strip.LayoutCompleted, AddressOf Strip_LayoutCompleted
+			AddHandler _strip.Layout, AddressOf Strip_Layout
 			_strip.RenderMode = ToolStripRenderMode.System
 			_strip.ImageScalingSize = New Size(32, 32)
 			_strip.CanOverflow = False
@@ -689,13 +689,16 @@ Namespace C1.Win.C1Ribbon
 			_strip.ResumeLayout()
 		End Sub
 
-		''' <summary>The box is as wide as its items, or its caption.</summary>
-		Private Sub Strip_LayoutCompleted(ByVal sender As Object, ByVal e As EventArgs)
+		''' <summary>Before the strip places its items, the box (and the strip in it) is made as wide as
+		''' they are, or its caption: Mono hides the items a narrower strip can't hold, and doesn't lay out
+		''' again a strip resized while it lays out.</summary>
+		Private Sub Strip_Layout(ByVal sender As Object, ByVal e As EventArgs)
 			Dim w As Integer = 0
 			For Each it As ToolStripItem In _strip.Items
-				If it.Available Then w += it.Width + it.Margin.Horizontal
+				If it.Available Then w += it.GetPreferredSize(Size.Empty).Width + it.Margin.Horizontal
 			Next
 			Box.Width = Math.Max(w, TextRenderer.MeasureText(_text, Box.Font).Width) + 16
+			_strip.Width = Box.DisplayRectangle.Width
 		End Sub
 	End Class
 
