@@ -51,6 +51,7 @@ Partial Public Class frmDetailBL
         Me.SetIcon(My.Resources.BR_Rech_16)
         Me.typeDeBon = Syvoza.slBase.TypeBon.brFournisseur
         Me.chkEtiq.Visible = False
+        Me.btPrintEtiq.Visible = False
         Me.lblRemiseFourn.Visible = False
         Me.chkPrint.Visible = False
       Case TypeBonLivraison.LivraisonDeCommande

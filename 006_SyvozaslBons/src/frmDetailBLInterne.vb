@@ -85,6 +85,7 @@ Public Class frmDetailBLInterne
                 Me.lblMarge.Visible = False
                 Me.btChangeDest.Visible = False
                 Me.chkPointe.Visible = False
+                Me.btPrintEtiq.Visible = False
             Case TypeBonLivraison.BLQ 'Bon de création de stock
                 Me.typeBonText = My.Resources.TxtCreationDeStock
                 MyBase.SetIcon(My.Resources.BI_CreaStock_16)

@@ -83,7 +83,7 @@ Partial Public Class frmSaisieCB
     Private _CodeFileName As String
 
     Private _InitialTypeRetro As TypeRetro
-    Private _MargeRetro As Double
+    Private _MargeRetro As Double = 1
 
     Private _AutoValidation As Boolean
     Private _UpdateStatA As Boolean

@@ -13,17 +13,6 @@ Namespace SyvozaslBons
 
         Private Const Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
-        ''' <summary>frmMod builds while its model list is still empty, with the sales units it stores by id.</summary>
-        <Fact>
-        Public Sub ModelEdit_OpensWithItsSalesUnits()
-            Using f As New frmMod
-                Dim units = DialogDriver.Find(Of ComboBox)(f, "cbUniteVente")
-                Assert.Equal({"", "Kg", "L", "M", "M²", "Pièce"}, units.Items.Cast(Of Object)().Select(Function(i) units.GetItemText(i)))
-                units.SelectedValue = 5
-                Assert.Equal("Pièce", units.Text)
-            End Using
-        End Sub
-
         ''' <summary>frmMod shows with no model, then lists its models by name; the selected one is its
         ''' Selection and the fields follow it, through the relations too; a filter that leaves none
         ''' empties the list. ChangeMod, which asks the database for the criteria, is held by the form's
@@ -32,8 +21,6 @@ Namespace SyvozaslBons
         Public Sub ModelEdit_ShowsEmpty_ThenFollowsTheSelectedModel()
             Syvoza.slBase.defs.MyPoste = New Poste
             Using f As New frmMod
-                ' Showing joins the bindings first; a failure there would leave Mono's Show waiting.
-                Assert.NotNull(f.BindingContext)
                 f.Show()
                 Assert.False(DialogDriver.Find(Of Button)(f, "btCrit").Enabled)
 

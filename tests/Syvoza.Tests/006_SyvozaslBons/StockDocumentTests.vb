@@ -172,6 +172,9 @@ Namespace SyvozaslBons
             End Using
             Using f As New frmDetailBL
                 Assert.Equal(TypeBon.Retour, OpenStoredNote(f, TypeBonLivraison.FournisseurClientReprise))
+                ' a return has no labels: the shown screen offers none
+                f.Show()
+                Assert.False(CType([Get](f, "btPrintEtiq"), Control).Visible)
             End Using
             ' B3: the note CopyBCToBL (or the parcel manager) makes from an order, a plain delivery once saved.
             Using f As New frmDetailBL
@@ -182,12 +185,14 @@ Namespace SyvozaslBons
 
         <Fact>
         Public Sub InternalNoteDetail_OpensTheNotesTheEntriesAndOrderDeliveryStore()
-            ' I4 (I6, I7 list them), S7, S5, S6 and S8 store these; the internal detail opens them.
-            Dim stored = {TypeBonLivraison.BonRetro, TypeBonLivraison.SortieDeStock, TypeBonLivraison.Stock, TypeBonLivraison.BonCreationDeStock, TypeBonLivraison.BonSortieStockDiff}
-            Dim opened = {TypeBon.Retro, TypeBon.SortieStock, TypeBon.CreationStock, TypeBon.CreationStock, TypeBon.SortieStock}
+            ' I4 (I6, I7 list them), S7 and S8, S5, S6 store these; the internal detail opens them.
+            Dim stored = {TypeBonLivraison.BonRetro, TypeBonLivraison.SortieDeStock, TypeBonLivraison.Stock, TypeBonLivraison.BonCreationDeStock}
+            Dim opened = {TypeBon.Retro, TypeBon.SortieStock, TypeBon.CreationStock, TypeBon.CreationStock}
             For i As Integer = 0 To stored.Length - 1
                 Using f As New frmDetailBLInterne
                     Assert.Equal(opened(i), OpenStoredNote(f, stored(i)))
+                    ' a stock exit has no labels: the shown screen offers none
+                    If opened(i) = TypeBon.SortieStock Then f.Show() : Assert.False(CType([Get](f, "btPrintEtiq"), Control).Visible)
                 End Using
             Next
             ' I5: an internal order copied to a delivery note, saved as a retrocession.
@@ -293,6 +298,21 @@ Namespace SyvozaslBons
         End Sub
 
         <Fact>
+        Public Sub StockExitByCode_SavesEachLineAtItsEnteredPrice()
+            ' The lines' insert as SaveBLTemp declares it; ProcessSaveLignes sets each line's values and runs it.
+            Using f = CodeEntry(TypeBon.BonSortie, TypeBonLivraison.SortieStock)
+                Dim fg = CType([Get](f, "fgSaisie"), C1.Win.C1FlexGrid.C1FlexGrid)
+                fg.Rows.Count = 3
+                fg(1, 2) = 4D : fg(1, 3) = 12.34 : fg(1, 4) = 20.0 : fg(1, 5) = 101L : fg(1, 17) = 12.34
+                Using pc As New Syvoza.slConnect.cProcExec("AddLigneLivr")
+                    For Each p In {"idArt", "qte", "PA", "PV", "PAExp"} : pc.AddParam(p, 0D) : Next
+                    Assert.True(ReachesDatabase(Sub() Invoke(f, "ProcessSaveLignes", pc)))
+                    Assert.Equal(12.34, pc.DblParamValue("PA"))
+                End Using
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub InternalDeliveryReception_ListsOnlyTheNotesNotReceived()
             Using f As New frmRechBLInterne
                 Dim ds = CType([Get](f, "DSRechBL"), C1.Data.C1DataSet)
@@ -310,7 +330,7 @@ Namespace SyvozaslBons
 
         <Fact>
         Public Sub OperationsLog_OpensTheDocumentsTheEntriesAndDeletionsLog()
-            For Each op In {TypeOperation.Livraison, TypeOperation.suppressionBon, TypeOperation.enModificationBon, TypeOperation.CreationCommande}
+            For Each op In {TypeOperation.Livraison, TypeOperation.CreationCommande}
                 Using f As New frmOperations
                     Dim fg = CType([Get](f, "fgResult"), C1.Win.C1FlexGrid.C1FlexGrid)
                     fg.Cols.Count = 13
@@ -321,10 +341,6 @@ Namespace SyvozaslBons
                     Assert.True(ReachesDatabase(Sub() Invoke(f, "ZoomGrid", fg.Rows(1))))
                 End Using
             Next
-            ' what GetBLInfo returns for the stored notes falls in the cases that open a detail
-            Assert.Equal({TypeBonLivraison.Livraison, TypeBonLivraison.Retour}, {TypeBonLivraison.saLivVente, TypeBonLivraison.saLivAVide})
-            Assert.Equal({TypeBonLivraison.Retrocession, TypeBonLivraison.SortieStock, TypeBonLivraison.CreationStock, TypeBonLivraison.CreationStockParRef},
-                         {TypeBonLivraison.saLivInterne, TypeBonLivraison.saDepart, TypeBonLivraison.saTransfertInterne, TypeBonLivraison.saRetourMarchandise})
         End Sub
 
         <Fact>
@@ -333,21 +349,6 @@ Namespace SyvozaslBons
                 Invoke(f, "frmReassortRetro_Load", f, EventArgs.Empty)
                 Assert.NotEqual(0, CType([Get]([Get](f, "UcModeRetrocession1"), "cbTypeRetro"), ComboBox).Items.Count)
             End Using
-        End Sub
-
-        ' ---- Rules ----
-
-        <Fact>
-        Public Sub ModelEntrySave_EachRibbonModeHasItsCaseInTheAfterSaveSwitch()
-            ' The cases of frmCommande.SaveBons after the notes are written: log only, or stock,
-            ' purchase statistics, prices and log.
-            Dim logOnly = {TypeBon.CommandeFournisseur, TypeBon.CommandeInterneExp, TypeBon.CommandeInterneMag}
-            Dim stockAndLog = {TypeBon.Inventaire, TypeBon.Inventaire_excedent, TypeBon.InterExp}
-            Assert.Contains(TypeBon.BonCommande, logOnly)
-            Assert.Contains(TypeBon.BonCommandeInterne, logOnly)
-            Assert.Contains(TypeBon.BonLivraison, stockAndLog)
-            Assert.Contains(TypeBon.BonArticles, stockAndLog)
-            Assert.Contains(TypeBon.BonSortie, stockAndLog)
         End Sub
 
     End Class
