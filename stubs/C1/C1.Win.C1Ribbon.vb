@@ -738,7 +738,8 @@ Namespace C1.Win.C1Ribbon
 		End Sub
 	End Class
 
-	''' <summary>A tab of the ribbon, shown as a tab page holding its groups side by side.</summary>
+	''' <summary>A tab of the ribbon, shown as a tab page holding its groups side by side; where the
+	''' window is narrower than its groups, they scroll sideways, so that each item can be reached.</summary>
 	Public Class RibbonTab
 		Inherits RibbonElement
 
@@ -752,7 +753,7 @@ Namespace C1.Win.C1Ribbon
 			_groups = New RibbonGroupCollection(Me)
 			_flow.Dock = DockStyle.Fill
 			_flow.WrapContents = False
-			_flow.AutoScroll = False
+			_flow.AutoScroll = True
 			Page.Controls.Add(_flow)
 		End Sub
 
@@ -878,7 +879,8 @@ Namespace C1.Win.C1Ribbon
 			Me.Controls.Add(TabBar)
 			Me.Controls.Add(_topBar)
 			Me.Dock = DockStyle.Top
-			Me.Height = 136
+			' Room for the groups and the scroll bar under them.
+			Me.Height = 136 + SystemInformation.HorizontalScrollBarHeight
 		End Sub
 
 		Public ReadOnly Property Tabs() As RibbonTabCollection
