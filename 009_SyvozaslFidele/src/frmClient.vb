@@ -88,7 +88,7 @@ Public Class frmClient
             ds.DataSetDef = "DSFidel"
             dv.DataSet = ds
             dv.TableName = "CarteFidel"
-            ds.Fill(New C1.Data.FilterCondition(ds, dv.TableName, "id=" & idCarte), dv.TableName)
+            ds.Fill(New C1.Data.FilterCondition(ds, dv.TableName, "id={0}", idCarte), dv.TableName)
             If dv.Count = 0 Then Return Windows.Forms.DialogResult.Cancel
 
             Dim res As DialogResult = ShowDialog(dv)

@@ -234,7 +234,7 @@ Namespace SyvozaslCaisse
         End Sub
 
         <Fact>
-        Public Sub CorrectedSale_TheReplacedTicketCarriesTheNewId_ModifiedByAndModifiedFrom()
+        Public Sub TillEdit_ReplacedSaleAndItsReplacement_ShowEachOthersPosition()
             Using edit As New frmCaisseEdit
                 Dim ventes = CType(GetType(frmCaisseEdit).GetField("lstVentes", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(edit), Dictionary(Of Integer, cVenteInfo))
                 ventes.Add(1, New cVenteInfo With {.idTicket = 10, .idPreviousTicket = 11})

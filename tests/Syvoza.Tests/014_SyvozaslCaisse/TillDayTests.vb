@@ -147,8 +147,9 @@ Namespace SyvozaslCaisse
             Using f As New frmArticlesVendus
                 Dim e As New C1.Data.FillEventArgs(New C1.Data.FilterConditions)
                 [Call](f, "DSCaisseJour_BeforeFill", f.DSCaisseJour, e)
-                Dim conditions = e.Filter.Select(Function(c) CStr(GetType(C1.Data.FilterCondition).GetField("Condition", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(c)))
-                Assert.Contains(conditions, Function(c) c = "(ISNULL(optionTicket, 0) & {0}) = 0")
+                Dim field = Function(c As C1.Data.FilterCondition, name As String) GetType(C1.Data.FilterCondition).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(c)
+                Dim cancelled = e.Filter.Single(Function(c) CStr(field(c, "Condition")) = "(ISNULL(optionTicket, 0) & {0}) = 0")
+                Assert.Equal(New Object() {CInt(TicketOptions.Annule)}, CType(field(cancelled, "Values"), Object()))
             End Using
         End Sub
 
