@@ -10,7 +10,7 @@ Public Class cTVAMgr
     Private Sub Load()
         If rates IsNot Nothing Then Exit Sub
         rates = New SortedList(Of Integer, Double)
-        ' Offline no rate can be read: the rates stay empty.
+        ' Offline the rates are those of the till's local copy (SetLocalRates), else none.
         If Not slConnect.defs.gTxMgr.isConnected Then Exit Sub
         Using Proc As New cProcExec("GetTVA")
             Dim reader As SqlClient.SqlDataReader = Proc.ExecReader()
@@ -19,6 +19,14 @@ Public Class cTVAMgr
             End While
             reader.Close()
         End Using
+    End Sub
+
+    ''' <summary>Offline, the rates of the till's local copy of the TVA table: id and rate in percent.</summary>
+    Public Sub SetLocalRates(ByVal dvTVA As C1.Data.C1DataView)
+        rates = New SortedList(Of Integer, Double)
+        For i As Integer = 0 To dvTVA.Count - 1
+            rates(Convert.ToInt32(dvTVA(i)("id"))) = Convert.ToDouble(dvTVA(i)("tva")) / 100
+        Next
     End Sub
 
     ''' <summary>Rate of the given VAT id, 0 when the id is unknown.</summary>

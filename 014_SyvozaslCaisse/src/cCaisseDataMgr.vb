@@ -251,7 +251,13 @@ Public Class cCaisseDataMgr
             ' commits or rolls back with the ticket.
             Me.DSOptions.Schema.Connections(0).DbConnection = slConnect.defs.gTxMgr.cx
             Me.DSOptions.Schema.Connections(0).DbTransaction = slConnect.defs.gTxMgr.CurrentTransaction
-            Me.DSOptions.Update()
+            ' Cleared once written, so the next Fill does not run on the finished transaction.
+            Try
+                Me.DSOptions.Update()
+            Finally
+                Me.DSOptions.Schema.Connections(0).DbConnection = Nothing
+                Me.DSOptions.Schema.Connections(0).DbTransaction = Nothing
+            End Try
 
             'Sauvegarde des datas de consultation
             Me.SaveDBData()
@@ -297,7 +303,12 @@ Public Class cCaisseDataMgr
         If slConnect.defs.gTxMgr.isConnected Then
             Me.DSOptions.Schema.Connections(0).DbConnection = slConnect.defs.gTxMgr.cx
             Me.DSOptions.Schema.Connections(0).DbTransaction = slConnect.defs.gTxMgr.CurrentTransaction
-            Me.DSOptions.Update()
+            Try
+                Me.DSOptions.Update()
+            Finally
+                Me.DSOptions.Schema.Connections(0).DbConnection = Nothing
+                Me.DSOptions.Schema.Connections(0).DbTransaction = Nothing
+            End Try
         Else
             Using cpExec As New cProcExec("UseAvAc")
                 cpExec.AddParam("id", idAvAc)
@@ -315,6 +326,8 @@ Public Class cCaisseDataMgr
     Public Sub LoadDBData()
         Try
             slCommun.Utils.ReadCryptedXML(DSOptions, Me.optSaveFile)
+            ' Offline, the VAT rates are read from the local copy.
+            slCommun.defs.gTVAMgr.SetLocalRates(Me.dvTVA)
         Catch ex As FileNotFoundException
             SyvozaMessage.Show(My.Resources.ErrorFichierDeSynchronisationIntrouvable & optSaveFile, _
                                My.Resources.TxtLApplicationDoitEtreLanceeEnModeConnecteAuMoinsUneFoisAvantDePouvoirTravaillerEnModeDeconnecte, _

@@ -6,8 +6,8 @@ Namespace SyvozaslCaisse
 
     ''' <summary>
     ''' The till of store 1 offline, as the 014 tests set it up: a server that does not answer, the
-    ''' global options, the local copies of the sellers and till options (Data\*.xml) and the article
-    ''' look-up of an offline backup.
+    ''' global options, the local copies of the sellers and till options with the VAT rates
+    ''' (Data\*.xml) and the article look-up of an offline backup.
     ''' </summary>
     Friend Module OfflineTill
 
@@ -40,6 +40,13 @@ Namespace SyvozaslCaisse
             IO.Directory.CreateDirectory(dataDir)
             For Each d In {"DSVendeursCaisse|DBVendeurs.xml", "DSCaisseOptions|DBMiscData.xml"}
                 Dim ds As New C1.Data.C1DataSet With {.DataLibrary = "slDataLibrary", .DataSetDef = d.Split("|"c)(0), .SchemaClassName = "Syvoza.slDataLibrary.DataClass"}
+                If d.StartsWith("DSCaisseOptions") Then         ' the VAT rates: id 1 at 5.5 %, id 2 at 20 %
+                    Dim tva As New C1.Data.C1DataView With {.DataSet = ds, .TableViewName = "TVA"}
+                    For Each t In {(1, 5.5), (2, 20.0)}
+                        Dim r As C1.Data.C1DataRow = tva.AddNew()
+                        r("id") = t.Item1 : r("tva") = t.Item2 : r.EndEdit()
+                    Next
+                End If
                 Syvoza.slCommun.Utils.WriteCryptedXML(ds, dataDir & "\" & d.Split("|"c)(1))
             Next
             slCaisse.defs.gVendeurMgr = New cVendeurMgr

@@ -146,8 +146,9 @@ Namespace SyvozaslCaisse
         End Sub
 
         <Fact>
-        Public Sub Assistant_ShownByThePosteOption_ItsMiscArticleAddsAPricedDiversLine()
+        Public Sub Assistant_ShownByThePosteOption_ItsMiscArticleAddsAPricedDiversLine_AtTheFirstLocalRate()
             slBase.defs.MyPoste.ShowAssistVente = True
+            slCaisse.Utils.InitLocalTVA()                   ' as the till's start does, after its data
             Using f = NewSale()
                 f.Show()
                 Dim divers = f.UcVenteAssist1.Controls.Find("flPanel", True)(0).Controls.OfType(Of Button)().Single()
@@ -163,6 +164,7 @@ Namespace SyvozaslCaisse
                 Dim fg = Grid(f)
                 Assert.Equal({"0", "DIVERS", "7.5"}, {CStr(fg(1, colDef.idArt)), CStr(fg(1, colDef.designation)), CDbl(fg(1, colDef.pVendu)).ToString(Globalization.CultureInfo.InvariantCulture)})
                 Assert.Equal(7.5, CDbl(f.tbTotal.Value))
+                Assert.Equal(5.5, CDbl(fg(1, colDef.tauxTVA)))
             End Using
         End Sub
 

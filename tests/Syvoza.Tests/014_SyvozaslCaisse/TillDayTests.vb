@@ -162,6 +162,24 @@ Namespace SyvozaslCaisse
             Assert.EndsWith(vbCrLf & "Soldes" & vbCrLf & String.Format("Pourcentage: {0:p}", 0.1), info)
         End Sub
 
+        <Fact>
+        Public Sub CreditNote_WrittenOrUsedInTheSaleTransaction_LeavesTheTillDataOnItsOwnConnection()
+            ' Online, on the connection of a logged-in till whose server does not answer: the Update fails.
+            Try
+                For Each f In {("isCon", CObj(True)), ("dbConnection", New System.Data.SqlClient.SqlConnection(Syvoza.slConnect.defs.gDBConfigMgr.cxString))}
+                    GetType(Syvoza.slConnect.TransactionMgr).GetField(f.Item1, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Syvoza.slConnect.defs.gTxMgr, f.Item2)
+                Next
+                Dim data = slCaisse.defs.caisseDataMgr
+                Dim ds = CType(GetType(cCaisseDataMgr).GetProperty("DSOptions", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(data), C1.Data.C1DataSet)
+                For Each write As Action In {Sub() data.SaveAvoir(Now, 10, "Martin", 5, "", False, Nothing), Sub() data.UseAvAc(CInt(data.AvoirList(1, "", True)(0)("id")), 7)}
+                    Assert.Throws(Of System.Data.SqlClient.SqlException)(write)
+                    Assert.Null(ds.Schema.Connections(0).DbConnection)
+                Next
+            Finally
+                Syvoza.slConnect.defs.gTxMgr = New Syvoza.slConnect.TransactionMgr()
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
