@@ -247,17 +247,7 @@ Public Class cCaisseDataMgr
         nvRow.EndEdit()
 
         If slConnect.defs.gTxMgr.isConnected Then
-            ' On the sale's connection and in its transaction, as frmCommande does, so the row
-            ' commits or rolls back with the ticket.
-            Me.DSOptions.Schema.Connections(0).DbConnection = slConnect.defs.gTxMgr.cx
-            Me.DSOptions.Schema.Connections(0).DbTransaction = slConnect.defs.gTxMgr.CurrentTransaction
-            ' Cleared once written, so the next Fill does not run on the finished transaction.
-            Try
-                Me.DSOptions.Update()
-            Finally
-                Me.DSOptions.Schema.Connections(0).DbConnection = Nothing
-                Me.DSOptions.Schema.Connections(0).DbTransaction = Nothing
-            End Try
+            Me.UpdateInSaleTransaction()
 
             'Sauvegarde des datas de consultation
             Me.SaveDBData()
@@ -301,14 +291,7 @@ Public Class cCaisseDataMgr
         Me.SaveDBData()
 
         If slConnect.defs.gTxMgr.isConnected Then
-            Me.DSOptions.Schema.Connections(0).DbConnection = slConnect.defs.gTxMgr.cx
-            Me.DSOptions.Schema.Connections(0).DbTransaction = slConnect.defs.gTxMgr.CurrentTransaction
-            Try
-                Me.DSOptions.Update()
-            Finally
-                Me.DSOptions.Schema.Connections(0).DbConnection = Nothing
-                Me.DSOptions.Schema.Connections(0).DbTransaction = Nothing
-            End Try
+            Me.UpdateInSaleTransaction()
         Else
             Using cpExec As New cProcExec("UseAvAc")
                 cpExec.AddParam("id", idAvAc)
@@ -317,6 +300,22 @@ Public Class cCaisseDataMgr
             End Using
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Writes DSOptions on the sale's connection and in its transaction, as frmCommande does, so the
+    ''' rows commit or roll back with the ticket; cleared once written, so the next Fill does not run
+    ''' on the finished transaction.
+    ''' </summary>
+    Private Sub UpdateInSaleTransaction()
+        Me.DSOptions.Schema.Connections(0).DbConnection = slConnect.defs.gTxMgr.cx
+        Me.DSOptions.Schema.Connections(0).DbTransaction = slConnect.defs.gTxMgr.CurrentTransaction
+        Try
+            Me.DSOptions.Update()
+        Finally
+            Me.DSOptions.Schema.Connections(0).DbConnection = Nothing
+            Me.DSOptions.Schema.Connections(0).DbTransaction = Nothing
+        End Try
     End Sub
 
     Public Sub SaveDBData()
