@@ -207,6 +207,7 @@ Public Class frmRepartBase
                 ' hidden.
                 btChangeCrit.Enabled = False
                 lblCrit.Visible = False
+                elemSel.Enabled = MyPoste.IsCentral
         End Select
         ' Any state change invalidates the shown results, so print and graph stay off until the
         ' next search.
