@@ -61,13 +61,27 @@ Public Class frmRepartBornes
     Private Sub btValid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btValid.Click
         ' Each range's upper bound is taken from the next box's lower bound, so the ranges stay
         ' contiguous; with boxes 0,10,20,30,40,50, range 2 is saved as 10 to 20.
-        UpdateBorne(1, CInt(TextBox1.Text), CInt(TextBox2.Text))
-        UpdateBorne(2, CInt(TextBox2.Text), CInt(TextBox3.Text))
-        UpdateBorne(3, CInt(TextBox3.Text), CInt(TextBox4.Text))
-        UpdateBorne(4, CInt(TextBox4.Text), CInt(TextBox5.Text))
-        UpdateBorne(5, CInt(TextBox5.Text), CInt(TextBox6.Text))
+        Dim b1, b2, b3, b4, b5, b6 As Integer
+        Try
+            b1 = CInt(TextBox1.Text)
+            b2 = CInt(TextBox2.Text)
+            b3 = CInt(TextBox3.Text)
+            b4 = CInt(TextBox4.Text)
+            b5 = CInt(TextBox5.Text)
+            b6 = CInt(TextBox6.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            slTools.SyvozaMessage.Show("Les bornes doivent être des nombres entiers", "Erreur de saisie", slTools.SyvozaMessageBoxButtons.Bt_Ok, MessageBoxIcon.Exclamation)
+            ' btValid's DialogResult is OK: None keeps the dialog open so the boxes can be corrected.
+            Me.DialogResult = Windows.Forms.DialogResult.None
+            Exit Sub
+        End Try
+        UpdateBorne(1, b1, b2)
+        UpdateBorne(2, b2, b3)
+        UpdateBorne(3, b3, b4)
+        UpdateBorne(4, b4, b5)
+        UpdateBorne(5, b5, b6)
         ' The last range always ends at 100000, the same ceiling the defaults use.
-        UpdateBorne(6, CInt(TextBox6.Text), 100000)
+        UpdateBorne(6, b6, 100000)
     End Sub
 
     Private Sub UpdateBorne(ByVal index As Integer, ByVal valeurMin As Integer, ByVal valeurMax As Integer)

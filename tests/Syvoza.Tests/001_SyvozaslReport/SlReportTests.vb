@@ -102,6 +102,42 @@ Namespace Report001
                 Assert.Equal(0.75, CDbl(frm.Cell("B", 12)), 6)
             End Using
         End Sub
+
+        <Fact>
+        Public Sub OrderShares_WithNothingOrderedInThePeriod_AreLeftEmpty()
+            Using frm = Till()
+                frm.Open()
+                Find(Of RadioButton)(frm, "rbtCommande").Checked = True
+                frm.Rows = {New Object() {"A", 4, 0D}, New Object() {"B", 4, 0D}}
+                frm.Search()
+                Assert.Null(frm.Cell("A", 12))
+                Assert.Null(frm.Cell("B", 12))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub Bounds_ANonNumericBox_IsRefused_AndTheDialogStaysOpen()
+            Using frm As New frmRepartBornes
+                Dim stillOpen As Boolean
+                Using d As New SyvozaslConnect.DialogDriver(
+                        Sub()
+                            For i As Integer = 1 To 6
+                                SyvozaslConnect.DialogDriver.Find(Of TextBox)(frm, "TextBox" & i).Text = CStr(i * 10)
+                            Next
+                            SyvozaslConnect.DialogDriver.Find(Of TextBox)(frm, "TextBox1").Text = ""
+                            SyvozaslConnect.DialogDriver.Find(Of Button)(frm, "btValid").PerformClick()
+                        End Sub,
+                        Sub()
+                            stillOpen = frm.Visible
+                            SyvozaslConnect.DialogDriver.Find(Of Button)(frm, "btCancel").PerformClick()
+                        End Sub)
+                    ' The base ShowDialog: the bounds are not read from the database first.
+                    Assert.Equal(DialogResult.Cancel, CType(frm, Form).ShowDialog())
+                    Assert.True(stillOpen)
+                    Assert.Contains("Les bornes doivent être des nombres entiers", d.Messages.Single())
+                End Using
+            End Using
+        End Sub
     End Class
 
 End Namespace
