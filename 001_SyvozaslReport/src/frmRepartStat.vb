@@ -447,7 +447,9 @@ Public Class frmRepartStat
         cr = fgResult.GetCellRange(firstDataRow, 8, lastDataRow, 15)
         cr.Data = 0
 
+        Dim sortCol As Integer = currentSortCol
         statReport = GetStatReport()
+        currentSortCol = sortCol
         ' Must be read before ClearTotalRows: the ratio the first search left in the total row is
         ' kept in PVHT and written back by ComputeCompareTotal, whose last step restores it.
         PVHT = CDbl(fgResult.Item(totalRow, 6))
