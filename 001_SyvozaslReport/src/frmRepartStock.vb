@@ -319,11 +319,12 @@ Public Class frmRepartStock
         ' Column 12 gets each row's column 4 divided by the total row's column 4. For example, 50
         ' / 200 = 0.25.
         mTotal = CDbl(Me.fgResult(Me.totalRow, 4))
+        If mTotal <> 0 Then
+            For rw = firstDataRow To lastDataRow
+                Me.fgResult(rw, 12) = CDbl(Me.fgResult(rw, 4)) / mTotal
 
-        For rw = firstDataRow To lastDataRow
-            Me.fgResult(rw, 12) = CDbl(Me.fgResult(rw, 4)) / mTotal
-
-        Next
+            Next
+        End If
 
 
     End Sub
