@@ -114,8 +114,8 @@ Public NotInheritable Class Utils
     ''' This is the print counterpart of the display styles: light backgrounds and black text
     ''' for paper.
     ''' </summary>
-    Private Const OPT_DEFAULT_STYLE_PRINT As String = "Normal{Font:Microsoft Sans Serif, 9pt;BackColor:White;ForeColor:Black;Border:Flat,1,Control,Vertical;}" & _
-                                    "    Fixed{Font:Microsoft Sans Serif, 9pt, style=Bold;BackColor:LightGray;ForeColor:Blue;Border:Flat,1,ControlDark,Both;}" & vbTab & _
+    Private Const OPT_DEFAULT_STYLE_PRINT As String = "Normal{Font:Microsoft Sans Serif, 9pt;BackColor:White;ForeColor:Black;Border:Flat,1,Control,Vertical;}" & vbTab & _
+                                    "Fixed{Font:Microsoft Sans Serif, 9pt, style=Bold;BackColor:LightGray;ForeColor:Blue;Border:Flat,1,ControlDark,Both;}" & vbTab & _
                                     "Highlight{BackColor:LightGray;ForeColor:HighlightText;}" & vbTab & _
                                     "Focus{BackColor:White;ForeColor:Black;}" & vbTab & _
                                     "Search{BackColor:Highlight;ForeColor:HighlightText;}" & vbTab & _
