@@ -84,7 +84,8 @@ Public Class cInfoListDestBon
             ex.AddParam("position", position)
             Throw ex
         End If
-        alPosIdBon.Add(idBon)
+        alPosIdBon.Insert(position, idBon)
+        Return True
     End Function
     Public Function GetIdBonFromPos(ByVal position As Integer) As Integer
         Return CType(alPosIdBon.Item(position), Integer)
