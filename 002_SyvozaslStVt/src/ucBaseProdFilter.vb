@@ -398,8 +398,8 @@ Public Class ucBaseProdFilter
     End Function
 
     Public Function GetFilterHeader(ByVal cp As cGridPrinter) As C1.C1Preview.RenderTable
-        ' An entered barcode takes precedence over every other selection in the print header.
-        If tbCodeBarre.Value Is DBNull.Value Then
+        ' An entered numeric barcode takes precedence over every other selection in the print header.
+        If tbCodeBarre.Value Is DBNull.Value OrElse Not IsInteger(CType(tbCodeBarre.Value, String)) Then
             Return cp.PrepareFilterTable(FournText, CatText, SCatText, ModTextReq, CritText)
         End If
         Return cp.PrepareFilterTable(CType(tbCodeBarre.Value, Long))
