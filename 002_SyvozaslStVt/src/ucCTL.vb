@@ -483,13 +483,13 @@ Public Class ucCTL
 
         Dim detailNesting As Integer
         If nbElemCTL(detail) = 1 Then
-            detailNesting = 0
+            detailNesting = 1
         Else
             detailNesting = nbElemCTL(detail)
         End If
 
         ' gridData is indexed by list entry, data row offset and data column offset. A single
-        ' detail element counts as no nesting, so each line takes one row. For example, 5 lines
+        ' detail element still takes a subtotal row and a detail row per line. For example, 5 lines
         ' with 3 details give (3 + 1) * 5 = 20 rows, which is one subtotal row plus 3 detail rows
         ' per line.
         ReDim gridData(ListSize - 1, (detailNesting + 1) * nbElemCTL(ligne) - 1, nbElemCTL(colonne) - 1)
@@ -646,7 +646,12 @@ Public Class ucCTL
         ' determination du sous index (modele) dans la ligne
         ' on passe les titres  : GetLbel +1
         If isTree Then
-            line = line * (nbElemCTL(dataDet) + 1) + 1 + GetIndex(r, dataDet)
+            Dim det As Integer = GetIndex(r, dataDet)
+            If det < 0 Then
+                line = -1
+            Else
+                line = line * (nbElemCTL(dataDet) + 1) + 1 + det
+            End If
         End If
 
         ' A negative index means the article has no place in the current grid.

@@ -66,6 +66,36 @@ Public Class SlStVtTests
             gridData(0, 2, 1) = New gridElemBonSaisie(102, 2, 4, 10, 20, 0)
             gridData(0, 4, 1) = New gridElemBonSaisie(202, 1, 5, 10, 20, 0)
         End Sub
+        ' The same colours with a single shop, Paris, as the detail row under each colour.
+        Public Sub ChargerUnMagasin()
+            SetData()
+            slCoul.Add(1, "Bleu")
+            slCoul.Add(2, "Rouge")
+            slTail.Add(10, "S")
+            slTail.Add(11, "M")
+            slMag = New cInfoListDestBon
+            slMag.Add(1, "Paris", 0)
+            nbElemCTL(CTLDataType.Couleur) = 2
+            nbElemCTL(CTLDataType.Taille) = 2
+            nbElemCTL(CTLDataType.Magasin) = 1
+            DefineStyles()
+            RefreshControlLayout(CTLDataType.None, CTLDataType.Couleur, CTLDataType.Taille, CTLDataType.Magasin)
+        End Sub
+        ' An article's stock row placed where the grid finds it, as the stock and order grids do.
+        Public Function Placer(ByVal idMag As Integer, ByVal idCoul As Integer, ByVal idTail As Integer, ByVal qtt As Integer) As Boolean
+            Dim ds As New C1.Data.C1DataSet With {.DataLibrary = "slDataLibrary", .SchemaClassName = "Syvoza.slDataLibrary.DataClass", .DataSetDef = "DSZoomStock"}
+            Dim dv As New C1.Data.C1DataView With {.DataSet = ds, .TableViewName = "ZoomStock"}
+            Dim r As C1.Data.C1DataRow = dv.AddNew()
+            r("idArt") = CLng(idCoul * 100 + idTail)
+            r("idMag") = idMag
+            r("idCoul") = idCoul
+            r("idTail") = idTail
+            r.EndEdit()
+            Dim list, line, col As Integer
+            If Not GetTableIndexesFromId(r, list, line, col) Then Return False
+            gridData(list, line, col) = New gridElemBonSaisie(CLng(r("idArt")), idMag, qtt, 10, 20, 0)
+            Return True
+        End Function
         Public Function Cell(ByVal row As Integer, ByVal col As Integer) As Object
             Return fgDetail(row, col)
         End Function
@@ -199,6 +229,26 @@ Public Class SlStVtTests
             Assert.Equal(5.0, CDbl(g.Cell(5, 3)))
             Assert.Equal(9.0, CDbl(g.Cell(1, 3)))
             Assert.Equal(14.0, CDbl(g.Cell(1, 1)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Grid_WithASingleShop_PlacesEachArticleUnderItsColour_AndSkipsAnUnknownShop()
+        Using f As New Form, g As New Grille
+            f.Controls.Add(g)
+            f.Show()
+            g.ChargerUnMagasin()
+            Assert.True(g.Placer(1, 1, 10, 2))
+            Assert.True(g.Placer(1, 2, 11, 5))
+            ' Shop 9 is not in the grid: the article has no row there.
+            Assert.False(g.Placer(9, 1, 11, 3))
+            g.ChangeDisplayMode(CTLDisplayMode.Qte)
+            ' Rows: 2 Bleu, 3 Paris, 4 Rouge, 5 Paris.
+            Assert.Equal(2.0, CDbl(g.Cell(3, 2)))
+            Assert.Equal(5.0, CDbl(g.Cell(5, 3)))
+            Assert.Equal(2.0, CDbl(g.Cell(2, 1)))
+            Assert.Equal(5.0, CDbl(g.Cell(4, 1)))
+            Assert.Equal(7.0, CDbl(g.Cell(1, 1)))
         End Using
     End Sub
 
