@@ -83,6 +83,10 @@ Public Class ucDetArt
         lblTaille.Text = tail
         If coul IsNot Nothing Then lblCoul.Text = coul
         lblLong.Text = longu
+        If Not String.IsNullOrEmpty(longu) Then
+            lblLong.Visible = True
+            lblLongText.Visible = True
+        End If
     End Sub
 
     Sub CleanInfo()
