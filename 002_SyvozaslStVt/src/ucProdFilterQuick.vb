@@ -227,10 +227,11 @@ Partial Public Class ucProdFilterQuick
         Dim nom As String = ""
         Dim id As Integer
         If arrFourn Is Nothing Then
-            arrFourn = New ArrayList()
-            SqlUtils.FillListItems(arrFourn, _
+            Dim lstFourn As New ArrayList()
+            SqlUtils.FillListItems(lstFourn, _
                 "SELECT id, raison_sociale FROM FournMag  WITH (nolock) " & _
                 "WHERE (type = 1) AND (id <> 0) ORDER BY raison_sociale")
+            arrFourn = lstFourn
         End If
         id = GetId(My.Resources.TxtFournisseurs, _
                    arrFourn, _
@@ -257,10 +258,11 @@ Partial Public Class ucProdFilterQuick
         Dim nom As String = ""
         Dim id As Integer
         If arrCat Is Nothing Then
-            arrCat = New ArrayList()
-            SqlUtils.FillListItems(arrCat, _
+            Dim lstCat As New ArrayList()
+            SqlUtils.FillListItems(lstCat, _
                 "SELECT id, nom FROM Categorie  WITH (nolock) " & _
                 "WHERE (id <> 0) ORDER BY nom")
+            arrCat = lstCat
         End If
         id = GetId(My.Resources.TxtCategories, _
                    arrCat, _
