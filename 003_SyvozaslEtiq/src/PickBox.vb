@@ -193,7 +193,9 @@ Public Class PickBox
                         w = startl + startw - l
                 End Select
                 ' Only the left and top are kept inside the parent.
+                w = IIf(l < 0, w + l, w)
                 l = IIf(l < 0, 0, l)
+                h = IIf(t < 0, h + t, h)
                 t = IIf(t < 0, 0, t)
                 m_control.SetBounds(l, t, w, h)
                 m_controlChanged = True
