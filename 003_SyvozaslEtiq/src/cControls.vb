@@ -362,7 +362,7 @@ Public Class cEtiqLabel
         ' The default -16777216 is opaque black as an ARGB integer: alpha 255, and red, green
         ' and blue 0.
         lblColor = System.Drawing.Color.FromArgb(MyGetAttribute(row, "Color", -16777216))
-        lblAlign = MyGetAttribute(row, "Align", 0)
+        lblAlign = MyGetAttribute(row, "Align", System.Drawing.ContentAlignment.TopLeft)
     End Sub
 
     Public Overrides Sub SaveData(ByVal row As C1DataRow)

@@ -220,6 +220,30 @@ Namespace Etiq003
             End Using
         End Sub
 
+        <Fact>
+        Public Sub TextElement_SavedWithoutAlignment_OpensAlignedTopLeft()
+            Dim ds As New C1DataSet With {.DataLibrary = "slDataLibrary", .SchemaClassName = "Syvoza.slDataLibrary.DataClass", .DataSetDef = "DSEtiqControl"}
+            Dim dv As New C1DataView With {.DataSet = ds, .TableViewName = "EtiqControl"}
+            Dim r As C1DataRow = dv.AddNew()
+            r("id") = 1
+            r("type") = ctrlTypeEnum.label
+            r("_Left") = 4
+            r("_Top") = 4
+            r("_Width") = 80
+            r("_Height") = 20
+            r("Texte") = "Soldes"
+            r("FontName") = "Microsoft Sans Serif"
+            r("FontSize") = 9D
+            r("FontStyle") = 0
+            Dim ctl As New cEtiqLabel
+            ctl.LoadData(r)
+            Using lbl As New Label
+                ctl.LoadWindowsControl(lbl)
+                Assert.Equal("Soldes", lbl.Text)
+                Assert.Equal(System.Drawing.ContentAlignment.TopLeft, lbl.TextAlign)
+            End Using
+        End Sub
+
         ' --- Rules ---
 
         <Fact>
