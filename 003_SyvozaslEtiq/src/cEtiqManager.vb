@@ -107,6 +107,7 @@ Public Class cEtiqManager
             End If
         Next
         CloseEtiq()
+        Return True
     End Function
 
     Private Sub LoadEtiqList(Optional ByVal type As typeEtiqEnum = typeEtiqEnum.Aucun)
