@@ -176,9 +176,9 @@ Public Class frmDefaultEtiq
     ''' </summary>
     Private Sub ValidateForm()
         If rbFormatEditor.Checked Then
-            MyPoste.TypeFormatEtiqProduct = TypeFormatEtiq.editor
             Select Case typeEtiq
                 Case typeEtiqEnum.product
+                    MyPoste.TypeFormatEtiqProduct = TypeFormatEtiq.editor
                     ' With nothing selected, CInt(Nothing) stores 0, which is later read as "no
                     ' default".
                     MyPoste.DefaultProductEtiq = CInt(lstFormat.SelectedValue)
