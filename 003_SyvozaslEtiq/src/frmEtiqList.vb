@@ -126,6 +126,7 @@ Public Class frmEtiqList
         DSEtiqPrint.Clear()
         DSEtiqPrint.Fill()
         If dvEtiqPrintList.Count = 0 Then
+            EndDatabaseSearch()
             Return 0
         End If
 
@@ -248,7 +249,9 @@ Public Class frmEtiqList
                     ' can remove this new entry without a new search.
                     r.Item(colDef.id) = cmd.IntParamValue("id")
                 Next
+                cmd.Dispose()
             End If
+            dlg.Dispose()
         Else
             SyvozaMessage.Show( _
             My.Resources.ErrorLAjoutDArticlesNEstAutoriseQuePourUnMagasinALaFois, _
