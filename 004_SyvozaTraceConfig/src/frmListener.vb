@@ -9,7 +9,7 @@ Public Class frmListener
 
     Private Delegate Sub UpdateUIHandler(ByVal [message] As String, ByVal [procId] As Integer)
     ''' <summary>
-    ''' Runs on the UI thread through Invoke. While filtering, a message is kept only if its process
+    ''' Runs on the UI thread through BeginInvoke. While filtering, a message is kept only if its process
     ''' name occurs anywhere in the list, so messages from an exited process are dropped.
     ''' </summary>
     Private Sub UpdateUIProc(ByVal [message] As String, ByVal [procId] As Integer)
@@ -71,10 +71,13 @@ Public Class frmListener
     End Sub
 
     Private Sub _debugListener_DebugMessageAvailable(ByVal sender As Object, ByVal e As Syvoza.slMiscCS.DebugMessageAvailableEventArgs) Handles _debugListener.DebugMessageAvailable
-        ' FormClosing sets the flag before FormClosed stops the listener, so no Invoke targets a
-        ' form being closed.
-        If isClosing Then Return
-        Me.Invoke(New UpdateUIHandler(AddressOf UpdateUIProc), New Object() {e.Message, e.ProcId})
+        ' FormClosing sets the flag before FormClosed stops the listener; the post does not block,
+        ' and a form already gone is skipped.
+        If isClosing OrElse Me.IsDisposed Then Return
+        Try
+            Me.BeginInvoke(New UpdateUIHandler(AddressOf UpdateUIProc), New Object() {e.Message, e.ProcId})
+        Catch ex As InvalidOperationException
+        End Try
     End Sub
 
     Private Sub mniClean_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniClean.Click
@@ -99,7 +102,7 @@ Public Class frmListener
 
     Private Sub mniCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniCopy.Click
         ' Copies the whole log as plain text, whatever the selection.
-        My.Computer.Clipboard.SetText(rtbTrace.Text, TextDataFormat.Text)
+        If rtbTrace.TextLength > 0 Then My.Computer.Clipboard.SetText(rtbTrace.Text, TextDataFormat.Text)
     End Sub
 
     Private Sub mniSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniSelectAll.Click
