@@ -194,7 +194,9 @@ Public Class frmTraceActivation
             Else
                 retval.flush = False
             End If
-            retval.indent = CInt(node.Attributes("indentsize").Value)
+            If node.Attributes("indentsize") IsNot Nothing Then
+                retval.indent = CInt(node.Attributes("indentsize").Value)
+            End If
         End If
 
         node = doc.DocumentElement.SelectSingleNode("descendant::add[@key = 'DisplayExceptions']")
@@ -253,7 +255,9 @@ Public Class frmTraceActivation
             End If
             ' The indent is not shown in the form. The value read is written back unchanged, or 4
             ' if no trace element existed.
-            node.Attributes("indentsize").Value = opt.indent.ToString
+            If node.Attributes("indentsize") IsNot Nothing Then
+                node.Attributes("indentsize").Value = opt.indent.ToString
+            End If
         End If
 
         node = doc.DocumentElement.SelectSingleNode("descendant::add[@key = 'DisplayExceptions']")
@@ -290,8 +294,11 @@ Public Class frmTraceActivation
         opt.flush = chkAutoFlush.Checked
         opt.devException = chkDisplayExc.Checked
         opt.traceFlow = chkTraceFlow.Checked
-        ' CInt fails on non-numeric text and rounds decimals, so "3.6" becomes 4.
-        opt.level = CInt(txtLevel.Text)
+        ' Non-numeric or empty text keeps the level already held. CInt rounds decimals, so "3.6"
+        ' becomes 4.
+        If IsNumeric(txtLevel.Text) Then
+            opt.level = CInt(txtLevel.Text)
+        End If
     End Sub
 
     Private Sub rbDetail_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbDetail.CheckedChanged
