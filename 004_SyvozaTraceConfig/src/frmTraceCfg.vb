@@ -21,6 +21,10 @@ Public Class frmTraceCfg
     ''' btClear_Click repoint it while they run.
     ''' </summary>
     Private projectModuleList As SortedList
+    ''' <summary>
+    ''' Bold font for traced modules, made once and released when the form is disposed.
+    ''' </summary>
+    Private modBoldFont As Font
 #End Region
 
     Private Sub frmTraceConfig_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -263,9 +267,18 @@ Public Class frmTraceCfg
 
     Private Sub lstMod_FetchRowStyle(ByVal sender As System.Object, ByVal e As C1.Win.C1List.FetchRowStyleEventArgs) Handles lstMod.FetchRowStyle
         If CInt(lstMod.Columns(1).CellValue(e.Row)) > 0 Then
-            Dim boldFont = New Font(e.CellStyle.Font.Name, e.CellStyle.Font.Size, FontStyle.Bold)
-            e.CellStyle.Font = boldFont
+            If modBoldFont Is Nothing Then
+                modBoldFont = New Font(e.CellStyle.Font.Name, e.CellStyle.Font.Size, FontStyle.Bold)
+            End If
+            e.CellStyle.Font = modBoldFont
             e.CellStyle.ForeColor = Color.Blue
+        End If
+    End Sub
+
+    Private Sub frmTraceCfg_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If modBoldFont IsNot Nothing Then
+            modBoldFont.Dispose()
+            modBoldFont = Nothing
         End If
     End Sub
 
