@@ -2407,6 +2407,10 @@ Public Class frmArticleRecherche
 
         Catch ex As ThreadInterruptedException
 
+        Catch ex As Exception
+            If Not (frmPVR Is Nothing) Then
+                SyvozaMessage.Show(My.Resources.ErrorErreurInattendueLorsDeLaModificationDesPrix, cTools.GetFullExceptionText(ex), My.Resources.TitleModificationDesPrix, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Stop)
+            End If
         Finally
             If Not (pr Is Nothing) Then
                 pr.Dispose()
