@@ -115,6 +115,7 @@ Public Class frmInvent
         Else
             ' In comparison mode this form is never shown; only the comparison dialog opens.
             CompareStock()
+            Return Me.DialogResult
         End If
     End Function
 
@@ -308,6 +309,7 @@ Public Class frmInvent
                     prInvent.AddParam("idMod", idMod)
             End Select
             Dim st As New frmStatus
+            Try
             st.Show("Chargement de l'inventaire en cours ...")
             Cursor = Cursors.WaitCursor
             r = prInvent.ExecReader()
@@ -329,6 +331,9 @@ Public Class frmInvent
             Loop
             r.Close()
             st.Hide()
+            Finally
+                st.Dispose()
+            End Try
             Cursor = Cursors.Default
         End Using
 
@@ -656,6 +661,7 @@ Public Class frmInvent
         Dim i As Integer
         Dim qte As Integer
         Dim st As New frmStatus
+        Try
 
         st.Show("Sauvegarde des données en cours ...")
         Cursor = Cursors.WaitCursor
@@ -688,6 +694,9 @@ Public Class frmInvent
         cumulLines.Clear()
         cumulLines = Nothing
         st.Hide()
+        Finally
+            st.Dispose()
+        End Try
         Cursor = Cursors.Default
         successfullySaved = True
     End Sub
@@ -950,6 +959,10 @@ Public Class frmInvent
         If Not prArt Is Nothing Then
             prArt.Dispose()
             prArt = Nothing
+        End If
+        If Not prInventSto Is Nothing Then
+            prInventSto.Dispose()
+            prInventSto = Nothing
         End If
     End Sub
 
