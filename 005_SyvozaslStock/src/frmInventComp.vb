@@ -259,7 +259,10 @@ Public Class frmInventComp
         'Faire la recherche
         DSInventComp.Fill()
         ' No matching rows: no grid rows are added and 0 is returned.
-        If dvInventRechArt.Count = 0 Then Return 0
+        If dvInventRechArt.Count = 0 Then
+            EndDatabaseSearch()
+            Return 0
+        End If
 
         EndDatabaseSearch()
 
@@ -658,6 +661,12 @@ Public Class frmInventComp
                     For i As Integer = 3 To 11
                         fgResult.Cols(i).Visible = False
                     Next i
+                Case GroupColsEnum.fourn
+                    fgResult.Tree.Show(frozenCols + 1)
+                    fgResult.Tree.Show(frozenCols)
+                    For i As Integer = 2 To 11
+                        fgResult.Cols(i).Visible = False
+                    Next i
             End Select
 
             If CInt(cbGroupement.SelectedValue) = GroupColsEnum.cat Then
@@ -687,6 +696,9 @@ Public Class frmInventComp
             For i As Integer = 1 To 11
                 fgResult.Cols(i).Visible = True
             Next i
+            fgResult.Cols(colDef.criteres).Visible = cmd_ShowCritCol.Pressed
+            fgResult.Cols(colDef.pam).Visible = CanViewPA()
+            fgResult.Cols(colDef.pa).Visible = CanViewPA()
             fgResult.Tree.Style = C1.Win.C1FlexGrid.TreeStyleFlags.Lines Or C1.Win.C1FlexGrid.TreeStyleFlags.Symbols Or C1.Win.C1FlexGrid.TreeStyleFlags.ButtonBar Or C1.Win.C1FlexGrid.TreeStyleFlags.Leaf
         Else
             ' Visibility goes back to the purchase-price right, as in PrepareGrid.
