@@ -128,6 +128,7 @@ Partial Public Class frmInventStock
         ' With no rows the method returns 0 before any grid rows are added.
         If Me.dvInventRechStock.Count = 0 Then
             'No Result
+            EndDatabaseSearch()
             Return 0
         End If
         EndDatabaseSearch()
