@@ -175,6 +175,7 @@ Public Class frmModeleRech : Inherits frmBaseRech
         tr.TraceTime("Fin recherche.")
 
         If dvRechStock.Count = 0 Then
+            EndDatabaseSearch()
             tr.TraceFunctionExit("0")
             Return 0
         End If
@@ -307,7 +308,7 @@ Public Class frmModeleRech : Inherits frmBaseRech
 
 
         cp.AddText(String.Format(My.Resources.TxtFormatModeles0, tbModel.Text))
-        If chkDisplayStockZero.Visible Then
+        If chkDisplayStockZero.Checked Then
             cp.AddText(My.Resources.TxtIncluLesStocksA0)
         End If
     End Sub
