@@ -89,8 +89,7 @@ Public Class frmModifPrix
     End Property
     Public ReadOnly Property PercentPAM() As Double
         Get
-            ' Only checked for DBNull when rbPAMPAM is chosen and the change targets the
-            ' selection.
+            ' Checked for DBNull by btOK whenever rbPAM and rbPAMPAM are chosen.
             Return tbPAMPercent.Value
         End Get
     End Property
@@ -211,17 +210,17 @@ Public Class frmModifPrix
             DialogResult = DialogResult.None
             Exit Sub
         End If
+        If rbPAM.Checked AndAlso rbPAMPAM.Checked AndAlso tbPAMPercent.Value Is DBNull.Value Then
+            SyvozaMessage.Show(My.Resources.ErrorVousDevezEntrerUneValeurDeRemise, My.Resources.TitleModificationDesPrix, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
+            DialogResult = DialogResult.None
+            Exit Sub
+        End If
         If chkOnlySelected.Visible AndAlso chkOnlySelected.Checked Then
-            If rbPAM.Checked AndAlso rbPAMPAM.Checked AndAlso tbPAMPercent.Value Is DBNull.Value Then
-                SyvozaMessage.Show(My.Resources.ErrorVousDevezEntrerUneValeurDeRemise, My.Resources.TitleModificationDesPrix, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
-                DialogResult = DialogResult.None
-                Exit Sub
-            End If
 
         Else   ' Message de confirmation de l'application de la remise à tout le stock
             ' Answering No keeps the dialog open; the change is irreversible and applies to cnt
             ' lines.
-            If SyvozaMessage.Show(String.Format(My.Resources.TxtFormatModificationDe0Lignes, Me.cnt), My.Resources.TxtLaModificationEnCoursSAppliqueraATousLesArticlesAffiches, My.Resources.TxtCetteOperationEstIrreversible + vbCrLf + vbCrLf + My.Resources.TxtConfirmezVousLOperation, CStr(IIf(PriceToChange = PriceToChange.PrixVente, My.Resources.TitleModificationPrixDeVente, My.Resources.TitleModificationPrixDeVenteSolde)), SyvozaMessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
+            If SyvozaMessage.Show(String.Format(My.Resources.TxtFormatModificationDe0Lignes, Me.cnt), My.Resources.TxtLaModificationEnCoursSAppliqueraATousLesArticlesAffiches, My.Resources.TxtCetteOperationEstIrreversible + vbCrLf + vbCrLf + My.Resources.TxtConfirmezVousLOperation, CStr(IIf(PriceToChange = PriceToChange.PrixAchatMoyen, My.Resources.TitleModificationDesPrix, IIf(PriceToChange = PriceToChange.PrixVente, My.Resources.TitleModificationPrixDeVente, My.Resources.TitleModificationPrixDeVenteSolde))), SyvozaMessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
                 ' Arret
                 DialogResult = DialogResult.None
                 Exit Sub

@@ -135,6 +135,30 @@ Namespace SyvozaslStock
         End Sub
 
         <Fact>
+        Public Sub PriceChange_AverageCostScaledByAnEmptyPercentage_IsRefusedAndTheDialogStaysOpen()
+            Syvoza.slCommun.defs.gGlobalOptions = New Syvoza.slCommun.cGlobalOptions
+            Using f As New frmModifPrix
+                Dim stillOpen As Boolean
+                Using driver As New DialogDriver(
+                        Sub()
+                            f.rbPAM.Checked = True
+                            f.rbPAMPAM.Checked = True
+                            f.tbPAMPercent.Value = DBNull.Value
+                            f.btOK.PerformClick()
+                        End Sub,
+                        Sub()
+                            stillOpen = f.Visible
+                            f.btCancel.PerformClick()
+                        End Sub)
+                    Assert.Equal(DialogResult.Cancel, f.ShowDialog(False, 4))
+                    Assert.True(stillOpen)
+                    Assert.Single(driver.Messages)
+                    Assert.Contains(Syvoza.slStock.My.Resources.ErrorVousDevezEntrerUneValeurDeRemise, driver.Messages(0))
+                End Using
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub InventoryType_GivesTheCheckedType()
             Using f As New frmInventType
                 Using driver As New DialogDriver(
