@@ -283,6 +283,7 @@ Public Class frmStockConsult
             ' Parameters are declared once with typed zero values (Long for idArt, Decimal for
             ' prices), then only their values change for each modified row.
             Dim updateStockArt As New cProcExec("UpdateStockArt")
+            Try
             updateStockArt.AddParam("idArt", 0L)
             updateStockArt.AddParam("idMag", 0)
             updateStockArt.AddParam("qte", 0)
@@ -305,8 +306,10 @@ Public Class frmStockConsult
                     updateStockArt.Exec()
                 End If
             Next
+            Finally
             updateStockArt.Dispose()
             updateStockArt = Nothing
+            End Try
         End If
         ' OK is set even when nothing changed; for F8 this is what closes the dialog, since no
         ' button click is involved.
