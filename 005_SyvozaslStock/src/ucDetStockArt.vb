@@ -112,16 +112,16 @@ Public Class ucDetStockArt
     Private Sub tbPV_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbPV.Validated
         If tbPV.Value IsNot System.DBNull.Value Then
             RaiseEvent ValueChanged(ElemStockPart.pv, tbPV.Value)
-            ' Only the sale and average prices feed the rate, so only their handlers recompute it.
-            RefreshTaux()
         End If
+        ' Only the sale and average prices feed the rate, so only their handlers recompute it.
+        RefreshTaux()
     End Sub
 
     Private Sub tbPM_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbPM.Validated
         If tbPM.Value IsNot System.DBNull.Value Then
             RaiseEvent ValueChanged(ElemStockPart.pam, tbPM.Value)
-            RefreshTaux()
         End If
+        RefreshTaux()
     End Sub
 
     Private Sub tbPVS_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbPVS.Validated
