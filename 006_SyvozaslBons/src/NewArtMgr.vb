@@ -175,6 +175,7 @@ Public Class cNewArtMgr
             Dim newArt As cNewArt
             Dim id As Long
             Dim keys As List(Of Long) = _newArtList.Keys.ToList
+            Try
             For i = keys.Count - 1 To 0 Step -1
                 id = keys(i)
                 newArt = _newArtList(id)
@@ -212,6 +213,7 @@ Public Class cNewArtMgr
                     cp_pvr.Exec()
                 Next
             Next
+            Finally
             cpArt.Dispose()
             cpArt = Nothing
             cpEAN.Dispose()
@@ -220,6 +222,7 @@ Public Class cNewArtMgr
                 cp_pvr.Dispose()
                 cp_pvr = Nothing
             End If
+            End Try
         End If
     End Sub
 
