@@ -525,7 +525,8 @@ Public Class UcModelDetail
         ' Runs after the chain and replaces any earlier message.
         If chkAutoCreateArt.Checked Then
             ' Nothing as a Decimal is 0, so a price of zero fails this check too.
-            If CDec(tbPA.Value) = Nothing OrElse CDec(tbPV.Value) = Nothing Then
+            If tbPA.Value Is DBNull.Value OrElse tbPV.Value Is DBNull.Value _
+            OrElse CDec(tbPA.Value) = Nothing OrElse CDec(tbPV.Value) = Nothing Then
                 str = "Lors de la création d'un article, les prix d'achat et de vente doivent être saisis."
             End If
         End If

@@ -46,6 +46,20 @@ Namespace SyvozaslBons
             End Using
         End Sub
 
+        <Fact>
+        Public Sub ModelDetail_AutoCreateArticleWithoutPricesAsksForThem()
+            Using uc As New UcModelDetail
+                DialogDriver.Find(Of TextBox)(uc, "tbNom").Text = "Oxford"
+                DialogDriver.Find(Of CheckBox)(uc, "chkAutoCreateArt").Checked = True
+                ' the purchase and sale prices are left empty
+                Using driver As New DialogDriver()
+                    Assert.False(uc.ValidateData())
+                    Assert.Equal(1, driver.Messages.Count)
+                    Assert.Contains("les prix d'achat et de vente doivent être saisis", driver.Messages(0))
+                End Using
+            End Using
+        End Sub
+
         Private Shared Sub AddRow(ByVal ds As C1.Data.C1DataSet, ByVal table As String, ByVal ParamArray values As Object())
             Dim r As C1.Data.C1DataRow = New C1.Data.C1DataView With {.DataSet = ds, .TableViewName = table}.AddNew()
             For i As Integer = 0 To values.Length - 1 Step 2
