@@ -55,7 +55,11 @@ Public Class cColisMgr
                         For Each _c In (From l In ctxBN.ColisDetails Where l.idColis = _k.Key)
                             ' Quantity per article is the per-parcel quantity times the number of
                             ' parcels chosen. For example, 3 per parcel × 4 parcels gives 12.
-                            _dic.Add(_c.idArt, _c.qtt * _k.Value)
+                            If _dic.ContainsKey(_c.idArt) Then
+                                _dic(_c.idArt) += _c.qtt * _k.Value
+                            Else
+                                _dic.Add(_c.idArt, _c.qtt * _k.Value)
+                            End If
                         Next
                     Next
 
