@@ -18,6 +18,7 @@ Public Class frmAddBordReper
                                                       Select b.Article, TypeM = "L")
 
         cFlex.bindData(Me.grdMarch, l)
+        Me.Show()
     End Sub
 
 
