@@ -278,7 +278,7 @@ Partial Public Class frmCommande
             ro.Item(2) = li.desc
             ro.Item(3) = li.puSansRemise
             ro.Item(5) = li.totAvecRemise
-            ro.Item(4) = CV.CMoney(li.totAvecRemise / li.qtt)
+            ro.Item(4) = CV.CMoney(If(li.qtt = 0, 0, li.totAvecRemise / li.qtt))
 
             ro.Item(6) = li.totExp
             ro.Item(7) = CV.CMoney(If(li.totExp = 0, 0, li.totAvecRemise / li.totExp))
