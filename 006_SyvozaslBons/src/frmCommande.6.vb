@@ -199,6 +199,7 @@ Partial Public Class frmCommande
 
             ' PAPVModHash maps model id to colour id to store id, and each value holds PA and PV
             ' separated by "_".
+            Try
             For Each idMod As Integer In Me.PAPVModHash.Keys
                 Dim hashMod As Hashtable = Me.PAPVModHash(idMod)
                 For Each idCoul As Integer In hashMod.Keys
@@ -230,10 +231,12 @@ Partial Public Class frmCommande
                 Next
             Next
 
+            Finally
             procPA.Dispose()
             procPA = Nothing
             procPV.Dispose()
             procPV = Nothing
+            End Try
         End If
     End Sub
 
