@@ -107,9 +107,9 @@ Public Class frmCreateBLColis
 
     Private Sub fgBonColis_ValidateEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.ValidateEditEventArgs) Handles fgBonColis.ValidateEdit
         If checkStocks Then
-            ' With stock checking on, the edit is cancelled with a beep when the cell's value
-            ' exceeds the stocked quantity in column 4.
-            If CInt(Me.fgBonColis.Item(e.Row, e.Col)) > CInt(Me.fgBonColis.Item(e.Row, 4)) Then
+            ' With stock checking on, the edit is cancelled with a beep when the edited value is
+            ' not a number or exceeds the stocked quantity in column 4.
+            If Not IsNumeric(Me.fgBonColis.Editor.Text) OrElse CInt(Me.fgBonColis.Editor.Text) > CInt(Me.fgBonColis.Item(e.Row, 4)) Then
                 Beep()
                 e.Cancel = True
             End If

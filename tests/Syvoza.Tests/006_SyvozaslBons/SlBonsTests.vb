@@ -167,6 +167,24 @@ Namespace SyvozaslBons
             End Using
         End Sub
 
+        <Fact>
+        Public Sub ParcelDelivery_StockCheckRefusesAQuantityAboveTheParcelStock()
+            ' order 1, stock checked: parcel 5 has 3 in stock, 3 proposed; the user types 8
+            Using f As New frmCreateBLColis(1, True)
+                Dim fg = Member(Of C1.Win.C1FlexGrid.C1FlexGrid)(f, "fgBonColis")
+                fg.Rows.Count = 2
+                fg(1, 0) = 5L : fg(1, 1) = "Colis A" : fg(1, 2) = 10 : fg(1, 3) = 10 : fg(1, 4) = 3 : fg(1, 5) = 3
+                Assert.True(fg.StartEditing(1, 5))
+                fg.Editor.Text = "8"
+                Assert.False(fg.FinishEditing())
+                fg.Editor.Text = ""
+                Assert.False(fg.FinishEditing())
+                fg.Editor.Text = "2"
+                Assert.True(fg.FinishEditing())
+                Assert.Equal(2, CInt(fg(1, 5)))
+            End Using
+        End Sub
+
         ' ---- Rules ----
 
         <Fact>
