@@ -97,7 +97,9 @@ Partial Public Class frmCreateColis
         End Using
 
         Me.fgBonColis.AutoSizeCols()
-        Me.fgBonColis.Select(1, 1)
+        If Me.fgBonColis.Rows.Count > 1 Then
+            Me.fgBonColis.Select(1, 1)
+        End If
     End Sub
 
     Private Function GetArtDesc(ByVal db As dcBonsDataContext, ByVal idArt As Long, ByRef colisName As String) As String
@@ -154,6 +156,7 @@ Partial Public Class frmCreateColis
                         Return False
                     End If
                 Loop Until (qtt Mod nbRepet = 0)
+                qtt = nbRepet
             End If
 
             Using db As New dcColisDataContext(gDBConfigMgr.cxString)
