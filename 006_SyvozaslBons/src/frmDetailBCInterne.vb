@@ -221,6 +221,7 @@ Public Class frmDetailBCInterne
 
                     printer.EndTicket()
                 Catch ex As Exception
+                    SyvozaMessage.Show(ex.Message, My.Resources.TitleAttention)
                 End Try
             Else
                 cTicketPrinter.DisplayPrinterError()
