@@ -317,6 +317,7 @@ Public Class frmDetailBLInterne
             gTxMgr.StartTransaction()
 
             If Not MyBase.SaveDataChanges() Then
+                gTxMgr.RollbackTransaction()
                 Return False
             End If
 
@@ -511,6 +512,7 @@ Public Class frmDetailBLInterne
                 ticket.PrintLn(String.Format(My.Resources.TxtTOTAL03, gainTotal), TicketLineMode.Bold)
                 ticket.EndTicket()
             Catch ex As Exception
+                SyvozaMessage.Show(ex.Message, My.Resources.TitleAttention)
             End Try
         Finally
             ' on release le ticket printer
