@@ -371,7 +371,6 @@ Public Class frmDetailBaseBC
         Dim code As String
         Dim mmod As Article
         Dim lastmod As Invent.StockMag
-        Dim dlgAddCode As frmAddCode
         Dim pbrut, PAExp, pvente As Double
         Dim q As Decimal
         Dim l As LigneCom
@@ -487,13 +486,14 @@ Public Class frmDetailBaseBC
 
             End If
 
-            dlgAddCode = New frmAddCode
+            Using dlgAddCode As New frmAddCode
 
             If dlgAddCode.ShowDialog(CStr(mdj), pbrut, pvente, False) <> Windows.Forms.DialogResult.OK Then Exit Sub
 
             pbrut = dlgAddCode.PA
             pvente = dlgAddCode.PV
             q = dlgAddCode.Qtt
+            End Using
 
             'inserer le total dans la base
             Try
@@ -503,9 +503,6 @@ Public Class frmDetailBaseBC
                         'insert dans ligneCom
                         mydc.AddLigneCom(IdBon, mmod.id, q, pbrut, pvente, PAExp)
 
-                        'insert dans la log
-                        Me.WriteLog()
-
                     End Using
                     tscope.Complete()
                 End Using
@@ -513,6 +510,9 @@ Public Class frmDetailBaseBC
                 'redessine la grille
                 Me.ProcessStartSearch()
                 lineBonChanged = True
+
+                'insert dans la log
+                Me.WriteLog()
 
             Catch ex As Exception
                 Throw New SyvozaException(My.Resources.ErreurDAjoutDeCode, ex)
@@ -533,7 +533,11 @@ Public Class frmDetailBaseBC
 
         If coefChanged Then
             'on met à jour le nouveau coefRemiseMarge
-            coefRemiseMarge = 1 - CDbl(tbRemise.Value) / 100
+            If dvBon(0)("comRetro") Is DBNull.Value Then
+                coefRemiseMarge = 1 - CDbl(tbRemise.Value) / 100
+            Else
+                coefRemiseMarge = (1 - CDbl(tbRemise.Value) / 100) * CDbl(dvBon(0)("comRetro"))
+            End If
         End If
 
 
@@ -917,9 +921,9 @@ Public Class frmDetailBaseBC
 
                     If CInt(fgResult(i, 0)) = CInt(fgResult(currentPrintRow, 0)) Then
                         If isTreeMode AndAlso fgResult.Rows(i).IsNode OrElse Not isTreeMode Then
-                            mQteCom += CInt(fgResult(i, colDef.qteCom))
-                            mQteRec += CInt(fgResult(i, colDef.qteRec))
-                            mQteRest += CInt(fgResult(i, colDef.qteRest))
+                            mQteCom += CDec(fgResult(i, colDef.qteCom))
+                            mQteRec += CDec(fgResult(i, colDef.qteRec))
+                            mQteRest += CDec(fgResult(i, colDef.qteRest))
                         End If
 
                         fgResult(i, colDef.isPrinted) = True
