@@ -810,8 +810,7 @@ Public Class frmDetailBaseBL
             End Using
 
             ' Appel de la boite de dialogue
-            Dim nc As frmAddCode
-            nc = New frmAddCode
+            Using nc As New frmAddCode
             If nc.ShowDialog(CStr(l), pa, pv, True) = Windows.Forms.DialogResult.OK Then
                 pa = nc.PA
                 pv = nc.PV
@@ -885,6 +884,7 @@ Public Class frmDetailBaseBL
                     Throw New cTools.SyvozaException(My.Resources.Resources.ErreurDAjoutDeCode, ex)
                 End Try
             End If
+            End Using
         End If
     End Sub
 
