@@ -673,7 +673,7 @@ Public Class frmDetailBon
             End If
         Else
             If showEntrepot Then
-                colTriListe = 1
+                colTriListe = If(_isDorsatecBLC, 5, 3)
             Else
                 colTriListe = CInt(IIf(gDBConfigMgr.IsObberex, 0, 1))
             End If
@@ -710,11 +710,14 @@ Public Class frmDetailBon
                     qte = dr.GetDecimal(8)
                     ligneData.Add(gGlobalOptions.QttValue(qte))
                     If _isDorsatecBLC Then
+                        Dim nbAvantLot As Integer = ligneData.Count
                         Try
                             ligneData.Add(dr.GetString(12)) 'id lot
                             ligneData.Add(dr.GetString(13))
                         Catch ex As Exception
-
+                            While ligneData.Count < nbAvantLot + 2
+                                ligneData.Add("")
+                            End While
                         End Try
                     End If
                     If showEntrepot Then
@@ -1100,7 +1103,8 @@ Public Class frmDetailBon
         Using frm As New frmCreateColis(IdBon, typeDeBon, gIdDepot = idDest)
             If frm.ShowDialog = DialogResult.OK Then
                 ' The parcel icon is refreshed from the database after parcels are created.
-                pbColis.Visible = cColisMgr.HasColis(Me.IdBon, Me.TypeBonCommande)
+                hasColis = cColisMgr.HasColis(Me.IdBon, Me.TypeBonCommande)
+                pbColis.Visible = hasColis
             End If
         End Using
     End Sub
