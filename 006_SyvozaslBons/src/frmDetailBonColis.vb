@@ -52,7 +52,7 @@ Public Class frmDetailBonColis
             LoadData()
             Return System.Windows.Forms.DialogResult.OK
         Else
-            Return Me.DialogResult
+            Return MyBase.ShowDialog()
         End If
     End Function
 
@@ -72,7 +72,9 @@ Public Class frmDetailBonColis
         ' to row 1 afterwards triggers the first display.
         Me.fgBonColis.Select(0, colDef.nom)
         Me.loaded = True
-        Me.fgBonColis.Select(1, colDef.nom)
+        If Me.fgBonColis.Rows.Count > 1 Then
+            Me.fgBonColis.Select(1, colDef.nom)
+        End If
     End Sub
 
     'Chargement des données (ligne de bons)
@@ -166,7 +168,13 @@ Public Class frmDetailBonColis
     'Entrée en édition : mettre à jour les données
     Private Sub fgBonColis_ValidateEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.ValidateEditEventArgs) Handles fgBonColis.ValidateEdit
         Dim ko As Long = CLng(Me.fgBonColis.Item(e.Row, colDef.idColis))
-        Dim newQtt As Integer = CInt(Me.fgBonColis.Editor.Text)
+        Dim newQtt As Integer
+        Try
+            newQtt = CInt(Me.fgBonColis.Editor.Text)
+        Catch ex As InvalidCastException
+            e.Cancel = True
+            Return
+        End Try
         ' ValidateEdit runs before the cell takes the new value, so the cell still holds the old
         ' quantity here.
         Dim oldQtt As Integer = CInt(Me.fgBonColis.Item(e.Row, e.Col))

@@ -185,6 +185,20 @@ Namespace SyvozaslBons
             End Using
         End Sub
 
+        <Fact>
+        Public Sub ParcelDetail_ClearedQuantityIsRefusedNotACrash()
+            Using f As New frmDetailBonColis(1, TypeBon.BL)
+                Dim fg = Member(Of C1.Win.C1FlexGrid.C1FlexGrid)(f, "fgBonColis")
+                fg.Rows.Count = 2
+                ' a delivery's parcel line: id, name, change since loading, quantity
+                fg(1, 0) = 5L : fg(1, 1) = "Colis A" : fg(1, 2) = 0 : fg(1, 3) = 4
+                Assert.True(fg.StartEditing(1, 3))
+                fg.Editor.Text = ""
+                Assert.False(fg.FinishEditing())
+                Assert.Equal(4, CInt(fg(1, 3)))
+            End Using
+        End Sub
+
         ' ---- Rules ----
 
         <Fact>
