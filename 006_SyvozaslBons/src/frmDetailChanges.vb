@@ -317,6 +317,8 @@ Public Class frmDetailChanges
     Private Sub AcceptChanges()
         Dim i As Integer, idLigneLivr As Integer
         Dim idCom As Integer = 0
+        Dim etatAvant As Object = dvBon(0)("etatChange")
+        Dim oldQtt As New Dictionary(Of Integer, Object)
 
         If Not (dvBon(0)("idCom") Is DBNull.Value) Then
             idCom = dvBon(0)("idCom")
@@ -340,6 +342,9 @@ Public Class frmDetailChanges
                     stock.ChangeParamValue("diffQtt", CDec(Me.fgResult(i, colDef.QttRecue)) - CDec(Me.fgResult(i, colDef.QttBon)))
                     stock.Exec()
                     idLigneLivr = dvLigneLivr.Find(CLng(fgResult(i, colDef.idArt)))
+                    If Not oldQtt.ContainsKey(idLigneLivr) Then
+                        oldQtt(idLigneLivr) = dvLigneLivr(idLigneLivr)("quantite")
+                    End If
                     dvLigneLivr(idLigneLivr)("quantite") = CDec(Me.fgResult(i, colDef.QttRecue))
 
                     If idCom <> 0 Then
@@ -374,6 +379,11 @@ Public Class frmDetailChanges
         Catch ex As Exception
             SyvozaMessage.Show(My.Resources.UneErreurSEstProduiteDurantLaValidationDeLaDemandeDeChangement, ex.Message, My.Resources.ModificationDeBon)
             gTxMgr.RollbackTransaction()
+            For Each kv As KeyValuePair(Of Integer, Object) In oldQtt
+                dvLigneLivr(kv.Key)("quantite") = kv.Value
+            Next
+            Me.dvBon(0)("etatChange") = etatAvant
+            Me.BindingContext.Item(dvBon).EndCurrentEdit()
         End Try
     End Sub
 
