@@ -64,9 +64,10 @@ Partial Public Class frmDetailDorsatecLot
     Private Sub fgResult_AfterEdit(sender As Object, e As RowColEventArgs) Handles fgResult.AfterEdit
         Dim idArt = CLng(fgResult(e.Row, colDef.idArt))
         Dim newValue = CStr(fgResult(e.Row, e.Col))
-        ' First throws if no line has this idArt; when two lines share an idArt, only the first is
-        ' updated.
-        Dim ligneLivr As EBons.LigneLivr = lignes.Where(Function(x) x.idArt = idArt).First()
+        ' Throws if no line has this idArt; when two lines share an idArt, the line at the same
+        ' rank as this row among the rows of that article is updated.
+        Dim rang = Enumerable.Range(fgResult.Rows.Fixed, e.Row - fgResult.Rows.Fixed).Count(Function(r) CLng(fgResult(r, colDef.idArt)) = idArt)
+        Dim ligneLivr As EBons.LigneLivr = lignes.Where(Function(x) x.idArt = idArt).ElementAt(rang)
         ' Edits to other columns are not copied to the line, though SubmitChanges still runs.
         Select Case e.Col
             Case colDef.lot
