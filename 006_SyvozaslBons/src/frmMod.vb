@@ -312,6 +312,8 @@ Partial Public Class frmMod
                     If cTools.ExceptionContains(ex, "IX_Model") Then
                         SyvozaMessage.Show(My.Resources.ErrorCeNomDeModeleExisteDejaPourCeFournisseurDansCetteCategorie, My.Resources.TxtModeles, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
                         drMod.Delete()
+                        editing = False
+                        lbModel.ResumeLayout()
                         retry = True
                     Else
                         Throw New cTools.SyvozaException(String.Format(My.Resources.ErrorErreurIndetermineeImpossibleDeValiderCeModele0123, idMod, drMod("nom"), drMod("idfourn"), drMod("idscat")), ex)
