@@ -129,6 +129,7 @@ Public Class frmModCrit
                 lstModCrit.DataSource = Nothing
                 lstModCrit.DataSource = _modCritList
                 btAddCrit.Enabled = True
+                btRemoveCrit.Enabled = True
             Catch ex As Exception
                 ' An error naming IX_Critere means the name already exists. It is reported as an
                 ' input error; any other failure is wrapped and rethrown.
