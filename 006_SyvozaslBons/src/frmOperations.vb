@@ -251,6 +251,7 @@ Partial Public Class frmOperations
         ' The current level is saved first so it can be restored at the end, whichever branch runs
         ' and even when ChangeLevel raised it.
         Dim myAccess As AccessLevel = slBase.defs.gAccessRights.GetLevel
+        Try
 
         ' OrElse makes ChangeLevel run only when the user lacks levConstruct.
         If slBase.defs.gAccessRights.HasLevel(slBase.AccessLevel.levConstruct) OrElse slBase.defs.gAccessRights.ChangeLevel(slBase.AccessLevel.levConstruct) Then
@@ -298,8 +299,10 @@ Partial Public Class frmOperations
 
         End If
 
+        Finally
         ' This runs on every path and drops any level raised above back to the saved one.
         slBase.defs.gAccessRights.ChangeLevel(myAccess)
+        End Try
 
     End Sub
 
