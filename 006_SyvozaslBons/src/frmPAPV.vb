@@ -119,9 +119,8 @@ Public Class frmPAPV
         pnlNewCoul.Enabled = Not rbForceNew.Checked
         pnlForcePrice.Enabled = rbForceNew.Checked
 
-        ' This can only turn the button off: once disabled by the missing right or by keep-prices,
-        ' choosing force-new leaves it disabled.
-        btComputePV1.Enabled = btComputePV1.Enabled AndAlso rbForceNew.Checked
+        ' The button is on only with the price right and force-new chosen.
+        btComputePV1.Enabled = slCommun.defs.gAdminOptMgr.HasRight(slBase.PosteAccess.wManageFournPrices) AndAlso rbForceNew.Checked
     End Sub
 
     '' Retourne le PA
@@ -195,9 +194,9 @@ Public Class frmPAPV
     Private Function CheckPA(ByVal ctrl As C1.Win.C1Input.C1TextBox) As Boolean
         ' Only called from FormClosing after OK, so this branch always runs there.
         If DialogResult <> DialogResult.Cancel Then
-            ' Visible is also False when a parent panel is hidden, so only PA fields on the shown
-            ' panel are checked.
-            If ctrl.Visible Then
+            ' Visible is also False when a parent panel is hidden, and Enabled when it is disabled,
+            ' so only PA fields on the active panel are checked.
+            If ctrl.Visible AndAlso ctrl.Enabled Then
                 If CDbl(ctrl.Value) = 0 Then
                     slTools.SyvozaMessage.Show(My.Resources.TxtLePrixDAchatNePeutEtreNul, My.Resources.TitleErreurDeSaisie)
                     ctrl.Select()
@@ -272,7 +271,9 @@ Public Class frmPAPV
     '' Calcule le PV d'après le PA
     Private Sub tbPA_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbPA.Validated
         If shouldComputePV Then
-            tbPV.Value = ComputePV(tbPA.Value)
+            If tbPA.Value IsNot DBNull.Value Then
+                tbPV.Value = ComputePV(tbPA.Value)
+            End If
         End If
     End Sub
 
@@ -358,14 +359,20 @@ Public Class frmPAPV
     End Sub
 
     Private Sub btComputePV2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btComputePV2.Click
-        tbPV.Value = ComputePV(tbPA.Value)
+        If tbPA.Value IsNot DBNull.Value Then
+            tbPV.Value = ComputePV(tbPA.Value)
+        End If
     End Sub
 
     Private Sub btComputePV1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btComputePV1.Click
         If rbKeepPrices.Checked Then
-            tbPVNewCoul.Value = ComputePV(tbPANewCoul.Value)
+            If tbPANewCoul.Value IsNot DBNull.Value Then
+                tbPVNewCoul.Value = ComputePV(tbPANewCoul.Value)
+            End If
         ElseIf rbForceNew.Checked Then
-            tbPVForce.Value = ComputePV(tbPAForce.Value)
+            If tbPAForce.Value IsNot DBNull.Value Then
+                tbPVForce.Value = ComputePV(tbPAForce.Value)
+            End If
         End If
     End Sub
 

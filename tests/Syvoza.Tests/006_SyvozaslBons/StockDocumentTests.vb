@@ -27,6 +27,16 @@ Namespace SyvozaslBons
             End Function
         End Class
 
+        ''' <summary>A station that may manage the suppliers' prices, and nothing else.</summary>
+        Private Class PriceRights
+            Inherits Syvoza.slCommun.cBaseAdminOptMgr
+            Public Overrides Sub SetOptions(opt As Integer)
+            End Sub
+            Public Overrides Function HasRight(right As PosteAccess) As Boolean
+                Return right = PosteAccess.wManageFournPrices
+            End Function
+        End Class
+
         Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
         Private ReadOnly culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
 
@@ -348,6 +358,40 @@ Namespace SyvozaslBons
             Using f As New frmReassortRetro
                 Invoke(f, "frmReassortRetro_Load", f, EventArgs.Empty)
                 Assert.NotEqual(0, CType([Get]([Get](f, "UcModeRetrocession1"), "cbTypeRetro"), ComboBox).Items.Count)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub VariablePriceDialog_OffersPVComputationOnceForceNewIsChosen()
+            Syvoza.slCommun.defs.gAdminOptMgr = New PriceRights
+            Using f As New frmPAPV(Nothing)
+                [Set](f, "varPrice", True)
+                ' Load starts on keep-prices, which has no PV to compute
+                Invoke(f, "frmPAPV_Load", f, EventArgs.Empty)
+                Dim bt = CType([Get](f, "btComputePV1"), Button)
+                Assert.False(bt.Enabled)
+                CType([Get](f, "rbForceNew"), RadioButton).Checked = True
+                Assert.True(bt.Enabled)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub PriceDialog_LeavesThePVAsTypedWhenThePAIsCleared()
+            Using f As New frmPAPV(Nothing)
+                ' opened with a zero PA: leaving a PA field computes the PV
+                [Set](f, "shouldComputePV", True)
+                Dim tbPA = CType([Get](f, "tbPA"), C1.Win.C1Input.C1TextBox)
+                Dim tbPV = CType([Get](f, "tbPV"), C1.Win.C1Input.C1TextBox)
+                tbPV.Value = 15.0
+                tbPA.Value = DBNull.Value
+                Invoke(f, "tbPA_Validated", tbPA, EventArgs.Empty)
+                Invoke(f, "btComputePV2_Click", f, EventArgs.Empty)
+                Assert.Equal(15.0, CDbl(tbPV.Value))
+                ' the variable-price panel's button, with force-new chosen
+                CType([Get](f, "rbForceNew"), RadioButton).Checked = True
+                CType([Get](f, "tbPVForce"), C1.Win.C1Input.C1TextBox).Value = 12.0
+                Invoke(f, "btComputePV1_Click", f, EventArgs.Empty)
+                Assert.Equal(12.0, CDbl(CType([Get](f, "tbPVForce"), C1.Win.C1Input.C1TextBox).Value))
             End Using
         End Sub
 
