@@ -124,7 +124,9 @@ Public Class frmPrintBLOptions
             If chkPANet.Visible Then
                 gDialogOptMgr.SetOption(Me, chkPANet)
             End If
-            gDialogOptMgr.SetOption(Me, chkPVM)
+            If chkPVM.Visible Then
+                gDialogOptMgr.SetOption(Me, chkPVM)
+            End If
             If chkPABrut.Visible Then
                 gDialogOptMgr.SetOption(Me, chkPABrut)
             End If
