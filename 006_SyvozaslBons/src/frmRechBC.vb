@@ -205,6 +205,7 @@ Public Class frmRechBC
         ' S'il n'y a pas de résultat
         '***************************
         If currentDV.Count = 0 Then
+            EndDatabaseSearch()
             Return 0
         End If
 
@@ -361,8 +362,8 @@ Public Class frmRechBC
 
     Protected Overrides Sub WriteDeleteLog(ByVal row As Integer)
         Dim l As Row = fgResult.Rows(row)
-        ' Records the ordered amount and quantity of the deleted order under the selected store.
-        Utils.LogOperation(gMagSelector.SelectedElemId, _
+        ' Records the ordered amount and quantity of the deleted order under its own store.
+        Utils.LogOperation(CInt(l(colDef.idMag)), _
                                 String.Format(My.Resources.TxtFormatEffacement0N1Du2DdMMYy3, _
                                                         CV.TypeBonText(TypeBon.Commande), l(colDef.numero), l(colDef.dateCom), l(colDef.nomFourn)), _
                                                        CDbl(l(colDef.totCom)), CDec(l(colDef.qteCom)), _
@@ -418,13 +419,13 @@ Public Class frmRechBC
         Next
 
         ' Contrôle que les bons sélectionnés ont la même remise
-        Dim remise As Decimal = 0D
+        Dim remise As Decimal? = Nothing
         For i As Integer = firstDataRow To lastDataRow
             If CBool(fgResult(i, colDef.selection)) Then
-                If remise = 0D Then
-                    remise = CInt(fgResult(i, colDef.remise))
+                If Not remise.HasValue Then
+                    remise = CDec(fgResult(i, colDef.remise))
                 Else
-                    If remise <> CInt(fgResult(i, colDef.remise)) Then
+                    If remise.Value <> CDec(fgResult(i, colDef.remise)) Then
                         SyvozaMessage.Show(My.Resources.OnNePeutFusionnerQueDesBonsAyantLaMêmeRemise, My.Resources.FusionDeBons)
                         Exit Sub
                     End If

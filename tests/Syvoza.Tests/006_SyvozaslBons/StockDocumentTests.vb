@@ -172,6 +172,26 @@ Namespace SyvozaslBons
             If failure IsNot Nothing Then Throw failure
         End Sub
 
+        ''' <summary>Runs the action, answering OK to every message box it opens; returns their texts.</summary>
+        Private Shared Function AnsweringMessages(action As Action) As List(Of String)
+            Dim texts As New List(Of String)
+            Dim allText As Func(Of Control, String) = Nothing
+            allText = Function(c) String.Join(" ", c.Controls.Cast(Of Control)().Select(Function(x) x.Text & allText(x)))
+            Using t As New Timer With {.Interval = 50}
+                AddHandler t.Tick, Sub()
+                                       For Each box As Form In Application.OpenForms.OfType(Of Syvoza.slTools.frmMessageBox)().ToArray()
+                                           If box.Visible Then
+                                               texts.Add(allText(box))
+                                               box.DialogResult = DialogResult.OK
+                                           End If
+                                       Next
+                                   End Sub
+                t.Start()
+                action()
+            End Using
+            Return texts
+        End Function
+
         ' ---- Jobs ----
 
         <Fact>
@@ -392,6 +412,27 @@ Namespace SyvozaslBons
                 CType([Get](f, "tbPVForce"), C1.Win.C1Input.C1TextBox).Value = 12.0
                 Invoke(f, "btComputePV1_Click", f, EventArgs.Empty)
                 Assert.Equal(12.0, CDbl(CType([Get](f, "tbPVForce"), C1.Win.C1Input.C1TextBox).Value))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub OrderMerge_RefusesAnOrderWithoutDiscountBesideOneWithADiscount()
+            Using f As New frmRechBC
+                Dim fg = CType([Get](f, "fgResult"), C1.Win.C1FlexGrid.C1FlexGrid)
+                ' below the two header rows, two checked orders of one supplier and store: no
+                ' discount, then 5 %
+                fg.Cols.Count = 19
+                fg.Rows.Count = 4
+                For r As Integer = 2 To 3
+                    fg(r, 0) = True : fg(r, 1) = CStr(r) : fg(r, 2) = r : fg(r, 16) = 2 : fg(r, 17) = 3
+                Next
+                fg(2, 18) = 0.0 : fg(3, 18) = 5.0
+                [Set](f, "firstDataRow", 2) : [Set](f, "lastDataRow", 3) : [Set](f, "dataRows", 2)
+                Dim reached As Boolean
+                Dim texts = AnsweringMessages(Sub() reached = ReachesDatabase(Sub() Invoke(f, "MergeBC")))
+                ' refused before the orders' deliveries are looked up
+                Assert.False(reached)
+                Assert.Contains(texts, Function(t) t.Contains("même remise"))
             End Using
         End Sub
 
