@@ -107,6 +107,7 @@ Partial Public Class frmRechBCIG
         DSRechBCG.Fill()
 
         If (dvCom.Count = 0) Then
+            Me.EndDatabaseSearch()
             Return 0
         End If
 
