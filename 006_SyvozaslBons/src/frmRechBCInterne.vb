@@ -213,9 +213,9 @@ Public Class frmRechBCInterne
         ' Clearing first keeps earlier results from piling up. Only the chosen view is filled.
         DSRechBCInterne.Fill(New String() {currentDV.TableViewName})
 
-        If currentDV.Count = 0 Then Return 0
-
         EndDatabaseSearch()
+
+        If currentDV.Count = 0 Then Return 0
 
         For i As Integer = 0 To currentDV.Count - 1
             ' The fraction runs from 0 up to, but not including, 1.
