@@ -147,6 +147,7 @@ Public Class frmRechBL
         DSRechBL.Fill()
         ' With no rows the grid is left empty and 0 is returned.
         If dvLivr.Count = 0 Then
+            EndDatabaseSearch()
             Return 0
         End If
         EndDatabaseSearch()
@@ -218,7 +219,7 @@ Public Class frmRechBL
         Else
             totAchat = CDbl(rowVals.Item(colDef.TotalAchatLivraison))
         End If
-        Utils.LogOperation(gMagSelector.SelectedElemId, String.Format(My.Resources.TxtFormatEffacement0N1Du2DdMMYy3, CV.TypeBonText(CType(CInt(rowVals.Item(colDef.type)), TypeBonLivraison)), rowVals.Item(colDef.numero), rowVals.Item(colDef.dateLivr), rowVals.Item(colDef.nomFourn)), totAchat, CDec(rowVals.Item(colDef.qte)), TypeOperation.suppressionBon, CInt(rowVals.Item(colDef.id)), deleteStock, deleteStock)
+        Utils.LogOperation(CInt(rowVals.Item(colDef.idMag)), String.Format(My.Resources.TxtFormatEffacement0N1Du2DdMMYy3, CV.TypeBonText(CType(CInt(rowVals.Item(colDef.type)), TypeBonLivraison)), rowVals.Item(colDef.numero), rowVals.Item(colDef.dateLivr), rowVals.Item(colDef.nomFourn)), totAchat, CDec(rowVals.Item(colDef.qte)), TypeOperation.suppressionBon, CInt(rowVals.Item(colDef.id)), deleteStock, deleteStock)
     End Sub
 
     Protected Overrides Sub ZoomGrid(ByVal gridRow As Row)
@@ -303,14 +304,16 @@ Public Class frmRechBL
                 Exit Sub
             End If
         Next
-        ' Column 15 is remise; values are converted with CInt before comparing, and 0 means not
-        ' yet set.
+        ' Column 15 is remise; values are converted with CDec before comparing, and remiseSet
+        ' tells whether a checked row has been seen yet.
         firstRemise = 0
+        Dim remiseSet As Boolean = False
         For currRow As Integer = firstDataRow To lastDataRow
             If CBool(fgResult.Item(currRow, 0)) Then
-                If firstRemise = 0 Then
-                    firstRemise = CInt(fgResult.Item(currRow, 15))
-                ElseIf CInt(fgResult.Item(currRow, 15)) <> firstRemise Then
+                If Not remiseSet Then
+                    firstRemise = CDec(fgResult.Item(currRow, 15))
+                    remiseSet = True
+                ElseIf CDec(fgResult.Item(currRow, 15)) <> firstRemise Then
                     SyvozaMessage.Show(My.Resources.OnNePeutFusionnerQueDesBonsAyantLaMêmeRemise, My.Resources.FusionDeBons)
                     Exit Sub
                 End If
