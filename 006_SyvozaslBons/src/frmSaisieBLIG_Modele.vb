@@ -20,7 +20,7 @@ Public Class frmSaisieBLIG_Modele
     End Sub
 
     Public Sub SetRetroOptions(ByVal retroInfoList As Dictionary(Of Integer, cRetroInfo), marge As Double)
-        Me.ucCTLBon1.SetRetroOptions(retroInfoList, -1)
+        Me.ucCTLBon1.SetRetroOptions(retroInfoList, marge)
     End Sub
 
     Public Sub SetData(ByRef dvLigneBon As C1.Data.C1DataView, ByVal rowsBon As ArrayList, ByRef dvArtModele As C1.Data.C1DataView, ByVal dvArtModRetro As C1.Data.C1DataView)
