@@ -81,7 +81,7 @@ Partial Public Class frmSaisieCB
                             ClearError()
                             fgSaisie.BeginUpdate()
                         End If
-                        ' This first pass only checks stock for every item in the pack.
+                        ' This first pass only checks every item in the pack and its stock.
                         ' Nothing is added unless every item passes, so a pack goes in whole
                         ' or not at all.
                         For Each l In c.ColisDetails.ToList
@@ -89,6 +89,8 @@ Partial Public Class frmSaisieCB
                             If CheckArtCode(idArt.ToString, 0) Then
                                 curRow = fgSaisie.Rows.Count - 1
                                 If Not CheckQuantity(curRow, currentIdArt, l.qtt * qteColis, prArt.DecParamValue("qteStock")) Then checkOK = False
+                            Else
+                                checkOK = False
                             End If
                         Next
                         If checkOK Then
