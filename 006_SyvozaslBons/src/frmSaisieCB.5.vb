@@ -141,6 +141,12 @@ Partial Public Class frmSaisieCB
     End Sub
 
 
+    ''' <summary>
+    ''' Set by SaveBonDefinitif once its transaction has committed: from then on the note is saved
+    ''' for good, and a later failure (printing, exports) no longer deletes it.
+    ''' </summary>
+    Dim bonDefinitifCommitted As Boolean = False
+
     Private Sub SaveBLTemp()
 
         Try
@@ -242,17 +248,24 @@ Partial Public Class frmSaisieCB
             Throw New cTools.SyvozaException(My.Resources.ErrorErreurDePreSauvegardeDuBon, ex)
         End Try
 
-        ' The confirmation dialog runs after the commit. If the user cancels, the committed
-        ' temporary document is deleted again.
-        If Me.AutoValidation Then
-            SaveBonDefinitif()
-        Else
-            If DisplayBon() Then
+        ' The confirmation dialog runs after the commit. If the user cancels, or the dialog or the
+        ' final save fails before the final save commits, the committed temporary document is
+        ' deleted again.
+        bonDefinitifCommitted = False
+        Try
+            If Me.AutoValidation Then
                 SaveBonDefinitif()
             Else
-                SqlUtils.ExecSimpleProc("DeleteBL", "idBon", Me.IdBon)
+                If DisplayBon() Then
+                    SaveBonDefinitif()
+                Else
+                    SqlUtils.ExecSimpleProc("DeleteBL", "idBon", Me.IdBon)
+                End If
             End If
-        End If
+        Catch
+            If Not bonDefinitifCommitted Then SqlUtils.ExecSimpleProc("DeleteBL", "idBon", Me.IdBon)
+            Throw
+        End Try
 
     End Sub
 

@@ -139,6 +139,7 @@ Partial Public Class frmSaisieCB
             gTxMgr.RollbackTransaction()
             Throw New SyvozaException(My.Resources.ErrorErreurDeSauvegardeDuBon, ex)
         End Try
+        bonDefinitifCommitted = True
 
         ' Petit hack permet de détecter l'annulation de l'impression et de faire une erreur silencieuse
         If Not printCanceled Then
