@@ -132,14 +132,19 @@ Partial Public Class frmSaisieCB
             ' Labels are printed only after the commit. An exception in any earlier step rolls
             ' back the document, stock, stats, packages and log together.
             gTxMgr.CommitTransaction()
-            If chkPrintEtiq.Checked AndAlso CanPrintEtiq Then
-                PrintEtiquette(typeDeBon, IdBon, False)
-            End If
         Catch ex As Exception
             gTxMgr.RollbackTransaction()
             Throw New SyvozaException(My.Resources.ErrorErreurDeSauvegardeDuBon, ex)
         End Try
         bonDefinitifCommitted = True
+
+        If chkPrintEtiq.Checked AndAlso CanPrintEtiq Then
+            Try
+                PrintEtiquette(typeDeBon, IdBon, False)
+            Catch ex As Exception
+                SyvozaMessage.Show(ex.Message, My.Resources.TitleSaisieDeBon, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
+        End If
 
         ' Petit hack permet de détecter l'annulation de l'impression et de faire une erreur silencieuse
         If Not printCanceled Then
