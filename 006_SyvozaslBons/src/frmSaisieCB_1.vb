@@ -94,7 +94,7 @@ Partial Public Class frmSaisieCB
                                         CType(fgSaisie.Editor, TextBox).SelectAll()
                                         e.Cancel = True
                                     Else
-                                        fgSaisie.Item(fgSaisie.Rows.Count - 1, coldef.codeB) = idArt.ToString
+                                        fgSaisie.Item(e.Row, coldef.codeB) = idArt.ToString
                                     End If
                                 End If
                         End Select
