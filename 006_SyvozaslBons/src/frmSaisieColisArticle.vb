@@ -90,7 +90,7 @@ Public Class frmSaisieColisArticle
 				  Where cd.idArt = idArticle And c.id <> idColisSplit
 				  Group By c.id, c.nom, c.codeB_EAN Into q = Sum(cd.qtt), count = Count()
 				  Order By q
-				  Select New colisResult With {.idColis = id, .EANColis = codeB_EAN, .nomColis = nom, .nbrArt = count, .qttArt = q}
+				  Select New colisResult With {.idColis = id, .EANColis = codeB_EAN, .nomColis = nom, .nbrArt = dc.ColisDetails.Count(Function(d) d.idColis = id), .qttArt = q}
 			' Only packages holding this single article are listed; the package being dispatched
 			' is excluded by the join filter.
 			req = req.Where(Function(x) x.nbrArt = 1)
@@ -274,7 +274,7 @@ Public Class frmSaisieColisArticle
 			For i As Integer = 1 To Me.fgSaisie.Rows.Count - 1
 				' New and existing rows are both labelled; new rows already carry their real id by
 				' now.
-				If CInt(Me.fgSaisie(i, coldef.nbr)) <> 0 Then
+				If CInt(Me.fgSaisie(i, coldef.nbr)) <> 0 AndAlso CLng(Me.fgSaisie(i, coldef.idColis)) <> 0 Then
 					Syvoza.slEtiq.Utils.AddEtiqColisToPrint(gIdDepot, CLng(Me.fgSaisie(i, coldef.idColis)), CInt(Me.fgSaisie(i, coldef.nbr)) * NbrColisUtilises)
 				End If
 
