@@ -250,7 +250,7 @@ Public Class ucCTLBonConsult
                     ' The starting value is the pending requested quantity if there is one, else
                     ' the delivered quantity.
                     If findRow >= 0 Then
-                        currentQtt = CType(dvLivrChange(findRow).Item("qttChange"), Integer)
+                        currentQtt = CDec(dvLivrChange(findRow).Item("qttChange"))
                     Else
                         currentQtt = qtt.qtt
                     End If
