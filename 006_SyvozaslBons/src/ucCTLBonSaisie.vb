@@ -567,8 +567,8 @@ Public Class ucCTLBonSaisie
                 Dim idFirstArt As Long = CLng(dvArtMod(0).Item("idArt"))
                 For i = 0 To dvArtMod.Count - 1
                     ' Negative ids are articles created during this session. The loop keeps the
-                    ' first one found.
-                    If CLng(dvArtMod(i).Item("idArt")) < 0 Then
+                    ' first stored (positive id) one found.
+                    If CLng(dvArtMod(i).Item("idArt")) > 0 Then
                         idFirstArt = CLng(dvArtMod(i).Item("idArt"))
                         Exit For
                     End If
@@ -607,6 +607,7 @@ Public Class ucCTLBonSaisie
         For i = 0 To dvArtMod.Count - 1
             dLig = dvArtMod(i)
             qtt = 0
+            paExpLig = 0
             If GetTableIndexesFromId(dLig, idCtrl, idGam, idCoul) Then
                 pv = CDbl(dLig.Item("prixVente"))
                 dernierPA = CDbl(dLig.Item("dernierPA"))
@@ -747,6 +748,7 @@ Public Class ucCTLBonSaisie
             ' parcours des destinations
             For idxDest = 0 To slMag.Count - 1
                 idDest = slMag.GetIdFromPos(idxDest)
+                qtt = 0
                 If GetClientTableIndexesFromId(dLig, idDest, idCtrl, idGam, idCoul) Then
                     If modeModif Then
                         idBon = slMag.GetIdBonFromPos(idxDest)
@@ -1316,11 +1318,12 @@ Public Class ucCTLBonSaisie
                     End If
 
                     ' Sender stock comes from the retro table, keyed by the colour line read from
-                    ' the row label, or from its sub-total row in tree layout. With no stock, the
-                    ' whole entry is added to missingStock and the cell is reset to 0.
-                    If gridDataRetro(Me.ListIndex, idGamma, col - fixedCols).qttStock <= 0 Then
+                    ' the row label, or from its sub-total row in tree layout. With no stock (or no
+                    ' stock row), the whole entry is added to missingStock and the cell is reset to 0.
+                    If gridDataRetro(Me.ListIndex, idGamma, col - fixedCols) Is Nothing OrElse gridDataRetro(Me.ListIndex, idGamma, col - fixedCols).qttStock <= 0 Then
                         missingStock += CDec(fgDetail(row, col))
                         fgDetail(row, col) = 0
+                        localElemBon.qtt = 0
                     Else
                         ' sumCol holds what ComputeSTotRow returns for the other rows of the
                         ' block. Example: stock 10, sumCol 4 and entry 8 give -2, so missingStock
@@ -1337,6 +1340,7 @@ Public Class ucCTLBonSaisie
                     If localElemBon.qttStock <= 0 Then
                         missingStock += CDec(fgDetail(row, col))
                         fgDetail(row, col) = 0
+                        localElemBon.qtt = 0
                     Else
                         ' Here the cap is the element's own stock. Example: stock 5 and entry 7
                         ' add 2 to missingStock and set the cell to 5.

@@ -436,6 +436,39 @@ Namespace SyvozaslBons
             End Using
         End Sub
 
+        <Fact>
+        Public Sub ModelEntry_ACellCutToZeroForLackOfStockKeepsNoQuantity()
+            ' a stock exit (the store's own stock), then a retrocession (the sender's stock row)
+            For Each type In {TypeBon.SortieStock, TypeBon.Retrocession}
+                Using u As New ucCTLBonSaisie
+                    u.SetModeBon(type, ModeVisualisation.Saisie)
+                    [Set](u, "currentDisplayMode", Syvoza.slStVt.CTLDisplayMode.Undividied)
+                    Dim fixedRows = CInt([Get](u, "fixedRows")), fixedCols = CInt([Get](u, "fixedCols"))
+                    ' one cell, already holding 4, of an article without stock
+                    Dim elem As New Syvoza.slStVt.gridElemBonSaisie(101, 2, 4, 0, 2.5, 5.0, 0)
+                    Dim data(0, 0, 0) As Syvoza.slStVt.gridElem
+                    data(0, 0, 0) = elem
+                    [Set](u, "gridData", data)
+                    Dim coul As New Syvoza.slStVt.cInfoList
+                    coul.Add(7, "Rouge")
+                    [Set](u, "slCoul", coul)
+                    [Set](u, "dataLigne", Syvoza.slStVt.CTLDataType.Couleur)
+                    Dim retro(0, 0, 0) As Syvoza.slStVt.gridElemRetro
+                    retro(0, 0, 0) = New Syvoza.slStVt.gridElemRetro(0, 2.0, 2.0, 5.0)
+                    [Set](u, "gridDataRetro", retro)
+                    Dim fg = CType([Get](u, "fgDetail"), C1.Win.C1FlexGrid.C1FlexGrid)
+                    fg.Rows.Count = fixedRows + 1
+                    fg.Cols.Count = fixedCols + 1
+                    fg(fixedRows, 0) = "Rouge"
+                    ' the user types 6 over the 4
+                    fg(fixedRows, fixedCols) = 6D
+                    Invoke(u, "ProcessCellChange", fixedRows, fixedCols)
+                    Assert.Equal(0D, CDec(fg(fixedRows, fixedCols)))
+                    Assert.Equal(0D, CDec(elem.qtt))
+                End Using
+            Next
+        End Sub
+
     End Class
 
 End Namespace
