@@ -249,6 +249,7 @@ Public Class ucCTLBonSaisieBLIG
     For i As Integer = 0 To dvArtMod.Count - 1
       dvRow = dvArtMod.Item(i)
       qtt = 0
+      paExp = 0
 
       If GetTableIndexesFromId(dvRow, list, line, col) Then
         prixVenteArt = dvRow.Item("prixVente")
@@ -292,7 +293,7 @@ Public Class ucCTLBonSaisieBLIG
                 ' initial -1, the factor is 0 and the price becomes 0.
                 prixAchatBon = paExp * (1 + Me.margeRetro)
               Case TypeRetro.DernierPA
-                paExp = Me.gridDataRetro(list, GetIndex(dvRow, dataLigne), col).pamStock
+                paExp = Me.gridDataRetro(list, GetIndex(dvRow, dataLigne), col).dernierPA
                 prixAchatBon = paExp
               Case TypeRetro.AgregPAMPA
                 paExp = Me.gridDataRetro(list, GetIndex(dvRow, dataLigne), col).dernierPA
@@ -503,10 +504,11 @@ Public Class ucCTLBonSaisieBLIG
       End If
 
       ' When the sender has no stock for this cell, the typed quantity counts as missing and the
-      ' cell is reset to 0. The method returns before g.qtt is assigned.
-      If Me.gridDataRetro(ListIndex, line, col - fixedCols).qttStock <= 0 Then
+      ' cell and g.qtt are reset to 0.
+      If Me.gridDataRetro(ListIndex, line, col - fixedCols) Is Nothing OrElse Me.gridDataRetro(ListIndex, line, col - fixedCols).qttStock <= 0 Then
         missingStock += CInt(fgDetail.Item(row, col))
         fgDetail.Item(row, col) = 0
+        g.qtt = 0
         Return
       Else
         ' Worked case: stock 10, 5 already entered on the other rows of the block (totD) and 7
