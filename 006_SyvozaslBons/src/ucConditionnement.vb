@@ -18,6 +18,7 @@ Public Class ucConditionnement
         _idArt = idArt
         If _idArt = -1 Then
             _colis = Nothing
+            _colisDet = Nothing
             Clear()
         Else
             ' Takes the first detail for this article whose pack belongs to the current grid type;
@@ -73,6 +74,9 @@ Public Class ucConditionnement
                 Return
             End If
         Else
+            If tbQtt.Value Is Nothing OrElse tbQtt.Value Is DBNull.Value Then
+                Return
+            End If
             ' Nothing changed, so no submit.
             If CType(tbQtt.Value, Decimal) = _colisDet.qtt AndAlso
                     tbEAN.Text = _colis.codeB_EAN AndAlso
