@@ -150,6 +150,7 @@ Public Class ucModelFilter2
     'cette fonction est en "public" uniquement pour permettre aux scripts de test d'appeler la sauvegarde des données depuis "ModelDBMgr"
     Public Sub SaveXML()
         Dim idF As Integer
+        Dim wasInitializing As Boolean = initializing
 
         tr.TraceFunctionEntry(False)
 
@@ -165,6 +166,7 @@ Public Class ucModelFilter2
         Utils.WriteCryptedXML(Me.DSModBonFilter, prodBonFilterFileName)
         tr.TraceTime("Fin Sauvegarde")
         Me.IdDefaultFourn = idF
+        initializing = wasInitializing
         tr.TraceFunctionExit()
     End Sub
 
@@ -483,7 +485,7 @@ Public Class ucModelFilter2
             newRow = Me.dvSCat(idx)
             newRow("idCat") = idCat
             newRow.EndEdit()
-            filter += "and idCat=" + CStr(idCat)
+            filter += " and idCat=" + CStr(idCat)
             dvSCat.RowFilter = filter
             cbSCat.SelectedValue = 0
             cbSCat.Enabled = True
