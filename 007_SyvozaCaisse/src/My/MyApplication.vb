@@ -48,7 +48,7 @@ Namespace My
                     System.Threading.Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo("it")
                 Case "sp"
                     gInterfaceLanguage = InterfaceLanguage.SP
-                    System.Threading.Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo("sp")
+                    System.Threading.Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo("es")
                 Case Else
                     ' An unknown code only shows a message. Startup continues with the language
                     ' left as it was.
