@@ -285,6 +285,10 @@ Public Class cCaisseBackup : Inherits cBaseCaisseBackup : Implements IDisposable
                 ' is told to start once in connected mode.
                 SyvozaMessage.Show(My.Resources.ErrorFichierDeSynchronisationIntrouvable + Me.artEANSaveFile, My.Resources.ErrorLApplicationDoitEtreLanceeEnModeConnecteAuMoinsUneFois, My.Resources.TitleErreurDeLancement, SyvozaMessageBoxButtons.btOK, MessageBoxIcon.Error)
                 Application.Exit()
+                Me.artEANListArray = New Hashtable
+                Me.stocksListArray = New Hashtable
+                tr.TraceFunctionExit()
+                Return
             End If
 
             Me.artEANListArray = New Hashtable
@@ -298,6 +302,10 @@ Public Class cCaisseBackup : Inherits cBaseCaisseBackup : Implements IDisposable
             If Not My.Computer.FileSystem.FileExists(Me.artSaveFile) Then
                 SyvozaMessage.Show(My.Resources.ErrorFichierDeSynchronisationIntrouvable + Me.artSaveFile, My.Resources.ErrorLApplicationDoitEtreLanceeEnModeConnecteAuMoinsUneFois, My.Resources.TitleErreurDeLancement, SyvozaMessageBoxButtons.btOK, MessageBoxIcon.Error)
                 Application.Exit()
+                Me.artListArray = New Hashtable
+                Me.stocksListArray = New Hashtable
+                tr.TraceFunctionExit()
+                Return
             End If
 
             Me.artListArray = New Hashtable
@@ -312,6 +320,9 @@ Public Class cCaisseBackup : Inherits cBaseCaisseBackup : Implements IDisposable
         If Not My.Computer.FileSystem.FileExists(Me.stocksSaveFile) Then
             SyvozaMessage.Show(My.Resources.ErrorFichierDeSynchronisationIntrouvable + Me.stocksSaveFile, My.Resources.ErrorLApplicationDoitEtreLanceeEnModeConnecteAuMoinsUneFois, My.Resources.TitleErreurDeLancement, SyvozaMessageBoxButtons.btOK, MessageBoxIcon.Error)
             Application.Exit()
+            Me.stocksListArray = New Hashtable
+            tr.TraceFunctionExit()
+            Return
         End If
 
         Me.stocksListArray = New Hashtable
@@ -335,7 +346,7 @@ Public Class cCaisseBackup : Inherits cBaseCaisseBackup : Implements IDisposable
             If artId = -1 Then
                 ' The table is loaded lazily on first use, and again after SaveStocks has
                 ' released it.
-                If Me.artEANListArray Is Nothing Then
+                If Me.artEANListArray Is Nothing OrElse Me.stocksListArray Is Nothing Then
                     Me.LoadStocks(True)
                 End If
 
@@ -351,7 +362,7 @@ Public Class cCaisseBackup : Inherits cBaseCaisseBackup : Implements IDisposable
                     Return -1
                 End If
             Else
-                If Me.artListArray Is Nothing Then
+                If Me.artListArray Is Nothing OrElse Me.stocksListArray Is Nothing Then
                     Me.LoadStocks(False)
                 End If
 
