@@ -28,7 +28,7 @@ Public Class cCaisseOptMgr
     Public Sub LoadOptions()
         tr.TraceFunctionEntry(False)
 
-        If My.Computer.FileSystem.FileExists(System.Windows.Forms.Application.StartupPath + "\CaisseDBConfig.xml") Then
+        If My.Computer.FileSystem.FileExists(System.Windows.Forms.Application.StartupPath + "\CaisseConfig.xml") Then
 
             Me.caisseOptions = CType(ConfigurationManager.Read("CaisseConfig2"), csOpt)
 

@@ -72,6 +72,22 @@ Namespace SyvozaCaisse
         End Sub
 
         <Fact>
+        Public Sub WithoutDatabaseSettings_TheSavedOptionsAreReadBackAtTheNextStart()
+            ' A till started with -S/-d keeps no CaisseDBConfig.xml beside its options file.
+            File.WriteAllText(config, "<configuration />")
+            Dim mgr As New cCaisseOptMgr
+            mgr.LoadOptions()
+            mgr.PosteId = 5
+            mgr.LastIdArt = 42
+            mgr.SaveOptions()
+
+            Dim again As New cCaisseOptMgr
+            again.LoadOptions()
+            Assert.Equal(5, again.PosteId)
+            Assert.Equal(42L, again.LastIdArt)
+        End Sub
+
+        <Fact>
         Public Sub Start_LoadsTheOptionsAndWaitsInTheDatabaseSettings()
             Dim dir = Path.Combine(Path.GetTempPath(), "caisse_" & Guid.NewGuid.ToString("N"))
             Directory.CreateDirectory(dir)
