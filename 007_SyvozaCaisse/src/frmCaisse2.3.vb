@@ -117,7 +117,7 @@ Partial Public Class frmCaisse2
                     End Using
                     ' The file is renamed after saving so the same deferred sales are not
                     ' saved again at the next start.
-                    My.Computer.FileSystem.RenameFile(Application.StartupPath & "\Data\VentesDiff.xml", "AnciennesVentesDiff.xml.old")
+                    My.Computer.FileSystem.MoveFile(Application.StartupPath & "\Data\VentesDiff.xml", Application.StartupPath & "\Data\AnciennesVentesDiff.xml.old", True)
                 End If
 
                 cVendeurMgr.SaveLocaDataToDB()
@@ -591,6 +591,7 @@ Partial Public Class frmCaisse2
             End If
         End If
 
+        Try
         Dim caisseList As New ArrayList
         Dim count As Integer = 0
         ' todayId stays -1 when no open till is dated today. Otherwise it holds that row's
@@ -646,7 +647,10 @@ Partial Public Class frmCaisse2
         caisseList.Clear()
         caisseList = Nothing
 
+        Finally
+        ' The saved level is restored even when loading or editing the tills throws.
         gAccessRights.ChangeLevel(level)
+        End Try
         tr.TraceFunctionExit()
     End Sub
 #End Region
