@@ -50,6 +50,7 @@ Partial Public Class frmCaisse2
                 Return
             End If
         End If
+        Try
         ' Printing is offered only with Imprimante or Admin rights. Other users see the
         ' summary with an OK button only.
         If gAccessRights.HasAccess(UserAccess.Imprimante) OrElse gAccessRights.HasAccess(UserAccess.Admin) Then
@@ -57,8 +58,10 @@ Partial Public Class frmCaisse2
         Else
             SyvozaMessage.Show(gCaisseRecap.GetRecap(previous), My.Resources.TxtRecapitulatifDeCaisse, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
+        Finally
         ' The saved level is restored, so a raised level lasts only for this summary.
         gAccessRights.ChangeLevel(level)
+        End Try
     End Sub
 
 #End Region
@@ -509,6 +512,7 @@ Partial Public Class frmCaisse2
                 codeBarre = GetInput(My.Resources.EntrezLeCodeBarre, 13)
             Catch ex As Exception
                 SyvozaMessage.Show(My.Resources.ErrorFormatDeCodeInvalide, My.Resources.TitleErreurDeSaisie)
+                codeBarre = GetInput(My.Resources.EntrezLeCodeBarre, 13)
             End Try
         End While
     End Sub
