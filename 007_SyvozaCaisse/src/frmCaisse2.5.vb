@@ -62,12 +62,16 @@ Partial Class frmCaisse2
         If txStatus = ConnectionStatus.Connected Then
             ' The timer is stopped before the message box so that no further checks start
             ' while the user reads it.
-            Me.cxTimer.Enabled = False
-            SyvozaMessage.Show(My.Resources.TxtVotreConnexionAuCentralSembleEtreMaintenantActive, My.Resources.TxtRelancezLApplicationDesQuePossibleAfinDeTravaillerEnModeConnecte, My.Resources.TxtReactivationDeLaConnexion, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Information)
-            DisplayStatusText(My.Resources.TxtRedemarrezLApplicationPourVousConnecterAuCentral)
-            CType(Me.sbpConnection, RibbonItem).ToolTip = My.Resources.TxtRedemarrezLApplicationPourVousConnecterAuCentral
+            Me.Invoke(New System.Windows.Forms.MethodInvoker(AddressOf OnCentralConnectionRestored))
         End If
 
+    End Sub
+
+    Private Sub OnCentralConnectionRestored()
+        Me.cxTimer.Enabled = False
+        SyvozaMessage.Show(My.Resources.TxtVotreConnexionAuCentralSembleEtreMaintenantActive, My.Resources.TxtRelancezLApplicationDesQuePossibleAfinDeTravaillerEnModeConnecte, My.Resources.TxtReactivationDeLaConnexion, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Information)
+        DisplayStatusText(My.Resources.TxtRedemarrezLApplicationPourVousConnecterAuCentral)
+        CType(Me.sbpConnection, RibbonItem).ToolTip = My.Resources.TxtRedemarrezLApplicationPourVousConnecterAuCentral
     End Sub
 
     Private Sub frmCaisse_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
