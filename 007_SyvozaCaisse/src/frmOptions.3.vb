@@ -432,6 +432,7 @@ Partial Public Class frmOptions
             gTxMgr.Disconnect()
             Application.Exit()
             DialogResult = Windows.Forms.DialogResult.Abort
+            Exit Sub
         End Try
 
         'affichage des messages
