@@ -457,9 +457,12 @@ Public Class frmBaseGrid
 
         Cursor.Current = Cursors.WaitCursor
         inZoomGrid = True
-        ZoomGrid(fgResult.Rows(fgResult.RowSel))
-        inZoomGrid = False
-        Cursor.Current = Cursors.Default
+        Try
+            ZoomGrid(fgResult.Rows(fgResult.RowSel))
+        Finally
+            inZoomGrid = False
+            Cursor.Current = Cursors.Default
+        End Try
     End Sub
 
     ''' <summary>
@@ -570,6 +573,7 @@ Public Class frmBaseGrid
 
     Protected Function CountSelection(ByVal colSel As Integer) As Integer
         Dim idx As Integer
+        If dataRows = 0 Then Return 0
         For idx = firstDataRow To lastDataRow
             If CBool(fgResult(idx, colSel)) Then CountSelection += 1
         Next
@@ -1358,10 +1362,11 @@ Public Class frmBaseGrid
         ' empty.
         If Not MyPoste.EmailIsFilled Then
             SyvozaMessage.Show(My.Resources.TxtVousDevezEntrerVosOptionsDEmailDansLaBoiteDeDialogueDesOptionsAvantDePouvoirUtiliserCetteFonctionnalite, My.Resources.TxtEnvoiDEMail, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
+            printingDetail = False
             Exit Sub
         End If
 
-        If dataRows = 0 Then Exit Sub
+        If dataRows = 0 Then printingDetail = False : Exit Sub
         printingMode = True
         printOptions.orientation = slCommun.defs.EPrintMode.Landscape
         InternalPrintGrid()
@@ -1371,7 +1376,7 @@ Public Class frmBaseGrid
     End Sub
 
     Protected Sub SavePdfGrid()
-        If dataRows = 0 Then Exit Sub
+        If dataRows = 0 Then printingDetail = False : Exit Sub
         printingMode = True
         printOptions.orientation = slCommun.defs.EPrintMode.Landscape
         Select Case DisplaySaveOptionDialog()

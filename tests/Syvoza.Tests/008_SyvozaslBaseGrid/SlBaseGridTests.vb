@@ -59,6 +59,12 @@ Namespace BaseGrid008
             Protected Overrides Sub HandleCustomMenu3()
                 Menu3Clicks += 1
             End Sub
+            Public Zooms As Integer
+            Public FailFirstZoom As Boolean
+            Protected Overrides Sub ZoomGrid(ByVal gridRow As Row)
+                Zooms += 1
+                If FailFirstZoom AndAlso Zooms = 1 Then Throw New InvalidOperationException("Base indisponible")
+            End Sub
             Public Function Grid() As C1FlexGrid
                 Return fgResult
             End Function
@@ -247,6 +253,26 @@ Namespace BaseGrid008
                            Assert.False(item.Visible)
                        End Sub)
                 Assert.Equal(1, f.Menu3Clicks)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub EnterOnARow_StillZoomsAfterAZoomThatFailed()
+            Dim failures As Integer
+            Using f As New frmRechTest With {.FailFirstZoom = True}
+                Run(f, Sub(frm)
+                           frm.Grid.Select(2, 1)
+                           Dim onKeyDown As MethodInfo = GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance)
+                           For i As Integer = 1 To 2
+                               Try
+                                   onKeyDown.Invoke(frm.Grid, {New KeyEventArgs(Keys.Enter)})
+                               Catch ex As TargetInvocationException
+                                   failures += 1
+                               End Try
+                           Next
+                       End Sub)
+                Assert.Equal(1, failures)
+                Assert.Equal(2, f.Zooms)
             End Using
         End Sub
 
