@@ -180,7 +180,7 @@ Public Class cFidelMgr
                                     ' Stop once no customer is left to choose from.
                                     If dv.Count = 0 Then Exit Do
                                 End If
-                                dv.Sort = "nom"
+                                dv.Sort = "description"
                             Case 0
 
                         End Select
