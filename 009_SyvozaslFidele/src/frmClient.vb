@@ -238,7 +238,11 @@ Public Class frmClient
                         ' The id parameter is InputOutput and comes back holding the new card id.
                         idFidel = proc.IntParamValue("id")
 
-                        utils.AddFidelPrint(idFidel, EtiqPrintOpt.OneTime)
+                        Try
+                            utils.AddFidelPrint(idFidel, EtiqPrintOpt.OneTime)
+                        Catch exPrint As Exception
+                            SyvozaMessage.Show(exPrint.Message, My.Resources.TxtCarteDeFidelite, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
+                        End Try
                     Catch ex As Exception
                         ' A failure naming IX_CarteFidel is reported to the user as a client that
                         ' already exists.
@@ -354,6 +358,12 @@ Public Class frmClient
     ''' </summary>
     Private Sub tbNaissInvisible_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbNaissInvisible.ValueChanged
         If validation Then Exit Sub
+
+        If tbNaissInvisible.Value Is Nothing OrElse tbNaissInvisible.Value Is DBNull.Value Then
+            tbJourNaiss.Value = DBNull.Value
+            tbMoisNaiss.Value = DBNull.Value
+            Exit Sub
+        End If
 
         tbJourNaiss.Value = CInt(tbNaissInvisible.Value) Mod 100
         tbMoisNaiss.Value = CInt(tbNaissInvisible.Value) \ 100
