@@ -184,7 +184,11 @@ Public Class frmFidelInfo
         If utils.GetCurrentModeFidel = defs.modeFidelEnum.remiseFixe Then
             ' In fixed-rate mode the card's rate is passed in place of CA, with zero articles and
             ' today's date.
-            cFidel.ComputeFidelite(artList, 0, CDbl(dvFidel.Item(0).Item("txFixe")), Now)
+            Dim txFixe As Double = 0
+            If Not dvFidel.Item(0).Item("txFixe") Is System.DBNull.Value Then
+                txFixe = CDbl(dvFidel.Item(0).Item("txFixe"))
+            End If
+            cFidel.ComputeFidelite(artList, 0, txFixe, Now)
         Else
             cFidel.ComputeFidelite(artList, qTotArt, CA, CType(lblFidDate.Value, Date))
         End If
