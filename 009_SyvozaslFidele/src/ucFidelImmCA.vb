@@ -39,15 +39,16 @@ Public Class ucFidelImmCA
             If formuleItems.Length <> 4 Then
                 Throw New cTools.SyvozaException(My.Resources.ErrorFormuleDeFideliteImmediateSurLeCAIncorrecte)
             Else
-                ' CDbl follows the current culture; the retry swaps commas for periods.
+                ' CDbl follows the current culture, so either separator is first mapped to the current decimal separator; the retry parses with a period under the invariant culture.
+                Dim sep As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
                 Try
-                    tbFidMontant.Value = CDbl(formuleItems(1))
+                    tbFidMontant.Value = CDbl(formuleItems(1).Replace(",", sep).Replace(".", sep))
                     tbFidMois.Value = CInt(formuleItems(2))
-                    tbFidReduc.Value = CDbl(formuleItems(3))
+                    tbFidReduc.Value = CDbl(formuleItems(3).Replace(",", sep).Replace(".", sep))
                 Catch ex As Exception
-                    tbFidMontant.Value = CDbl(formuleItems(1).Replace(",", "."))
+                    tbFidMontant.Value = Double.Parse(formuleItems(1).Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
                     tbFidMois.Value = CInt(formuleItems(2))
-                    tbFidReduc.Value = CDbl(formuleItems(3).Replace(",", "."))
+                    tbFidReduc.Value = Double.Parse(formuleItems(3).Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
                 End Try
             End If
         End If

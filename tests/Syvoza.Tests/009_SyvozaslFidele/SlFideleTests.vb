@@ -194,6 +194,23 @@ Namespace Fidele009
             End Using
         End Sub
 
+        <Theory>
+        <InlineData("fr-FR", "2|150.5|6|0.05")>
+        <InlineData("en-US", "2|150,5|6|0,05")>
+        Public Sub AmountFormula_SavedWithTheOtherDecimalSeparator_ReadsTheSameAmountAndRate(ByVal culture As String, ByVal formule As String)
+            Dim saved As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Try
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(culture)
+                Using uc As New ucFidelImmCA
+                    uc.Initialize(formule)
+                    Assert.Equal(150.5, CDbl(uc.tbFidMontant.Value), 2)
+                    Assert.Equal(0.05, CDbl(uc.tbFidReduc.Value), 4)
+                End Using
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = saved
+            End Try
+        End Sub
+
         <Fact>
         Public Sub FixedRate_LastLineTakesTheRoundingRest()
             Using uc As New ucFidelTauxFixe
