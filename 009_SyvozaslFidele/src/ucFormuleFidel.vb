@@ -148,9 +148,11 @@ Public Class utils
         p.AddParam("id", idFidel)
         p.AddParam("opt", opt)
 
-        p.Exec()
-
-        p.Dispose()
-        p = Nothing
+        Try
+            p.Exec()
+        Finally
+            p.Dispose()
+            p = Nothing
+        End Try
     End Sub
 End Class
