@@ -1,5 +1,6 @@
 Imports Syvoza.slTools
 Imports Syvoza.slConfigMgr
+Imports System.Data.Common
 
 
 ''' <summary>
@@ -59,8 +60,10 @@ Public Class cDBOptMgr
     ''' </summary>
     Public ReadOnly Property cxString() As String
         Get
-            Dim tmpString As String = "Server=" & Me.server & ";Database=" & Me.database
-            Return tmpString & ";User id=" & _userName & ";Password=" & _Password
+            Dim sb As New System.Text.StringBuilder("Server=" & Me.server & ";Database=" & Me.database)
+            DbConnectionStringBuilder.AppendKeyValuePair(sb, "User id", _userName)
+            DbConnectionStringBuilder.AppendKeyValuePair(sb, "Password", _Password)
+            Return sb.ToString()
         End Get
     End Property
 

@@ -129,6 +129,16 @@ Namespace SyvozaslConnect
         End Sub
 
         <Fact>
+        Public Sub ConnectionString_KeepsASeparatorTypedInTheUserNameOrPasswordInsideThatValue()
+            Dim opt As New cDBOptMgr With {.server = "srv", .database = "Sales", .UserName = "u1;Database=master", .Password = "p;w"}
+            Dim cs As New System.Data.SqlClient.SqlConnectionStringBuilder(opt.cxString)
+            Assert.Equal("srv", cs.DataSource)
+            Assert.Equal("Sales", cs.InitialCatalog)
+            Assert.Equal("u1;Database=master", cs.UserID)
+            Assert.Equal("p;w", cs.Password)
+        End Sub
+
+        <Fact>
         Public Sub ConnectionError_WithoutOfflineWork_HidesTheOfflineButtonAndEnterQuits()
             Using dlg As New frmConnectionError
                 Dim offlineVisible As Boolean = True
