@@ -260,6 +260,7 @@ Public Class cProcExec
                 If Not gTxMgr.IsCurrentConnectionStillOpened(myCon) Then
                     tr.TraceMsg("La connexion a été fermée: reconnexion et reexecution", TraceLevel.Verbose)
                     Try
+                        If myCon IsNot gTxMgr.cx Then myCon.Dispose()
                         myCon = New SqlConnection(gDBConfigMgr.cxString)
                         myCon.Open()
                         sqlComm.Connection = myCon
@@ -446,7 +447,7 @@ Public Class cProcExec
         Dim prm As SqlParameter
         Dim sb As New System.Text.StringBuilder(sqlComm.CommandText & CStr(procParamSep))
         For Each prm In sqlComm.Parameters
-            If prm.Value Is DBNull.Value Then
+            If prm.Value Is Nothing OrElse prm.Value Is DBNull.Value Then
                 sb.Append("{System.DBNull}")
             Else
                 sb.Append(prm.Value.ToString)
