@@ -28,8 +28,8 @@ Public Class cTransferMgr
     Private m_TransferFailed As Boolean
 
     ''' <summary>
-    ''' Only this constructor creates the file lists and timers; the server-name-only constructor
-    ''' leaves them Nothing.
+    ''' Only this constructor creates the timers; the server-name-only constructor leaves them
+    ''' Nothing.
     ''' </summary>
     Sub New(ByVal serverName As String, ByVal imageDirectory As String)
         MyBase.New()
@@ -59,6 +59,8 @@ Public Class cTransferMgr
     Sub New(ByVal ServerName As String)
         MyBase.New()
         _serverName = ServerName
+        fileList = New Hashtable
+        failedFileList = New Hashtable
     End Sub
 
     Public Shared Sub ClearTransfer(ByVal id As Long)
@@ -226,6 +228,7 @@ Public Class cTransferMgr
     Private Sub ProcessDownload()
         tr.TraceFunctionEntry(False)
 
+        m_TransferFailed = False
         Try
             frmTransfer.Show()
             frmTransfer.StartDownload(fileList, destinationDirectory)
@@ -257,15 +260,17 @@ Public Class cTransferMgr
                 tr.TraceMsg("Transfer canceled", TraceLevel.Verbose)
                 m_transferCanceled = True
             End If
-
-            frmTransfer.Hide()
-            frmTransfer.Dispose()
-            frmTransfer = Nothing
         Catch ex As Exception
             tr.TraceMsg(cTools.GetFullExceptionText(ex), TraceLevel.Verbose)
             Dim handler As New cTools.GlobalExceptionHandler
             handler.OnThreadException(New Threading.ThreadExceptionEventArgs(ex))
             handler = Nothing
+        Finally
+            If frmTransfer IsNot Nothing Then
+                frmTransfer.Hide()
+                frmTransfer.Dispose()
+                frmTransfer = Nothing
+            End If
         End Try
 
         tr.TraceFunctionExit()
