@@ -48,6 +48,7 @@ Public Class frmFileTransfer
             Next
             ' Each start creates a fresh unsignalled event, so an earlier Stop does not cancel
             ' this batch.
+            If cancelEvent IsNot Nothing Then cancelEvent.Close()
             cancelEvent = New Threading.ManualResetEvent(False)
             Dim bdl As New Threading.Thread(AddressOf BatchDownload)
             bdl.Start()
@@ -81,6 +82,10 @@ Public Class frmFileTransfer
                 batchDownloader.Download(urlList, destinationDirectory, CType(cancelEvent, Threading.ManualResetEvent))
             End Using
         Catch ex As Exception
+            tr.TraceMsg("Erreur: " & ex.Message, TraceLevel.Verbose)
+            If Me.IsHandleCreated AndAlso Not Me.IsDisposed Then
+                Me.Invoke(failedDownloading, String.Empty, ex.Message)
+            End If
         End Try
 
     End Sub
