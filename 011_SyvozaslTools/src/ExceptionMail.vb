@@ -100,12 +100,12 @@ Public Class ExceptionMail
         ' Forces a repaint now, because Send blocks the UI thread until it finishes.
         Me.lblStatus.Refresh()
         Me.Cursor = Cursors.WaitCursor
+        Dim oMessage As New MailMessage
         Try
             Try
                 '---------------------
                 ' Envoi du message
                 '---------------------
-                Dim oMessage As New MailMessage
                 With oMessage
                     ' A sender that is not an address, such as a company name, falls back to the
                     ' fixed sender. The typed text still reaches support through the subject.
@@ -130,13 +130,14 @@ Public Class ExceptionMail
 
                 End With
 
-                Dim oSMTP As New SmtpClient()
-                oSMTP.Credentials = New NetworkCredential("bugreport@mailer.example", "YOUR_SMTP_PASSWORD")
-                oSMTP.Port = 587
-                oSMTP.Host = "smtp.gmail.com"
-                oSMTP.EnableSsl = True
+                Using oSMTP As New SmtpClient()
+                    oSMTP.Credentials = New NetworkCredential("bugreport@mailer.example", "YOUR_SMTP_PASSWORD")
+                    oSMTP.Port = 587
+                    oSMTP.Host = "smtp.gmail.com"
+                    oSMTP.EnableSsl = True
 
-                oSMTP.Send(oMessage)
+                    oSMTP.Send(oMessage)
+                End Using
 
                 oMessage.Dispose()
 
@@ -162,6 +163,7 @@ Public Class ExceptionMail
         Finally
             ' Restores the cursor on every exit, including the early returns.
             Me.Cursor = Cursors.Default
+            oMessage.Dispose()
         End Try
     End Function
 
@@ -171,6 +173,7 @@ Public Class ExceptionMail
                 ' None keeps the dialog open after a failed send, overriding the button's own
                 ' result, so the user can correct the sender and try again.
                 Me.DialogResult = DialogResult.None
+                Return
             End If
         End If
         File.Delete(scrFileName)
@@ -181,6 +184,7 @@ Public Class ExceptionMail
         If Me.chkMail.Checked Then
             If Not SendMail() Then
                 Me.DialogResult = DialogResult.None
+                Return
             End If
         End If
         File.Delete(scrFileName)
