@@ -364,9 +364,19 @@ Public NotInheritable Class cTools
     ''' </remarks>
     Public Shared Function GetIcon(ByVal img As Drawing.Bitmap) As Icon
         ' The handle comes from GetHicon, and Icon.FromHandle does not take ownership of it,
-        ' so disposing the Icon does not release that handle.
-        Return Drawing.Icon.FromHandle(img.GetHicon)
+        ' so the returned Icon is an owning copy and the original handle is destroyed here.
+        Dim hIcon As IntPtr = img.GetHicon
+        Try
+            Using tmp As Icon = Drawing.Icon.FromHandle(hIcon)
+                Return CType(tmp.Clone, Icon)
+            End Using
+        Finally
+            ' Under Mono the handle is not a user32 one, and there is no user32 to release it.
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+        End Try
     End Function
+
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
     Public Shared Function HasFrameworkInstalled(ByVal requestedVersion As FWVersion) As Boolean
         Select Case requestedVersion
