@@ -65,7 +65,9 @@ Public Class cStringSeparator
         ' Example: with separator ", " and elements "a" and "b" the buffer holds "a, b, " (6
         ' chars), and Build keeps the first 4, "a, b". A single empty element leaves only ", ",
         ' which gives "".
-        If strList.Length > separator.Length Then
+        If _count = 0 Then
+            Return strList.ToString()
+        ElseIf strList.Length > separator.Length Then
             Return strList.ToString(0, strList.Length - separator.Length)
         Else
             Return ""
@@ -91,8 +93,9 @@ Public Class cStringSeparator
     ''' nettoie l'objet pour, par exemple, faire une seconde liste et ajout les élements suivant :-) 
     ''' </summary>
     Public Sub Clean()
-        ' Only the text is emptied; the separator stays for the next list.
+        ' The text and the count are emptied; the separator stays for the next list.
         strList.Length = 0
+        _count = 0
     End Sub
 
 End Class
