@@ -53,12 +53,14 @@ Public Class frmEnterInterval
         If min IsNot Nothing Or max IsNot Nothing Then
             Dim mv As ValueInterval = New ValueInterval(min, max, min IsNot Nothing, max IsNot Nothing)
             ctrl.PostValidation.Intervals.Add(mv)
+            Dim lo As Double = If(min Is Nothing, Double.NegativeInfinity, CDbl(min))
+            Dim hi As Double = If(max Is Nothing, Double.PositiveInfinity, CDbl(max))
             If numberType = FormatTypeEnum.Percent Then
                 ' Percent values are fractions, so min 0 and max 1 show as 0 and 100 in the
                 ' message.
-                ctrl.PostValidation.ErrorMessage = String.Format(My.Resources.TxtErreurDeSaisieLaValeurDoitEtreCompriseEntre0Et1, CDbl(min) * 100, CDbl(max) * 100)
+                ctrl.PostValidation.ErrorMessage = String.Format(My.Resources.TxtErreurDeSaisieLaValeurDoitEtreCompriseEntre0Et1, lo * 100, hi * 100)
             Else
-                ctrl.PostValidation.ErrorMessage = String.Format(My.Resources.TxtErreurDeSaisieLaValeurDoitEtreCompriseEntre0Et1, CDbl(min), CDbl(max))
+                ctrl.PostValidation.ErrorMessage = String.Format(My.Resources.TxtErreurDeSaisieLaValeurDoitEtreCompriseEntre0Et1, lo, hi)
             End If
         End If
     End Sub
