@@ -2,6 +2,7 @@ Public Class frmEnterMultiline
 
     Public Sub New()
         InitializeComponent()
+        KeyPreview = True
     End Sub
 
     Public Overloads Function ShowDialog(ByVal title As String, _
