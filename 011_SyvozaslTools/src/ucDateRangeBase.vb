@@ -27,6 +27,7 @@ Partial Public Class ucDateRangeBase
         Me.dtpDu.Value = du
         Me.dtpAu.Value = au
         Me.initializing = False
+        Me.CheckInterval()
     End Sub
 
     Protected Sub SetToolTip(ByVal ttText As String)
@@ -108,10 +109,10 @@ Partial Public Class ucDateRangeBase
 
             Case "s"c
                 ' DayOfWeek counts from Sunday = 0. For a Wednesday (3), the start is 3 days back
-                ' and the end is 4 days ahead.
+                ' and the end is 3 days ahead.
                 Dim iDay As Integer = Today.DayOfWeek
                 Me.dtpDu.Value = Today.AddDays(-iDay)
-                Me.dtpAu.Value = Today.AddDays(7 - iDay)
+                Me.dtpAu.Value = Today.AddDays(6 - iDay)
 
             Case "j"c
                 Me.dtpDu.Value = Today

@@ -26,4 +26,14 @@ Public Class SlToolsDialogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DateRange_TheWeekKeyGivesTheSevenDaysFromSundayToSaturday()
+        Using range As New ucDateRangeBase
+            Assert.True(range.ProcessKey("s"c))
+            Assert.Equal(DayOfWeek.Sunday, range.StartDate().DayOfWeek)
+            Assert.Equal(DayOfWeek.Saturday, range.EndDate().DayOfWeek)
+            Assert.Equal(6, (range.EndDate() - range.StartDate()).Days)
+        End Using
+    End Sub
+
 End Class
