@@ -175,8 +175,8 @@ Public Class ucFileSelector
     Public Function Check(ByVal askForOverride As Boolean) As Boolean
 
 
-        ' Only this test and the folder test below take IsOptional into account. The file
-        ' existence test for Ouvrir applies to any value, including an empty one.
+        ' This test and the file and folder tests below take IsOptional into account. An
+        ' optional field left empty passes the existence tests.
         If IsOptional = False AndAlso FileName.Length = 0 Then 'test si remplit 
             ' Every message names the field through ShortDesc, so each instance needs its own
             ' short description.
@@ -186,7 +186,7 @@ Public Class ucFileSelector
         End If
 
         'test si fichier existe : 
-        If FileSelectionType = TypeRecherche.Ouvrir AndAlso Not My.Computer.FileSystem.FileExists(FileName) Then
+        If FileSelectionType = TypeRecherche.Ouvrir AndAlso (Not IsOptional OrElse FileName.Length <> 0) AndAlso Not My.Computer.FileSystem.FileExists(FileName) Then
             MessageBox.Show("Vous devez entrer un nom de fichier existant pour le champ " & ShortDesc, "Erreur de saisie")
 
             Return False 'si ça pete on quitte 
@@ -215,11 +215,11 @@ Public Class ucFileSelector
                 End If
 
                 Try 'on test si peut creer le fichier
-                    ' Once the user agrees to replace the file, it is overwritten with a short
-                    ' text and then deleted to prove the path is writable, so after a successful
-                    ' Check the target file no longer exists.
-                    My.Computer.FileSystem.WriteAllText(FileName, "prep", False)
-                    My.Computer.FileSystem.DeleteFile(FileName)
+                    ' Once the user agrees to replace the file, it is opened for writing without
+                    ' changing its content to prove the path is writable, so after a successful
+                    ' Check the target file is left intact.
+                    Using fs As New System.IO.FileStream(FileName, System.IO.FileMode.Open, System.IO.FileAccess.Write)
+                    End Using
                 Catch ex As Exception
                     MessageBox.Show("Le fichier de destination pour le champ " & ShortDesc & " ne peut pas être créé. Vérifier le chemin.", "Création de fichier")
                     Return False
