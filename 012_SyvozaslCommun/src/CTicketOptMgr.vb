@@ -797,8 +797,8 @@ Public Class cTicketOptMgr
     Public ReadOnly Property CanPrintChq() As Boolean
         Get
             If PrintCheque = False _
-            OrElse OrdreCheque.Length = 0 _
-            OrElse VilleCheque.Length = 0 Then
+            OrElse String.IsNullOrEmpty(OrdreCheque) _
+            OrElse String.IsNullOrEmpty(VilleCheque) Then
                 Return False
             Else
                 Return True

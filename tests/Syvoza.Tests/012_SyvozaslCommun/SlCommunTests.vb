@@ -135,6 +135,16 @@ Namespace Commun012
         End Sub
 
         <Fact>
+        Public Sub ChequeNotPrintedWhileThePayeeAndCityAreUnset()
+            Dim opt As New SC.cTicketOptMgr
+            opt.PrintCheque = True
+            Assert.False(opt.CanPrintChq)
+            opt.OrdreCheque = "Fenbero"
+            opt.VilleCheque = "Lyon"
+            Assert.True(opt.CanPrintChq)
+        End Sub
+
+        <Fact>
         Public Sub TicketLinesFramedAndBroken()
             SC.defs.gTicketOptMgr = New SC.cTicketOptMgr
             SC.defs.gTicketOptMgr.PortName = "SCR"
