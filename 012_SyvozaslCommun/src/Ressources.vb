@@ -282,21 +282,24 @@ Public Class cUpdateMgr
       Private Function InstallUpdate() As Boolean
           tr.TraceFunctionEntry(False)
           Try
-              If Me.IsBuildUpdate() = True Then
+              ' A forced version always comes as the installer, even with the same major and minor
+              ' version: only the minor build's zip is unpacked here.
+              If Me.IsBuildUpdate() = True AndAlso updateFileName.EndsWith(".zip") Then
+                  Dim myZip As New C1.C1Zip.C1ZipFile
                   Try
-                      Dim myZip As New C1.C1Zip.C1ZipFile
                       myZip.Open(Me.destinationFileName)
                       Dim myEntry As C1.C1Zip.C1ZipEntry
                       myEntry = myZip.Entries("slUpdate.exe")
                       If myEntry Is Nothing Then
                           SyvozaMessage.Show("impossible de trouver slUpdate.exe dans le fichier de mise à jour.", "Syvoza - mise à jour", SyvozaMessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
                           myZip.Close()
-                          Exit Try
+                          Return False
                       End If
                       myZip.Entries.Extract("slUpdate.exe", Application.StartupPath & "\slupdate.exe")
                       myZip.Close()
                       Shell("""" & Application.StartupPath & "\slupdate.exe"" """ & Me.destinationFileName & """", AppWinStyle.NormalFocus)
                   Catch ex As Exception
+                      myZip.Close()
                       tr.TraceMsg("Erreur de mise à jour:" & vbNewLine & cTools.GetFullExceptionText(ex), TraceLevel.Verbose)
                       SyvozaMessage.Show("Erreur de mise à jour:", cTools.GetFullExceptionText(ex), "Syvoza - mise à jour", SyvozaMessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
                       Return False
@@ -319,7 +322,7 @@ Public Class cUpdateMgr
               My.Computer.Network.DownloadFile(cTools.Detail2DownloadURL(_reqVersion) & updateFileName, destinationFileName, "", "", True, 10000, True)
               If My.Computer.FileSystem.FileExists(destinationFileName) = True Then
                   BackupApp()
-                  Return InstallWebUpdate()
+                  Return InstallUpdate()
               End If
           Catch ex As Exception
               tr.TraceMsg("Erreur: " & cTools.GetFullExceptionText(ex), TraceLevel.Verbose)
