@@ -152,11 +152,12 @@ Public MustInherit Class cBaseElemSel
     ' allow one elem to be selected amongst all elements of the table
     'exludeId allow JUST to exclude an element from the table (excludeId = -1 accepted)
     Public Overridable Function SelectOneElem(ByRef elem As String, ByRef elemId As Integer, ByVal title As String, ByVal excludeId As Integer) As Boolean
-        Dim frm As frmBaseElemList = GetSingleFrm()
-        If frm.ShowDialog(title, excludeId, elemId) = Windows.Forms.DialogResult.Cancel Then Return False
+        Using frm As frmBaseElemList = GetSingleFrm()
+            If frm.ShowDialog(title, excludeId, elemId) = Windows.Forms.DialogResult.Cancel Then Return False
 
-        elem = frm.Result
-        elemId = frm.ResultValue
+            elem = frm.Result
+            elemId = frm.ResultValue
+        End Using
         _selectedElemCount = 1
         _allElemSelected = False
         _elemTitle = elem
@@ -181,21 +182,22 @@ Public MustInherit Class cBaseElemSel
         ' kept.
         If ElemCount = 1 Then Return True
 
-        Dim frm As frmBaseMultiElemList = GetMultiFrm()
-        If frm.ShowDialog(title, excludeId) = Windows.Forms.DialogResult.Cancel Then Return False
+        Using frm As frmBaseMultiElemList = GetMultiFrm()
+            If frm.ShowDialog(title, excludeId) = Windows.Forms.DialogResult.Cancel Then Return False
 
-        ' A form count of -1 stands for every element. With ElemCount 12 it gives 12 selected and
-        ' AllElemSelected True, as does a count of 12.
-        _selectedElemCount = IIf(frm.Count = -1, _elemCount, frm.Count)
-        _allElemSelected = IIf(_selectedElemCount = _elemCount, True, False)
-        _elemTitle = frm.GetTitle
-        If _selectedElemCount = 1 Then
-            _selectedElemId = frm.SelectedId
-            _selectedElemName = frm.SelectedName
-        Else
-            _selectedElemId = -1
-            _selectedElemName = Nothing
-        End If
+            ' A form count of -1 stands for every element. With ElemCount 12 it gives 12 selected and
+            ' AllElemSelected True, as does a count of 12.
+            _selectedElemCount = IIf(frm.Count = -1, _elemCount, frm.Count)
+            _allElemSelected = IIf(_selectedElemCount = _elemCount, True, False)
+            _elemTitle = frm.GetTitle
+            If _selectedElemCount = 1 Then
+                _selectedElemId = frm.SelectedId
+                _selectedElemName = frm.SelectedName
+            Else
+                _selectedElemId = -1
+                _selectedElemName = Nothing
+            End If
+        End Using
 
         If dvFilter.Count <> 0 Then DSFilter.Clear()
         Return True
@@ -228,6 +230,7 @@ Public MustInherit Class cBaseElemSel
             SetFilter(value)
             ' SetFilter stores the row first. The name and title are then taken from the first row
             ' filled for this user.
+            If dvFilter.Count <> 0 Then DSFilter.Clear()
             DSFilter.Fill(New C1.Data.FilterCondition(DSFilter, dvFilter.TableViewName, "uId=" + CType(slConnect.defs.gDBConfigMgr.userId, String)), False)
 
             _elemTitle = dvFilter(0).Item("raison_sociale")
@@ -478,7 +481,7 @@ Public Class cMagSel
         ' Without a workstation the plain type = 2 filter stays in use. Otherwise ElemList uses
         ' the workstation filter in its place.
         If slBase.defs.MyPoste Is Nothing Then Return
-        extendedFilter = New C1.Data.FilterCondition(DSElem, "FournMagSimple", SqlUtils.FilterMagString())
+        DSElemFilterString = SqlUtils.FilterMagString()
 
     End Sub
 
