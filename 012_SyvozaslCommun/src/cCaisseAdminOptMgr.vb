@@ -23,9 +23,9 @@ Public Class cCaisseAdminOptMgr
     End Sub
 
     Public Overrides Sub SetOptions(ByVal opt As Int32)
-        ' Hashtable.Add rejects a key that is already present, so this only works for a store id
-        ' that Load has not filled.
-        Me.rights.Add(_idMag, opt)
+        ' The indexer replaces any value that Load already stored for this store id, or adds
+        ' a new entry.
+        Me.rights(_idMag) = opt
     End Sub
 
     Public Overrides Function HasRight(ByVal right As PosteAccess) As Boolean
