@@ -50,10 +50,10 @@ Public Class cDetailAdminOptMgr
     End Sub
 
     ''' <summary>
-    ''' Add throws if this workstation id already has an entry from Load.
+    ''' Replaces any entry that Load already stored for this workstation id, or adds one.
     ''' </summary>
     Public Overrides Sub SetOptions(ByVal opt As Int32)
-        Me.rights.Add(_currentPoste, opt)
+        Me.rights(_currentPoste) = opt
     End Sub
 
     Public Overrides Function HasRight(ByVal right As PosteAccess) As Boolean
@@ -137,17 +137,19 @@ Public Class cDetailAdminOptMgr
             pe.AddParam("idPoste", 0)
             pe.AddParam("options", 0)
 
-            ' Save writes one row per workstation in the Poste table, whichever id this manager
-            ' was built with.
+            ' Save writes one row per workstation in the Poste table that has an entry in this
+            ' manager.
             If dvPoste Is Nothing Then
                 LoadPosteData()
             End If
 
             Dim i As Int32
             For i = 0 To dvPoste.Count - 1
-                pe.ChangeParamValue("idPoste", CType(dvPoste(i)("id"), Int32))
-                pe.ChangeParamValue("options", Me.rights(CType(dvPoste(i)("id"), Int32)))
-                pe.Exec()
+                If Me.rights.ContainsKey(CType(dvPoste(i)("id"), Int32)) Then
+                    pe.ChangeParamValue("idPoste", CType(dvPoste(i)("id"), Int32))
+                    pe.ChangeParamValue("options", Me.rights(CType(dvPoste(i)("id"), Int32)))
+                    pe.Exec()
+                End If
             Next
 
         End Using
