@@ -427,16 +427,16 @@ Public Class cGlobalOptions
 
 
         opt = optIdEnum.txMarqueMin
-        ' Add throws if a key is already present. The exception is swallowed, so a second call on
-        ' the same instance keeps the earlier values.
+        ' Existing keys are overwritten, so a second call on the same instance replaces the
+        ' earlier values.
         Try
             Do While opt < optIdEnum.lastOpt
                 ' On a trouve moins d'options que d'habitude
                 ' on prend la valeur par defaut
                 If opris.Length <= CInt(opt) OrElse opris(opt) Is Nothing Then
-                    optList.Add(opt, strs(opt))
+                    optList.Item(opt) = strs(opt)
                 Else
-                    optList.Add(opt, opris(opt))
+                    optList.Item(opt) = opris(opt)
                 End If
                 opt = CType(CInt(opt) + 1, optIdEnum)
             Loop

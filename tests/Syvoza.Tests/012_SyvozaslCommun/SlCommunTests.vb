@@ -200,6 +200,16 @@ Namespace Commun012
         End Sub
 
         <Fact>
+        Public Sub GlobalOptionsSetAgainReplaceTheEarlierOnes()
+            Dim opt As New SC.cGlobalOptions
+            opt.SetOptions("3¤srv¤True")
+            opt.SetOptions("4¤central¤False")
+            Assert.Equal(4.0, opt.TauxMarqueMin)
+            Assert.Equal("central", opt.ServerName)
+            Assert.False(opt.UseLongueur)
+        End Sub
+
+        <Fact>
         Public Sub MaxDiscountParsedAndFormatted()
             Dim mr As New SC.cMaxRemise(String.Format("True|{0}|secret|True", 0.35))
             Assert.True(mr.UseMaxRemise)
