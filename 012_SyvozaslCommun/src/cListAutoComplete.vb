@@ -46,7 +46,7 @@ Public Class cListAutoComplete
         Select Case m.Msg
             Case WM_CLICK
 
-                row = RowContaining(PointToClient(Control.MousePosition).Y - Me.Top - RowTop(1))
+                row = RowContaining(PointToClient(Control.MousePosition).Y - RowTop(1))
                 If row >= 0 Then
                     If Now.Subtract(DelaiWM_CLICK).TotalMilliseconds < 250 AndAlso RowDWM_CLICK = row Then
                         RaiseEvent EnterPressed(Me, Nothing)
