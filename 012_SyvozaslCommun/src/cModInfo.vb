@@ -182,9 +182,9 @@ Public Class cModInfo
             'Recup list contenant les couleurs
             Dim lstCoul As New ArrayList
 
-            ' Filters on gModInfo.Model, not on this instance's Model. DISTINCT and ORDER BY
+            ' Filters on this instance's Model. DISTINCT and ORDER BY
             ' give each colour once, sorted by name.
-            SqlUtils.FillListElemString(lstCoul, "SELECT  DISTINCT couleur.nom FROM Article INNER JOIN couleur ON Article.idCoul = couleur.id INNER JOIN Model ON Article.idMod = Model.id WHERE   Model.id=" & gModInfo.Model & " ORDER BY dbo.couleur.nom")
+            SqlUtils.FillListElemString(lstCoul, "SELECT  DISTINCT couleur.nom FROM Article INNER JOIN couleur ON Article.idCoul = couleur.id INNER JOIN Model ON Article.idMod = Model.id WHERE   Model.id=" & Model & " ORDER BY dbo.couleur.nom")
 
             Dim cs As New Syvoza.slTools.cStringSeparator(", ")
 
