@@ -22,8 +22,12 @@ Public Class cTeamViewer
 
     Public Shared Function DownloadTeamViewer() As Boolean
 
-        My.Computer.Network.DownloadFile(cTools.TeamViewerDownloadURL() & "TeamViewer.exe", _
-                                          TeamViewerFileName, "", "", True, 10000, True)
+        Try
+            My.Computer.Network.DownloadFile(cTools.TeamViewerDownloadURL() & "TeamViewer.exe", _
+                                              TeamViewerFileName, "", "", True, 10000, True)
+        Catch ex As Exception
+            Return False
+        End Try
 
         If My.Computer.FileSystem.GetFileInfo(TeamViewerFileName).Length = 0 Then
             My.Computer.FileSystem.DeleteFile(TeamViewerFileName)
