@@ -68,9 +68,12 @@ Public Class cPrixReventeMgr
             End Using
             If needRewrite Then Save()
         Catch ex As Exception
-            ' Errors are only traced, so some formulas may remain unloaded or keep their previous
-            ' values.
+            ' Errors are only traced. A formula not reached stays manual, so ComputePR reads its
+            ' stored price instead of failing on a missing entry.
             tr.TraceMsg(cTools.GetFullExceptionText(ex), TraceLevel.Verbose)
+            For j As Integer = 1 To 5
+                If formuleList(j) Is Nothing Then formuleList(j) = New cFormuleRevente()
+            Next
         End Try
         tr.TraceFunctionExit()
     End Sub
@@ -256,14 +259,16 @@ Public Class cFormuleRevente
                 Exit Sub
             End If
 
-            ' These conversions use the current culture and throw on non-numeric fields. LoadData
-            ' catches and traces the error.
+            ' These conversions use the current culture and throw on non-numeric fields. The
+            ' formula stays unused until all six are read, and LoadData traces the error.
+            IsUsed = False
             type = CInt(fields(0))
             numPR = CInt(fields(1))
             val = CDbl(fields(2))
             typeAr = CInt(fields(3))
             sensAr = CInt(fields(4))
             uniteAr = CInt(fields(5))
+            IsUsed = True
         End If
     End Sub
 
