@@ -35,9 +35,16 @@ Public Class frmCombo
         End Get
     End Property
 
+    Private mExtendedWidth As Boolean
     WriteOnly Property ExtendedWidth As Boolean
         Set(value As Boolean)
-            Me.Width = Me.Width * 3
+            If value = mExtendedWidth Then Return
+            mExtendedWidth = value
+            If value Then
+                Me.Width = Me.Width * 3
+            Else
+                Me.Width = Me.Width \ 3
+            End If
         End Set
     End Property
 
