@@ -6,12 +6,11 @@ Partial Class frmGraph
         If disposing Then
             If Not (components Is Nothing) Then
                 components.Dispose()
+            End If
 
-                If Not (Me.myFlex Is Nothing) Then
-                    Me.myFlex.Dispose()
-                    Me.myFlex = Nothing
-                End If
-
+            If Not (Me.myFlex Is Nothing) Then
+                Me.myFlex.Dispose()
+                Me.myFlex = Nothing
             End If
         End If
         MyBase.Dispose(disposing)
