@@ -72,8 +72,8 @@ Public Class frmMail
 		Me.tbStatus.Text = "Envoi en cours ..."
         ' Lets the disabled button and the status text repaint before the blocking Send.
         Application.DoEvents()
+		Dim mail As MailMessage = Nothing
 		Try
-			Dim mail As MailMessage
 
 			'Instanciation de l'objet mail
 			mail = New MailMessage
@@ -104,8 +104,9 @@ Public Class frmMail
 			End With
 
 			'Envoi du mail
-			Dim SmtpMail As New SmtpClient(Me.textSMTPServer.Text.Trim)
-			SmtpMail.Send(mail)
+			Using SmtpMail As New SmtpClient(Me.textSMTPServer.Text.Trim)
+				SmtpMail.Send(mail)
+			End Using
 
 			'Disposer du mail
 			mail.Dispose()
@@ -119,6 +120,7 @@ Public Class frmMail
 			Me.tbStatus.Text = "Erreur d'envoi du message: " + ControlChars.CrLf + cTools.GetFullExceptionText(ex)
 		Finally
 			' Also runs after a successful send, while the form is already closing.
+			If mail IsNot Nothing Then mail.Dispose()
 			Me.butnSendMail.Enabled = True
 		End Try
 	End Sub
@@ -183,16 +185,21 @@ Public Class frmMail
 	''' closing is never blocked.
 	''' </summary>
 	Private Sub frmMail_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+		Try
+			If dvMail IsNot Nothing Then
+
+				DSMail.Clear()
+				dvMail.Dispose()
+				DSMail.Dispose()
+				dvMail = Nothing
+			End If
+		Catch ex As Exception
+
+		End Try
 		'on efface le fichier pdf attaché à l'email
 		If attachementFile IsNot Nothing AndAlso attachementFile.Length <> 0 Then
 			Try
 				My.Computer.FileSystem.DeleteFile(attachementFile)
-				If dvMail IsNot Nothing Then
-
-					DSMail.Clear()
-					dvMail.Dispose()
-					DSMail.Dispose()
-				End If
 
 			Catch ex As Exception
 
