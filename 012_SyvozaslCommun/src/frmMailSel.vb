@@ -30,6 +30,8 @@ Public Class frmMailSel
                 Catch ex As Exception
                     If slTools.cTools.ExceptionContains(ex, "IX_MailDest") Then
                         slTools.SyvozaMessage.Show("Ce nom existe déjà dans le carnet d'adresse", "Erreur de saisie")
+                    Else
+                        slTools.SyvozaMessage.Show(ex.Message, "Erreur")
                     End If
                 End Try
             End If
