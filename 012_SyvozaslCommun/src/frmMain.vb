@@ -365,7 +365,7 @@ Public Class frmMain
       Dim lastBackupList As SortedDictionary(Of Date, String) = New SortedDictionary(Of Date, String)
       For Each strFiles In My.Computer.FileSystem.GetFiles(backupDirectory, FileIO.SearchOption.SearchTopLevelOnly, "*.zip")
          ' fichier existant: on place dans la liste triée
-         lastBackupList.Add(My.Computer.FileSystem.GetFileInfo(strFiles).LastWriteTime, strFiles)
+         lastBackupList(My.Computer.FileSystem.GetFileInfo(strFiles).LastWriteTime) = strFiles
       Next
 
       ' en fonction de la liste obtenue: ici, 2 fichiers maximum; on reste cependant prudent sur 
@@ -847,6 +847,7 @@ Public Class frmMain
             My.Computer.Network.DownloadFile(sourceFileName, destFileName, "", "", True, 10000, True)
          Next
       Catch ex As Exception
+         Throw
       End Try
    End Sub
 
