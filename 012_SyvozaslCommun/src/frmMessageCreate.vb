@@ -26,7 +26,7 @@ Public Class frmMessageCreate
         pnlPostes.Visible = False
         Me.Width -= pnlPostes.Width
 
-        MyBase.ShowDialog()
+        Return MyBase.ShowDialog()
 
     End Function
 
@@ -44,7 +44,7 @@ Public Class frmMessageCreate
         tbTitle.Text = title
         tbMessage.Text = message
 
-        MyBase.ShowDialog()
+        Return MyBase.ShowDialog()
 
     End Function
 
