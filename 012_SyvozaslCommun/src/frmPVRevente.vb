@@ -177,7 +177,7 @@ Public Class frmPVRevente
             gbPrix.Text = My.Resources.TxtPourcentage
             tbPrice.FormatType = C1.Win.C1Input.FormatTypeEnum.Percent
             ' The reference combo is enabled only for an above or below basis.
-            cbPVR.Enabled = (PR <> 0)
+            cbPVR.Enabled = (rbPlusPVR.Checked Or rbMoinsPVR.Checked)
         End If
         ' Rounding does not apply to a fixed price.
         UcArrondi1.Enabled = Not rbFixe.Checked
