@@ -7,6 +7,10 @@ Public Class frmTestAfficheur
 
     Private Sub btInit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btInit.Click
         ' Each click builds a new instance and assigns it to aff.
+        If aff IsNot Nothing Then
+            aff.Dispose()
+            aff = Nothing
+        End If
         aff = New cAfficheur()
         If Not aff.IsOpen Then
             SyvozaMessage.Show("Initialisation de l'afficheur: erreur de connexion.", _
