@@ -42,6 +42,7 @@ Public Class cKeyedList
         Me.objectList.Insert(idx, New DictionaryEntry(key, value))
     End Sub
     Public Sub Remove(ByVal key As Object) Implements IDictionary.Remove
+        If Not Me.objectTable.Contains(key) Then Return
         Me.objectTable.Remove(key)
         Me.objectList.RemoveAt(Me.IndexOf(key))
     End Sub
