@@ -387,18 +387,21 @@ Public Class ucGraph
             'keep the values of the first 3 bound series for the tooltip
             If y1pTitle = Nothing Then
                 y1pTitle = field
+                If ct.Count > y1pData.Length Then ReDim Preserve y1pData(ct.Count - 1)
                 For ptCount = 0 To ct.Count - 1
                     y1pData(ptCount) = c.GetValue(ct(ptCount)).ToString
                 Next
 
             ElseIf y2pTitle = Nothing Then
                 y2pTitle = field
+                If ct.Count > y2pData.Length Then ReDim Preserve y2pData(ct.Count - 1)
                 For ptCount = 0 To ct.Count - 1
                     y2pData(ptCount) = c.GetValue(ct(ptCount)).ToString
                 Next
 
             ElseIf y3pTitle = Nothing Then
                 y3pTitle = field
+                If ct.Count > y3pData.Length Then ReDim Preserve y3pData(ct.Count - 1)
                 For ptCount = 0 To ct.Count - 1
                     y3pData(ptCount) = c.GetValue(ct(ptCount)).ToString
                 Next

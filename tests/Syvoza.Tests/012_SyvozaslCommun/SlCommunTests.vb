@@ -86,6 +86,21 @@ Namespace Commun012
         End Sub
 
         <Fact>
+        Public Sub GraphBindsADotSeriesOfMoreThanAHundredPoints()
+            Dim dt As New System.Data.DataTable
+            dt.Columns.Add("jour", GetType(String))
+            dt.Columns.Add("ca", GetType(Double))
+            For i As Integer = 1 To 150
+                dt.Rows.Add("J" & i, i * 10.0)
+            Next
+            Using g As New SC.ucGraph
+                g.BindSeries(dt.DefaultView, "ca", 0, "jour")
+                g.BindSeriesDot(dt.DefaultView, "ca", 0)
+                Assert.Equal(150, g.GetChart().ChartGroups(0).ChartData.SeriesList(0).Y.Length)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub MaxDiscountEditedInTheOptions()
             Dim opt As String = String.Format("True|{0}|secret|True", 0.35)
             Using uc As New SC.ucMaxRemise
