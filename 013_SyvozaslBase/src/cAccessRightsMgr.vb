@@ -156,6 +156,7 @@ Public Class cAccessRightsMgr
             If LevelChangesCallback IsNot Nothing Then
                 LevelChangesCallback.Invoke(GetLevel)
             End If
+            Return True
         ElseIf ChangeLevel() <= requiredLevel Then
             Return True
         End If
