@@ -130,7 +130,7 @@ Protected Property RevertToOldLevel() As Boolean
     ''' </summary>
     Protected Sub SetIcon(ByVal img As Bitmap)
         hasIcon = True
-        Me.Icon = System.Drawing.Icon.FromHandle(img.GetHicon)
+        Me.Icon = cTools.GetIcon(img)
     End Sub
 #End Region
 
@@ -152,7 +152,7 @@ Protected Property RevertToOldLevel() As Boolean
             End If
         End If
         If hasIcon = False Then
-            Me.Icon = System.Drawing.Icon.FromHandle(My.Resources.Syvoza_corners_16.GetHicon)
+            Me.Icon = cTools.GetIcon(My.Resources.Syvoza_corners_16)
         End If
         ' Replaces the designer title "Aide contextuelle" with the form caption.
         tTip.ToolTipTitle = Me.Text
@@ -204,9 +204,9 @@ Protected Property RevertToOldLevel() As Boolean
     Dim oldLevel As AccessLevel
     Private rightsChecked As Boolean
     ''' <summary>
-    ''' Records the current level for a later revert and marks the rights as checked, even when
-    ''' access is refused. With noMessage the level is never changed and no message appears; the
-    ''' result only reports whether access is held.
+    ''' Records the current level for a later revert and marks the rights as checked, but for a
+    ''' refusal after the prompt, so that a later ShowDialog asks again. With noMessage the level
+    ''' is never changed and no message appears; the result only reports whether access is held.
     ''' </summary>
     Protected Function CheckRights(Optional ByVal noMessage As Boolean = False) As Boolean
         oldLevel = gAccessRights.GetLevel
@@ -220,6 +220,7 @@ Protected Property RevertToOldLevel() As Boolean
                 If gAccessRights.ChangeLevel(RequiredLevel) = False Then
                     SyvozaMessage.Show("Droits d'accès insuffisants!", "Erreur d'accès", SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
                     If RevertToOldLevel Then gAccessRights.ChangeLevel(oldLevel)
+                    rightsChecked = False
                     Return False
                 End If
             End If
@@ -234,6 +235,7 @@ Protected Property RevertToOldLevel() As Boolean
                     If gAccessRights.HasAccess(RequiredAccess) = False Then
                         SyvozaMessage.Show("Droits d'accès insuffisants!", "Erreur d'accès", SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
                         If RevertToOldLevel Then gAccessRights.ChangeLevel(oldLevel)
+                        rightsChecked = False
                         Return False
                     Else
                         Return True

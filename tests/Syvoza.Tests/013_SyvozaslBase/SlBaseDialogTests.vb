@@ -24,6 +24,13 @@ Public Class SlBaseDialogTests
         End Function
     End Class
 
+    Private Class frmCaisseGestion
+        Inherits frmBaseDlg
+        Public Sub New()
+            RequiredAccess = UserAccess.GestionCaisse
+        End Sub
+    End Class
+
     <Fact>
     Public Sub DerivedScreen_OpensInTheVisualStyle_AndReopensWhereItWasClosed()
         defs.gVisualStyle = C1.Win.C1Ribbon.VisualStyle.Office2007Silver
@@ -55,6 +62,39 @@ Public Class SlBaseDialogTests
                 Assert.True(f.HasRights(UserAccess.VentesDiff))
                 Assert.False(f.HasRights(UserAccess.GestionCaisse))
             End Using
+        Finally
+            defs.gAccessRights = saved
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RefusedRights_AreAskedForAgain_WhenTheSameScreenIsOpenedOnceMore()
+        Dim saved As cAccessRightsMgr = defs.gAccessRights
+        Try
+            defs.gAccessRights = New cAccessRightsMgr
+            defs.gAccessRights.ChangePassword(AccessLevel.L3, "vendeur")
+            defs.gAccessRights.ChangeLevel("vendeur")
+            Dim prompts As New HashSet(Of Form), opened As Boolean
+            Using f As New frmCaisseGestion
+                ' The password prompt is cancelled, the "insufficient rights" box answered.
+                Using driver As New SyvozaslConnect.DialogDriver(), t As New Timer With {.Interval = 100}
+                    AddHandler t.Tick, Sub()
+                                           For Each entry In Application.OpenForms.OfType(Of slTools.frmEnterName)().Where(Function(x) x.Visible).ToArray()
+                                               prompts.Add(entry)
+                                               entry.DialogResult = DialogResult.Cancel
+                                           Next
+                                           If f.Visible Then
+                                               opened = True
+                                               f.Close()
+                                           End If
+                                       End Sub
+                    t.Start()
+                    Assert.Equal(DialogResult.Abort, f.ShowDialog())
+                    Assert.Equal(DialogResult.Abort, f.ShowDialog())
+                End Using
+            End Using
+            Assert.False(opened)
+            Assert.Equal(2, prompts.Count)
         Finally
             defs.gAccessRights = saved
         End Try
