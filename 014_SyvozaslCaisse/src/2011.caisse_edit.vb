@@ -330,7 +330,7 @@ Partial Public Class frmCaisseEdit
                CInt(gridRow(indexCols.qteStock)) <= 0 Then
                 Dim rng As CellRange = fgListArt.GetCellRange(gridRow.Index, indexCols.idArt, gridRow.Index, indexCols.qteStock)
                 rng.Style = styleNoStock
-            Else
+            ElseIf gridRow.Style IsNot styleAcompte AndAlso gridRow.Style IsNot styleCarteCadeau Then
                 gridRow.Style = styleNormal
             End If
 
