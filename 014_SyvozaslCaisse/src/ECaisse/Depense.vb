@@ -85,7 +85,7 @@ Namespace ECaisse
 							= false) Then
 					Me.SendPropertyChanging
 					Me._date = value
-					Me.SendPropertyChanged("[date]")
+					Me.SendPropertyChanged("date")
 				End If
 			End Set
 		End Property
