@@ -301,7 +301,7 @@ Public Class StatVendeur
             If ((Me._date = value) = False) Then
                 Me.SendPropertyChanging()
                 Me._date = value
-                Me.SendPropertyChanged("[date]")
+                Me.SendPropertyChanged("date")
             End If
 		End Set
 	End Property
@@ -615,7 +615,7 @@ Public Class StatVente
             If ((Me._date = value) = False) Then
                 Me.SendPropertyChanging()
                 Me._date = value
-                Me.SendPropertyChanged("[date]")
+                Me.SendPropertyChanged("date")
             End If
         End Set
     End Property
