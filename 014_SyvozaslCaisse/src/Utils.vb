@@ -165,13 +165,13 @@ Public NotInheritable Class Utils
             Dim i As Integer = 0
 
             localTVAHash = New Hashtable
-            Dim reader As New IO.StreamReader(csvFile, Text.Encoding.Default)
+            Using reader As New IO.StreamReader(csvFile, Text.Encoding.Default)
             ' The first line sets TVADivers and is also paired with the first entry of
             ' TVAList.
             rTvaDiv = reader.ReadLine
             _TVADivers = CDbl(rTvaDiv)
 
-            While Not reader.EndOfStream
+            While rTvaDiv IsNot Nothing
                 ' Line k of the file is paired with TVAList(k). A duplicate rate in TVAList
                 ' makes Add throw, which ends the read and leaves the table partly filled.
                 rTvaDbl = CDbl(Defs.caisseDataMgr.TVAList(i)("tva"))
@@ -179,7 +179,7 @@ Public NotInheritable Class Utils
                 rTvaDiv = reader.ReadLine
                 i += 1
             End While
-            reader.Close()
+            End Using
         Catch ex As Exception
             SyvozaMessage.Show(String.Format(Fichier0ErreurDeLecture1, csvFile, ex.Message), InitialisationTVALocale)
         End Try

@@ -124,6 +124,43 @@ Namespace SyvozaslCaisse
             End Using
         End Sub
 
+        <Fact>
+        Public Sub SellerOfThisStore_IsNamed_AfterTheOtherStoresListWasShown()
+            ' The local sellers: 3 of store 1, 8 of store 2.
+            Dim ds As New C1.Data.C1DataSet With {.DataLibrary = "slDataLibrary", .DataSetDef = "DSVendeursCaisse", .SchemaClassName = "Syvoza.slDataLibrary.DataClass"}
+            Dim vd As New C1.Data.C1DataView With {.DataSet = ds, .TableViewName = "VendeursCaisse"}
+            For Each v In {(3, 1, "Dupont Marie", "Marie"), (8, 2, "Martin Paul", "Paul")}
+                Dim r As C1.Data.C1DataRow = vd.AddNew()
+                r("idVendeur") = v.Item1 : r("idMag") = v.Item2 : r("nomcomplet") = v.Item3 : r("nomcourt") = v.Item4 : r.EndEdit()
+            Next
+            Syvoza.slCommun.Utils.WriteCryptedXML(ds, dataDir & "\DBVendeurs.xml")
+            Dim mgr As New cVendeurMgr
+            Assert.Equal(1, mgr.AutresVendeurs.Count)          ' the "other seller" dialog's list, left unchosen
+            Assert.Equal("Dupont Marie", mgr(3))
+            Assert.Equal("Marie", mgr.VendeurTicketName(3))
+            Assert.Equal(cVendeurMgr.typePointage.Depart, mgr.VendeurStatusPointage(3, 1))
+        End Sub
+
+        <Fact>
+        Public Sub LocalVatFile_MapsEachRateOfTheTill_TheLastOneToo()
+            ' tvaLocale.csv: one local rate a line, for the till's rates in order (5.5 %, then 20 %).
+            Dim csv As String = Application.StartupPath & "\tvaLocale.csv"
+            File.WriteAllLines(csv, {"2.1", "10"})
+            Dim tvaDivers As Double = slCaisse.Utils.TVADivers
+            Try
+                Using driver As New SyvozaslConnect.DialogDriver()
+                    slCaisse.Utils.InitLocalTVA()                       ' as the till's start does
+                    Assert.Empty(driver.Messages)
+                End Using
+                Assert.Equal(2.1, slCaisse.Utils.TVADivers)
+                Assert.Equal({2.1, 10.0}, {slCaisse.Utils.GetTVALocale(5.5), slCaisse.Utils.GetTVALocale(20.0)})
+            Finally
+                File.Delete(csv)
+                GetType(slCaisse.Utils).GetField("localTVAHash", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, Nothing)
+                GetType(slCaisse.Utils).GetField("_TVADivers", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, tvaDivers)
+            End Try
+        End Sub
+
         ' ---- Till day and footprint ----
 
         Private Shared Function NewTicket(ByVal id As Integer, ByVal opt As Integer, ParamArray lignesEtRegl() As Object) As Ticket
