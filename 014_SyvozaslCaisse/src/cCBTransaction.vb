@@ -257,7 +257,7 @@ Public Class cCBTransaction : Implements IDisposable
         Dim tlvDictionary As Dictionary(Of String, String) = New Dictionary(Of String, String) From {
             {"CZ", "0300"},
             {"CJ", "012345678901"},
-            {"CA", numCaisse.ToString("F2")},
+            {"CA", numCaisse.ToString("D2")},
             {"CE", currency},
             {"BA", "0"},
             {"CD", If(amount >= 0, "0", "1")}

@@ -161,6 +161,33 @@ Namespace SyvozaslCaisse
             End Try
         End Sub
 
+        <Fact>
+        Public Sub CardPayment_OverTcpIp_SendsTheTillNumberOnTwoDigits()
+            ' A terminal on this machine: it reads the request and accepts it.
+            Dim terminal As New System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0)
+            terminal.Start()
+            Try
+                Dim request = Threading.Tasks.Task.Run(
+                    Function()
+                        Using c = terminal.AcceptTcpClient(), s = c.GetStream()
+                            Dim buf(1023) As Byte
+                            Dim msg = Text.Encoding.ASCII.GetString(buf, 0, s.Read(buf, 0, buf.Length))
+                            Dim ack = Text.Encoding.ASCII.GetBytes("AE00210")
+                            s.Write(ack, 0, ack.Length)
+                            Return msg
+                        End Using
+                    End Function)
+                Dim opt As New cCBOptMgr With {.ModeConnexion = cCBOptMgr.ModeConnexionTPE.TcpIp, .TerminalIP = "127.0.0.1",
+                                               .TerminalPort = CType(terminal.LocalEndpoint, System.Net.IPEndPoint).Port}
+                Using cb As New cCBTransaction(opt)
+                    Assert.True(cb.SendAmount(3, 12.5))
+                End Using
+                Assert.Equal("CZ0040300CJ012012345678901CA00203CE003978BA0010CD0010CB0041250", request.Result)
+            Finally
+                terminal.Stop()
+            End Try
+        End Sub
+
         ' ---- Till day and footprint ----
 
         Private Shared Function NewTicket(ByVal id As Integer, ByVal opt As Integer, ParamArray lignesEtRegl() As Object) As Ticket
