@@ -143,7 +143,11 @@ Public Class cCaissePassageMgr
                         If fileDlg.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                         fileName = fileDlg.FileName
                     End Using
-                    jm = GetDateFromFile(fileName)
+                    Try
+                        jm = GetDateFromFile(fileName)
+                    Catch ex As Exception
+                        jm = Date.MinValue
+                    End Try
                     If jm = Date.MinValue Then Exit Sub
                 ' Tandem files come from FTP, so the user enters the date and the file name is
                 ' built from it.
@@ -179,9 +183,8 @@ Public Class cCaissePassageMgr
     End Sub
 
     Private Sub RecordFile(ByVal idCaisse As Integer, ByVal dateCaisse As Date, ByVal fileName As String)
-        ' Every stored count for this caisse is deleted before the file is read, so an import
+        ' Every stored count for this caisse is deleted once the file has been read, so an import
         ' replaces the earlier rows instead of adding to them.
-        CleanPassage(idCaisse)
         Try
             Using ps As TextFieldParser = New TextFieldParser(fileName)
                 ps.TextFieldType = FieldType.Delimited
@@ -240,6 +243,7 @@ Public Class cCaissePassageMgr
                 End If
                 tCnt += cnt
             End While
+            CleanPassage(idCaisse)
             cx.SubmitChanges()
         End Using
         RecordFileShopLine = True
@@ -259,6 +263,7 @@ Public Class cCaissePassageMgr
                     tCnt += CInt(f(3))
                 End If
             End While
+            CleanPassage(idCaisse)
             cx.SubmitChanges()
         End Using
     End Sub
@@ -288,6 +293,7 @@ Public Class cCaissePassageMgr
                     tCnt += cnt
                 End If
             End While
+            CleanPassage(idCaisse)
             cx.SubmitChanges()
         End Using
     End Sub
