@@ -119,6 +119,7 @@ Public Class cCaisseRecap
             Me.reglAvoir = lines(10)
             Me.reglAcompte = lines(12)
             Me.acompteVerse = lines(14)
+            hashCards.Clear()
             If (lines(17).Length <> 0) Then
                 ' The format is "key:value|key:value". Values stay strings until they are
                 ' converted with CDbl.
@@ -129,6 +130,7 @@ Public Class cCaisseRecap
                             cTools.SubstringAfter(cardLang, ":")
                 Next
             End If
+            hashDevises.Clear()
             If (lines(18).Length <> 0) Then
                 Dim langsDevises As String() = lines(18).Split("|"c)
                 hashDevises.Clear()
@@ -445,6 +447,7 @@ Public Class cCaisseRecap
                 Next
                 ticketPrinter.EndTicket()
             Catch ex As Exception
+                cTicketPrinter.DisplayPrinterError()
             End Try
         End Using
     End Sub

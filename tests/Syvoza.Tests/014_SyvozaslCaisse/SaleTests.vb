@@ -146,6 +146,22 @@ Namespace SyvozaslCaisse
         End Sub
 
         <Fact>
+        Public Sub PreviousDayRecap_WithoutCards_DoesNotShowTodaysCards()
+            ' The day before had no card payment: its recap.old has an empty card line.
+            slCaisse.defs.gCaisseRecap.SaveDataToFile()
+            File.Copy(dataDir & "\recap.dat", dataDir & "\recap.old", True)
+            Try
+                Using f = NewSale("2000000010018")
+                    PayAndSave(f, 17.5, 7.5)
+                End Using
+                Assert.DoesNotContain("VISA", slCaisse.defs.gCaisseRecap.GetRecap(True))
+                Assert.Contains("VISA", slCaisse.defs.gCaisseRecap.GetRecap(False))
+            Finally
+                File.Delete(dataDir & "\recap.old")
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub Assistant_ShownByThePosteOption_ItsMiscArticleAddsAPricedDiversLine_AtTheFirstLocalRate()
             slBase.defs.MyPoste.ShowAssistVente = True
             slCaisse.Utils.InitLocalTVA()                   ' as the till's start does, after its data
