@@ -11,6 +11,7 @@ Public Class cVendeurMgr
 
     Private WithEvents DSVendeursCaisse As New C1DataSet
     Private dvVendeursCaisse As New C1DataView
+    Private dvTousVendeurs As New C1DataView
     Private vdSaveFile As String = Application.StartupPath + "\Data\DBVendeurs.xml"
 
     Sub New()
@@ -23,6 +24,10 @@ Public Class cVendeurMgr
         dvVendeursCaisse.DataSet = DSVendeursCaisse
         dvVendeursCaisse.TableViewName = "VendeursCaisse"
         dvVendeursCaisse.Sort = "idvendeur"
+
+        dvTousVendeurs.DataSet = DSVendeursCaisse
+        dvTousVendeurs.TableViewName = "VendeursCaisse"
+        dvTousVendeurs.Sort = "idvendeur"
 
         If gTxMgr.isConnected Then
             DSVendeursCaisse.Fill()
@@ -58,15 +63,15 @@ Public Class cVendeurMgr
 
     Default Public ReadOnly Property VendeurName(ByVal idVendeur As Integer) As String
         Get
-            Dim v As Integer = dvVendeursCaisse.Find(idVendeur)
-            Return CStr(dvVendeursCaisse(v)("nomcomplet"))
+            Dim v As Integer = dvTousVendeurs.Find(idVendeur)
+            Return CStr(dvTousVendeurs(v)("nomcomplet"))
         End Get
     End Property
 
     Public ReadOnly Property VendeurTicketName(ByVal idVendeur As Integer) As String
         Get
-            Dim v As Integer = dvVendeursCaisse.Find(idVendeur)
-            Return CStr(dvVendeursCaisse(v)("nomcourt"))
+            Dim v As Integer = dvTousVendeurs.Find(idVendeur)
+            Return CStr(dvTousVendeurs(v)("nomcourt"))
         End Get
     End Property
 
@@ -84,13 +89,13 @@ Public Class cVendeurMgr
 
     Public ReadOnly Property VendeurStatusPointage(ByVal idVendeur As Integer, ByVal idMag As Integer) As typePointage
         Get
-            Dim i As Integer = dvVendeursCaisse.Find(idVendeur)
-            If dvVendeursCaisse(i)("evtType") Is DBNull.Value Then
+            Dim i As Integer = dvTousVendeurs.Find(idVendeur)
+            If dvTousVendeurs(i)("evtType") Is DBNull.Value Then
                 Return typePointage.Depart
             End If
-            If CInt(dvVendeursCaisse(i)("lastEvtMag")) = idMag Then
-                If CInt(dvVendeursCaisse(i)("evtType")) = typePointage.Arrivee Then
-                    If (dvVendeursCaisse(i)("lastEvtDate") Is DBNull.Value) OrElse (CDate(dvVendeursCaisse(i)("lastEvtDate")).ToShortDateString <> Now.ToShortDateString) Then
+            If CInt(dvTousVendeurs(i)("lastEvtMag")) = idMag Then
+                If CInt(dvTousVendeurs(i)("evtType")) = typePointage.Arrivee Then
+                    If (dvTousVendeurs(i)("lastEvtDate") Is DBNull.Value) OrElse (CDate(dvTousVendeurs(i)("lastEvtDate")).ToShortDateString <> Now.ToShortDateString) Then
                         Return typePointage.Depart
                     End If
                     Return typePointage.Arrivee
@@ -215,7 +220,13 @@ Public Class cVendeurMgr
         If My.Computer.FileSystem.FileExists(pointageFileName) Then
             slBase.Utils.DecryptFile(pointageFileName)
             Dim reader As New StreamReader(pointageFileName, System.Text.Encoding.Default)
-            gTxMgr.StartTransaction()
+            Try
+                gTxMgr.StartTransaction()
+            Catch
+                reader.Close()
+                slBase.Utils.EncryptFile(pointageFileName)
+                Throw
+            End Try
             Dim ligne As String
             Using exe As New cProcExec("AddPointage")
                 exe.AddParam("idVendeur", 0)
