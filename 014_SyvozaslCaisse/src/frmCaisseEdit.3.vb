@@ -25,6 +25,7 @@ Partial Public Class frmCaisseEdit
                 cs = (From c In db.Caisses
                       Join t In db.Tickets On c.id Equals t.idCaisse
                       Where c.idMag = csInfo.idMag And c.date > csInfo.dateCaisse
+                      Order By c.date
                       Select c).FirstOrDefault
             Else
                 ' With no loaded session, the shop comes from the selector and the start date from
@@ -32,6 +33,7 @@ Partial Public Class frmCaisseEdit
                 cs = (From c In db.Caisses
                       Join t In db.Tickets On c.id Equals t.idCaisse
                       Where c.idMag = gMagSelector.SelectedElemId And c.date > CDate(dtpDate.Value)
+                      Order By c.date
                       Select c).FirstOrDefault
             End If
 
