@@ -174,6 +174,7 @@ Partial Public Class frmCaisseEdit
         lblReglAvoir.Value = 0
         lblReglAcompte.Value = 0
         lblReglCarteCadeau.Value = 0
+        tTip.SetToolTip(lblReglCarteCadeau, "")
 
         Dim reglement As cCaisseInfo.reglement
         Dim estDifferent As Boolean
