@@ -486,9 +486,9 @@ Partial Public Class frmCaisseEdit
             End If
 
 
-        Catch ex As Exception
-            ' Every exception in this block ends here, including the one rethrown by the inner
-            ' catch, and is shown as an invalid code format message.
+        Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            ' Conversion errors on the code end here and are shown as an invalid code format
+            ' message. Other exceptions reach the caller.
             SyvozaMessage.Show(My.Resources.FormatDeCodeInvalide, My.Resources.Erreur)
         End Try
 
