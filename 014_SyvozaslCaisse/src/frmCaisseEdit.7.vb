@@ -64,9 +64,9 @@ Partial Public Class frmCaisseEdit
                 ' Column 2 holds the amount, column 3 a label or number, and column 1 a card type
                 ' or currency.
                 For i = cr.TopRow + 1 To cr.BottomRow
-                    ' CInt rounds to the nearest integer with banker's rounding, so an amount of
-                    ' 0.4 or 0.5 gives 0 and its row is neither printed nor totalled.
-                    If CInt(fgPaiements(i, 2)) > 0 Then bShow = True
+                    ' The amount is compared as a Double, so any positive amount, however small,
+                    ' is printed and totalled.
+                    If CDbl(fgPaiements(i, 2)) > 0 Then bShow = True
                 Next
                 If bShow Then
                     ' Print the title
@@ -76,7 +76,7 @@ Partial Public Class frmCaisseEdit
                         Case "Ca" : tp.PrintLn(My.Resources.ListeDesCartesCadeauUtilisées, TicketLineMode.UnderlineText)
                     End Select
                     For i = cr.TopRow + 1 To cr.BottomRow
-                        If CInt(fgPaiements(i, 2)) > 0 Then
+                        If CDbl(fgPaiements(i, 2)) > 0 Then
                             tp.PrintLn(String.Format(lineFormatRegl1, _
                             fgPaiements(i, 3), fgPaiements(i, 2)))
                             dTotal += CDbl(fgPaiements(i, 2))
