@@ -1352,7 +1352,7 @@ Partial Class frmCaisseEdit
         'tlpnlRecap
         '
         resources.ApplyResources(Me.tlpnlRecap, "tlpnlRecap")
-        Me.tlpnlRecap.Controls.Add(Me.lblFondCaisseVeille, 0, 4)
+        Me.tlpnlRecap.Controls.Add(Me.lblFondCaisseVeille, 1, 4)
         Me.tlpnlRecap.Controls.Add(Me.lblTFondCaisseVeille, 0, 4)
         Me.tlpnlRecap.Controls.Add(Me.lblAvoirJour, 3, 2)
         Me.tlpnlRecap.Controls.Add(Me.Label7T, 2, 1)
