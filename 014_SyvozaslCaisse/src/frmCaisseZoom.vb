@@ -82,9 +82,9 @@ Public Class frmCaisseZoom
         MyBase.PrepareGrid()
         ' 26 rows are the two header rows plus rows 2 to 25, one per hour from 0 to 23.
         fgResult.Rows.Count = 26
-        For rowIdx As Integer = 2 To 24
+        For rowIdx As Integer = 2 To 25
             ' The date only serves to format the hour range; row 10 reads "08:00 -> 09:00".
-            fgResult(rowIdx, coldef.heure) = New Date(2000, 1, 1, rowIdx - 2, 0, 0).ToString("HH:mm") & " -> " & New Date(2000, 1, 1, rowIdx - 1, 0, 0).ToString("HH:mm")
+            fgResult(rowIdx, coldef.heure) = New Date(2000, 1, 1, rowIdx - 2, 0, 0).ToString("HH:mm") & " -> " & New Date(2000, 1, 1, 0, 0, 0).AddHours(rowIdx - 1).ToString("HH:mm")
             fgResult(rowIdx, coldef.ca) = 0
             fgResult(rowIdx, coldef.cumulCA) = 0
             fgResult(rowIdx, coldef.cumulCALastYear) = 0
@@ -93,7 +93,7 @@ Public Class frmCaisseZoom
             fgResult(rowIdx, coldef.nbrVt) = 0
             fgResult(rowIdx, coldef.ratioPassages) = 0
         Next
-        fgResult(25, coldef.heure) = "00:00"
+        fgResult(25, coldef.heure) = "23:00 -> 00:00"
 
         With fgResult.Rows(0)
             .AllowMerging = True
