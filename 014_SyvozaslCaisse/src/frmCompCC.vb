@@ -104,7 +104,7 @@ Public Class frmCompCC
                                        My.Resources.TxtReglement,
                                        slTools.SyvozaMessageBoxButtons.Ok,
                                        MessageBoxIcon.Exclamation)
-            Me.tbCCMontant.Value = Me.Montant
+            Me.tbCCMontant.Value = _montantInitial
             Me.tbCCMontant.Select()
             ' Setting None matters because btOK's own DialogResult is OK; without it the click
             ' would still close the dialog after the warning.
