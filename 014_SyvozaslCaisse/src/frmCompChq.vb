@@ -192,24 +192,24 @@ Public Class frmCompChq
                 dtp3.Enabled = True
                 tbEch2.Enabled = True
                 ' Pre-fills the line with whatever is not yet allocated by the other amounts.
-                tbEch2.Value = CStr(_montantInitial - GetTotal())
+                tbEch2.Value = CStr(_montantInitial - GetTotal() + CDbl(tbEch2.Value))
                 tbEch2.Select()
                 e.Handled = True
             ElseIf Me.ActiveControl Is dtp3 Then
                 dtp4.Enabled = True
                 tbEch3.Enabled = True
-                tbEch3.Value = CStr(_montantInitial - GetTotal())
+                tbEch3.Value = CStr(_montantInitial - GetTotal() + CDbl(tbEch3.Value))
                 tbEch3.Select()
                 e.Handled = True
             ElseIf Me.ActiveControl Is dtp4 Then
                 dtp5.Enabled = True
                 tbEch4.Enabled = True
-                tbEch4.Value = CStr(_montantInitial - GetTotal())
+                tbEch4.Value = CStr(_montantInitial - GetTotal() + CDbl(tbEch4.Value))
                 tbEch4.Select()
                 e.Handled = True
             ElseIf Me.ActiveControl Is dtp5 Then
                 tbEch5.Enabled = True
-                tbEch5.Value = CStr(_montantInitial - GetTotal())
+                tbEch5.Value = CStr(_montantInitial - GetTotal() + CDbl(tbEch5.Value))
                 tbEch5.Select()
                 e.Handled = True
             ElseIf Me.ActiveControl Is tbEch1 Then

@@ -150,6 +150,58 @@ Namespace SyvozaslCaisse
             End Try
         End Sub
 
+        ' A key as the form sees it first (KeyPreview), typed in the control c.
+        Private Shared Sub Press(ByVal f As Form, ByVal c As Control, ByVal e As EventArgs)
+            f.ActiveControl = c
+            Dim handler As String = If(TypeOf e Is KeyPressEventArgs, "OnKeyPress", "OnKeyDown")
+            GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {e})
+        End Sub
+
+        <Fact>
+        Public Sub Cash_EnterInTheCashFieldRefusesAnAmountAboveWhatIsDue()
+            ' 50 due; the cashier types 80 paid, 100 handed over, Enter in the cash field.
+            Using dlg As New frmCompEsp
+                Dim open As Boolean
+                Using driver As New DialogDriver(
+                        Sub()
+                            dlg.tbEspMontant.Value = 80.0
+                            dlg.tbEspEncaisse.Value = 100.0
+                            Press(dlg, dlg.tbEspEncaisse, New KeyEventArgs(Keys.Return))
+                        End Sub,
+                        Sub()
+                            open = dlg.Visible
+                            dlg.tbEspMontant.Value = 50.0
+                            Press(dlg, dlg.tbEspEncaisse, New KeyEventArgs(Keys.Return))
+                        End Sub)
+                    Assert.Equal(DialogResult.OK, dlg.ShowDialog(50.0))
+                    Assert.True(open)
+                    Assert.Equal(1, driver.Messages.Count)
+                End Using
+                Assert.Equal(50.0, dlg.Montant)
+                Assert.Equal(100.0, dlg.Encaisse)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub Cheques_EnterOnTheDateOfASplitLine_KeepsThatLinesAmount()
+            ' 100 split in three cheques of 34, 33 and 33; Enter on the second cheque's date.
+            Using dlg As New frmCompChq
+                Dim second As Double = -1
+                Using driver As New DialogDriver(
+                        Sub()
+                            dlg.tbEch1.Value = 34
+                            dlg.tbEch2.Enabled = True : dlg.tbEch2.Value = 33
+                            dlg.tbEch3.Enabled = True : dlg.tbEch3.Value = 33
+                            Press(dlg, dlg.dtp2, New KeyPressEventArgs(ChrW(13)))
+                            second = CDbl(dlg.tbEch2.Value)
+                            dlg.DialogResult = DialogResult.Cancel
+                        End Sub)
+                    dlg.ShowDialog(100.0)
+                End Using
+                Assert.Equal(33.0, second)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
