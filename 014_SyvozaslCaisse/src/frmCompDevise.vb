@@ -96,6 +96,8 @@ Public Class frmCompDevise
         Me.neTotD.Value = slCommun.CV.CMoney(CDbl(Me.neTotE.Value) / CDbl(Me.lblTaux.Value))
         Me.neVerseD.Value = 0.0#
         Me.neVerseE.Value = 0.0#
+        Me._renduDevise = 0
+        Me._renduEuro = 0
     End Sub
 
     Private Sub ValidateForm()
@@ -126,7 +128,7 @@ Public Class frmCompDevise
 
     Private Sub fgDevise_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles fgDevise.SelChange
         If Not initializing Then
-            If Me.fgDevise.MouseRow >= 0 Then
+            If Me.fgDevise.Row >= 0 Then
                 Me.DeviseChanged()
             End If
         End If
@@ -148,6 +150,7 @@ Public Class frmCompDevise
                 e.Handled = True
             ElseIf Me.ActiveControl Is Me.neVerseE Then
                 Me.neVerseE.ValidateText()
+                Me.neVerseE_Validated(Me.neVerseE, System.EventArgs.Empty)
                 If Me.neVerseE.Value <> 0 Then Me.ValidateForm()
                 e.Handled = True
             End If

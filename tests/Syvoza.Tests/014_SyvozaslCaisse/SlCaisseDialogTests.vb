@@ -202,6 +202,51 @@ Namespace SyvozaslCaisse
             End Using
         End Sub
 
+        <Fact>
+        Public Sub Currency_EnterInTheEuroField_OffersTheChangeOfThatPayment()
+            Dim file As String = Application.StartupPath & "\Data\DBMiscData.xml"
+            Directory.CreateDirectory(Application.StartupPath & "\Data")
+            Try
+                Using ds As New C1.Data.C1DataSet With {.DataLibrary = "slDataLibrary", .DataSetDef = "DSCaisseOptions", .SchemaClassName = "Syvoza.slDataLibrary.DataClass"}
+                    Using dv As New C1.Data.C1DataView With {.DataSet = ds, .TableViewName = "Devises"}
+                        Dim r As C1.Data.C1DataRow = dv.AddNew()
+                        r("id") = 1 : r("nom") = "Dollar" : r("taux") = 1.25 : r.EndEdit()
+                    End Using
+                    Syvoza.slCommun.Utils.WriteCryptedXML(ds, file)
+                End Using
+                slBase.defs.MyPoste = New Poste
+                Syvoza.slCommun.defs.gGlobalOptions = New Syvoza.slCommun.cGlobalOptions
+                Syvoza.slCaisse.defs.caisseDataMgr = New cCaisseDataMgr(0)
+
+                ' 100 euros due (80 dollars); the cashier types 125 euros and presses Enter.
+                Using dlg As New frmCompDevise
+                    Dim change As Object = Nothing
+                    Using prompt As New Timer With {.Interval = 50}
+                        AddHandler prompt.Tick,
+                            Sub()
+                                For Each f In Application.OpenForms.OfType(Of frmCompDeviseRendu)().Where(Function(x) x.Visible).ToArray()
+                                    change = f.neRendreE.Value
+                                    f.DialogResult = DialogResult.OK
+                                Next
+                            End Sub
+                        prompt.Start()
+                        Using driver As New DialogDriver(
+                                Sub()
+                                    dlg.neVerseE.Value = 125.0
+                                    Press(dlg, dlg.neVerseE, New KeyPressEventArgs(ChrW(13)))
+                                End Sub)
+                            Assert.Equal(DialogResult.OK, dlg.ShowDialog(100.0, False))
+                        End Using
+                    End Using
+                    Assert.Equal(25.0, CDbl(change))
+                    Assert.Equal(25.0, dlg.RenduEuro(False))
+                    Assert.Equal(100.0, dlg.VerseDevise)
+                End Using
+            Finally
+                System.IO.File.Delete(file)
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
