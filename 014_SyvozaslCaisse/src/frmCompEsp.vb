@@ -63,8 +63,18 @@ Public Class frmCompEsp
                 tbEspEncaisse.ValidateText()
 
                 If tbEspEncaisse.Value <> 0 Then
-                    ' Cash must cover the amount; paying 50 with 40 handed over is refused.
-                    If tbEspMontant.Value > tbEspEncaisse.Value Then
+                    If tbEspMontant.Value = 0 Then
+                        SyvozaMessage.Show(My.Resources.TxtVousDevezEntrerDesMontantsValides, My.Resources.TxtReglement, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Warning)
+
+                        tbEspMontant.Select()
+                        tbEspMontant.SelectAll()
+                    ElseIf tbEspMontant.Value > _montantInit Then
+                        SyvozaMessage.Show(My.Resources.TxtLeMontantNePeutEtreSuperieurAuMontantRestant, My.Resources.TxtReglement, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Warning)
+
+                        tbEspMontant.Select()
+                        tbEspMontant.SelectAll()
+                        ' Cash must cover the amount; paying 50 with 40 handed over is refused.
+                    ElseIf tbEspMontant.Value > tbEspEncaisse.Value Then
                         SyvozaMessage.Show(My.Resources.TxtLeMontantEncaisseNePeutEtreSuperieurAuMontantPaye, My.Resources.TxtReglement, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Warning)
 
                         tbEspEncaisse.SelectAll()

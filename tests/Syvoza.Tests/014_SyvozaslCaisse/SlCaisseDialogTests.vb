@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports Syvoza.slBase
 Imports Syvoza
