@@ -79,7 +79,13 @@ Public Class frmDepense
         slBase.Utils.DecryptFile(fileName)
         sr = New StreamReader(fileName, System.Text.Encoding.Default)
 
-        gTxMgr.StartTransaction()
+        Try
+            gTxMgr.StartTransaction()
+        Catch
+            sr.Close()
+            slBase.Utils.EncryptFile(fileName)
+            Throw
+        End Try
 
         ' Parameters are declared with the same names and order as in ValidateForm, so each
         ' written line can be read back into them.
