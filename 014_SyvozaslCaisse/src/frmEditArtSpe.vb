@@ -92,7 +92,7 @@ Public Class frmEditArtSpe
         If Me.chkImpressionTicketEnFinDeVente.Checked Then
             options = options Or 1
         End If
-        If Me.chkGestionDuCompteCarteCadeau.Checked Then
+        If Me.chkGestionDuCompteCarteCadeau.Checked AndAlso Me.rbCarteCadeau.Checked Then
             options = options Or 2
         End If
         If Me.chkAutoCloseService.Checked Then
