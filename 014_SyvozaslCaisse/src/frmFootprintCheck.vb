@@ -156,7 +156,7 @@ Public Class frmFootprintCheck
 #Region "Forms Events"
 
    Private Sub btComputeTicket_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btComputeTicket.Click
-      Dim frm As New slTools.frmStatus With {.DisplayImage = frmStatus.StatusImageEnum.classique_loader, .Message = My.Resources.OpérationEnCours, .AllowClose = False}
+      Using frm As New slTools.frmStatus With {.DisplayImage = frmStatus.StatusImageEnum.classique_loader, .Message = My.Resources.OpérationEnCours, .AllowClose = False}
       frm.Show()
 
       Using DBCaisse As New dcCaisseDataContext(slConnect.defs.gDBConfigMgr.cxString)
@@ -180,10 +180,11 @@ Public Class frmFootprintCheck
       End Using
 
       frm.Hide()
+      End Using
    End Sub
 
    Private Sub btComputeCaisse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btComputeCaisse.Click
-      Dim frm As New slTools.frmStatus With {.DisplayImage = frmStatus.StatusImageEnum.classique_loader, .Message = My.Resources.OpérationEnCours, .AllowClose = False}
+      Using frm As New slTools.frmStatus With {.DisplayImage = frmStatus.StatusImageEnum.classique_loader, .Message = My.Resources.OpérationEnCours, .AllowClose = False}
       frm.Show()
 
       Using DBCaisse As New dcCaisseDataContext(slConnect.defs.gDBConfigMgr.cxString)
@@ -205,6 +206,7 @@ Public Class frmFootprintCheck
          DBCaisse.SubmitChanges()
       End Using
       frm.Hide()
+      End Using
    End Sub
 
 #End Region
