@@ -137,10 +137,12 @@ Public Class frmPrepareCloture
     End Sub
 
     Private Sub fgDevises_AfterEdit(ByVal sender As System.Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgDevises.AfterEdit
+        fgDevises.Subtotal(AggregateEnum.Clear)
         fgDevises.Subtotal(AggregateEnum.Sum, -1, -1, 1, "Total")
     End Sub
 
     Private Sub fgCB_AfterEdit(ByVal sender As System.Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgCB.AfterEdit
+        fgCB.Subtotal(AggregateEnum.Clear)
         fgCB.Subtotal(AggregateEnum.Sum, -1, -1, 1, "Total")
 
     End Sub
