@@ -105,10 +105,10 @@ Partial Public Class frmSelVendeurAutre
         If Not ValidateDialog() Then
             Exit Sub
         End If
-        ' When OK is hidden (transfer mode), this transfers and closes with OK, not Yes, and adds
-        ' no check-in.
+        ' When OK is hidden (transfer mode), this transfers like the transfer button and closes
+        ' with OK, not Yes.
         If Not btOK.Visible Then
-            Defs.gVendeurMgr.Transfer(_selectedId)
+            btTransfer_Click(sender, e)
         End If
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
@@ -121,7 +121,7 @@ Partial Public Class frmSelVendeurAutre
             Exit Sub
         End If
         If Not btOK.Visible Then
-            Defs.gVendeurMgr.Transfer(_selectedId)
+            btTransfer_Click(sender, e)
         End If
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
