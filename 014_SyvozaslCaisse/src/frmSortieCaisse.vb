@@ -131,6 +131,7 @@ Public Class frmSortieCaisse
                     del.ChangeParamValue("id", CInt(rSup.Item(coldef.id)))
                     del.Exec()
                 Catch ex As Exception
+                    SyvozaMessage.Show(ex.Message, Me.Text, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
             Next
             ' The search runs again only after a confirmed delete. The command is disposed either
