@@ -13,7 +13,7 @@ Public Class frmVendeurBarCode
             Using qrCodeData As QRCodeData = qrGenerator.CreateQrCode(txt, eccLevel, False, False)
                 Using qrcode As New QRCode(qrCodeData)
                     ' 20 pixels per module.
-                    Me.pictureBoxQRCode.BackgroundImage = qrcode.GetGraphic(20)
+                    Me.pictureBoxQRCode.Image = qrcode.GetGraphic(20)
                     Me.pictureBoxQRCode.Size = New System.Drawing.Size(Me.pictureBoxQRCode.Width, Me.pictureBoxQRCode.Height)
                     Me.pictureBoxQRCode.SizeMode = PictureBoxSizeMode.CenterImage
                     ' The last SizeMode set applies, so the bitmap is scaled to the box's size.
