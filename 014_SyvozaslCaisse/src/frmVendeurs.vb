@@ -4,6 +4,7 @@ Imports Syvoza.slTools
 Public Class frmVendeurs
     Private Const defaultSort As String = "nom, prenom"
     Private defaultRowFilter As String
+    Private pendingGuidDeletes As New System.Collections.Generic.List(Of String)
 
     Public Sub New()
 
@@ -101,13 +102,15 @@ Public Class frmVendeurs
             dvVendeurs.Sort = defaultSort
 
             If Not uniqueId Is DBNull.Value Then
-                cSyvozaConnector.DeleteVendeurGuid(CStr(uniqueId))
+                pendingGuidDeletes.Add(CStr(uniqueId))
             End If
         End If
     End Sub
 
     Private Sub btActivate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btActivate.Click
         Dim vdId = CInt(lstVendeurs.SelectedValue)
+
+        If vdId = 0 Then Beep() : Exit Sub
 
         dvVendeurs.Sort = "id"
         dvVendeurs(dvVendeurs.Find(vdId))("actif") = True
@@ -119,6 +122,10 @@ Public Class frmVendeurs
             If DSVendeurs.HasChanges Then
                 ' Sellers are reloaded after saving so gVendeurMgr reflects the stored rows.
                 DSVendeurs.Update()
+                For Each guid As String In pendingGuidDeletes
+                    cSyvozaConnector.DeleteVendeurGuid(guid)
+                Next
+                pendingGuidDeletes.Clear()
                 gVendeurMgr.RefreshDataFromDB()
             End If
 
@@ -127,6 +134,9 @@ Public Class frmVendeurs
             ' another shop.
             If cTools.ExceptionContains(ex, "IX_Vendeur") Then
                 SyvozaMessage.Show(My.Resources.TxtUnDesVendeursQueVousAvezAjouteExisteDejaDansUnAutre, My.Resources.TitleGestionDesVendeurs)
+            Else
+                SyvozaMessage.Show(ex.Message, My.Resources.TitleGestionDesVendeurs)
+                Me.DialogResult = Windows.Forms.DialogResult.None
             End If
         End Try
     End Sub
