@@ -433,9 +433,9 @@ Partial Public Class frmVente
                                     AjoutLigne(i)
                                     fgTicket(i, 6) = 1
                                 Else
-                                    ' This assumes a cell editor is open when the quantity check
-                                    ' fails.
-                                    CType(fgTicket.Editor, TextBox).SelectAll()
+                                    ' The editor text is selected only when a cell editor is open
+                                    ' when the quantity check fails.
+                                    If fgTicket.Editor IsNot Nothing Then CType(fgTicket.Editor, TextBox).SelectAll()
                                 End If
                             End If
                         Catch ex As Exception
