@@ -28,6 +28,7 @@ Public Class frmVenteSortieTicket
                 Selection = SortieTicketMode.MailAndPrinter
                 DialogResult = System.Windows.Forms.DialogResult.OK
         End Select
+        Return code = Keys.F2 OrElse code = Keys.F3 OrElse code = Keys.F4
     End Function
 
     Private Sub frmVenteSortieTicket_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
