@@ -26,6 +26,12 @@ Public Class ucVenteAssist
                 Me.Width = _buttonWidth
             End If
         End Sub
+
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            Dim f = If(disposing AndAlso Type = TypeButton.Back, Me.Font, Nothing)
+            MyBase.Dispose(disposing)
+            If f IsNot Nothing Then f.Dispose()
+        End Sub
     End Class
 
     Private Enum TypeButton
@@ -58,8 +64,16 @@ Public Class ucVenteAssist
         DisplayCategList()
     End Sub
 
+    Private Sub ClearPanel()
+        For i = flPanel.Controls.Count - 1 To 0 Step -1
+            Dim ctl = flPanel.Controls(i)
+            ttip.SetToolTip(ctl, Nothing)
+            ctl.Dispose()
+        Next
+    End Sub
+
     Private Sub DisplayCategList()
-        flPanel.Controls.Clear()
+        ClearPanel()
 
         For Each keyValue In gVenteAssistDataMgr.categList
             AddButton(keyValue.Value, TypeButton.Categ, keyValue.Key)
@@ -78,7 +92,7 @@ Public Class ucVenteAssist
     End Sub
 
     Private Sub DisplayCurrentScatList()
-        flPanel.Controls.Clear()
+        ClearPanel()
         AddPreviousButton(True)
 
         Dim articlesInSCat = -1
@@ -100,7 +114,7 @@ Public Class ucVenteAssist
 
     Private Sub DisplayArtList(idScat As Integer, clear As Boolean)
         If clear Then
-            flPanel.Controls.Clear()
+            ClearPanel()
             AddPreviousButton(False)
         End If
 
