@@ -145,6 +145,7 @@ Public Class frmDetailBCIG
         DSRechBCInterne.Fill()
 
         If dvCom.Count = 0 Then
+            EndDatabaseSearch()
             Return 0
         End If
 
