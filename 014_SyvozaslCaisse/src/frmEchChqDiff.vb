@@ -32,6 +32,7 @@ Public Class frmEchChqDiff
         DSConsultChequeDiff.Fill()
 
         If dvChequeDiff.Count = 0 Then
+            EndDatabaseSearch()
             Return 0
         Else
             EndDatabaseSearch()
