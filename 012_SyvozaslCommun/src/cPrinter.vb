@@ -116,8 +116,9 @@ Public Class cPrinter
         Using mail As New Net.Mail.MailMessage(slBase.defs.MyPoste.MailSender, destination, subject, message)
             mail.IsBodyHtml = True
             mail.Attachments.Add(New Net.Mail.Attachment(fileName))
-            Dim smtp As New Net.Mail.SmtpClient(slBase.defs.MyPoste.SMTPServer)
-            smtp.Send(mail)
+            Using smtp As New Net.Mail.SmtpClient(slBase.defs.MyPoste.SMTPServer)
+                smtp.Send(mail)
+            End Using
         End Using
         IO.File.Delete(fileName)
     End Sub
