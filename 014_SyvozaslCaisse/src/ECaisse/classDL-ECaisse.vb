@@ -64,7 +64,7 @@ Namespace ECaisse
                 If _date <> value Then
                     SendPropertyChanging()
                     _date = value
-                    SendPropertyChanged("[date]")
+                    SendPropertyChanged("date")
                 End If
             End Set
         End Property
