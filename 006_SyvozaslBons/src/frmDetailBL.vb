@@ -311,6 +311,7 @@ Partial Public Class frmDetailBL
       ' Rows are skipped if they are group nodes, if they or their parent (when colours are
       ' hidden) have a grayed check in column 2, if they have a zero sale price, or if they have a
       ' zero purchase price.
+      Try
       For i As Integer = Me.firstDataRow To Me.lastDataRow
         If Not Me.fgResult.Rows.Item(i).IsNode Then
           If Me.chkShowCoul.Checked AndAlso Me.fgResult.GetCellCheck(i, 2) = CheckEnum.TSGrayed Then
@@ -333,11 +334,13 @@ Partial Public Class frmDetailBL
         End If
       Next
 
+      Finally
       cpePA.Dispose()
       cpePA = Nothing
 
       cpePV.Dispose()
       cpePV = Nothing
+      End Try
     End If
   End Sub
 
