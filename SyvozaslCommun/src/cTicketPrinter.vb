@@ -125,7 +125,7 @@ Public Class cTicketPrinter
     Public ReadOnly Property IsOpen() As Boolean
         Get
             If moRS232 Is Nothing Then
-                Return True
+                Return printOutputFile IsNot Nothing
             End If
             Return moRS232.IsOpen
         End Get
@@ -219,6 +219,8 @@ Public Class cTicketPrinter
 
                 End Try
             End If
+            ' fichier envoye: vide, pour que l'envoi suivant ne porte que ses propres donnees
+            If Not gTicketOptMgr.PortName.ToUpper().StartsWith("SCR") Then My.Computer.FileSystem.WriteAllBytes(printOutputFile, New Byte() {}, False)
         End If
 
         tr.TraceFunctionExit()
@@ -269,6 +271,7 @@ Public Class cTicketPrinter
 
                 End Try
             End If
+            If Not gTicketOptMgr.PortName.ToUpper().StartsWith("SCR") Then My.Computer.FileSystem.WriteAllBytes(printOutputFile, New Byte() {}, False)
         End If
 
         tr.TraceFunctionExit()
