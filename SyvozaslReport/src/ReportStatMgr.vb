@@ -264,6 +264,10 @@ Public Class cStatBoutique : Inherits cBaseStatReport
     Public Sub New()
         MyBase.New("R_RepartStatBoutique", MyPoste.PosteId)
     End Sub
+
+    Protected Overrides Sub AddExtendedParam()
+        pr.AddParam("idPoste", extParam)
+    End Sub
 End Class
 
 'Description de la classe permettant de récupérer les informations de statistique

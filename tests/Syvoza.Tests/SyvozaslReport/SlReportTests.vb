@@ -12,6 +12,9 @@ Namespace Report001
 
         Private Class Poste
             Inherits SB.cBasePoste
+            Public Sub New(Optional ByVal id As Integer = 0)
+                PosteId = id
+            End Sub
         End Class
 
         ' The report prepared as ShowDialog does it, with the procedure's rows given here.
@@ -137,6 +140,19 @@ Namespace Report001
                     Assert.Contains("Les bornes doivent être des nombres entiers", d.Messages.Single())
                 End Using
             End Using
+        End Sub
+
+        <Fact>
+        Public Sub ShopStats_AreAskedForTheTillsPoste()
+            SB.defs.MyPoste = New Poste(7)
+            Dim txMgr As New Syvoza.slConnect.TransactionMgr()
+            Dim rep As New cStatBoutique
+            Using fg As New C1.Win.C1FlexGrid.C1FlexGrid, range As New SC.ucDateRange
+                ' No database here: the call fails once its parameters are set.
+                Assert.ThrowsAny(Of Exception)(Function() rep.FillGrid(fg, range, SC.defs.TypeStatEnum.STAT_VENTE, False, False))
+            End Using
+            Dim pr = CType(GetType(cBaseStatReport).GetField("pr", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(rep), Syvoza.slConnect.cProcExec)
+            Assert.Equal(7, pr.IntParamValue("idPoste"))
         End Sub
     End Class
 
