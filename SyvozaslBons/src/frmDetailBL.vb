@@ -29,10 +29,11 @@ Partial Public Class frmDetailBL
   Protected Overrides Sub InitializeDialog()
     Me.tr.TraceFunctionEntry(False)
     Me.tr.TraceVar("TypeBon", CInt(Me.dvBon.Item(0)("type")), TraceLevel.Verbose)
-    Me.tbRemise.Value = CDbl(Me.dvBon.Item(0)("remise"))
+    ' A missing discount is taken as 0, as in RefreshPrintModeBoundControls.
+    Me.tbRemise.Value = If(Me.dvBon.Item(0)("remise") Is DBNull.Value, 0, CDbl(Me.dvBon.Item(0)("remise")))
     ' Discount percent turned into a price multiplier, e.g. a 12.5 % discount gives 1 - 12.5 / 100
     ' = 0.875.
-    Me.coefRemiseMarge = 1 - CDbl(Me.dvBon.Item(0)("remise")) / 100
+    Me.coefRemiseMarge = 1 - If(Me.dvBon.Item(0)("remise") Is DBNull.Value, 0, CDbl(Me.dvBon.Item(0)("remise"))) / 100
     Me.lblGainGlobal.Visible = False
     Me.lblMargeGlobale.Visible = False
     Me.lblTGainGlobal.Visible = False
@@ -109,7 +110,7 @@ Partial Public Class frmDetailBL
       ' The supplier's discount is passed as a fraction, e.g. 10 becomes 0.1; the label is shown
       ' only when the note's discount differs from it.
       Me.lblRemiseFourn.Text = String.Format(Me.lblRemiseFourn.Text, destInfo.remise / 100.0)
-      If CDbl(Me.dvBon.Item(0)("remise")) <> destInfo.remise Then
+      If If(Me.dvBon.Item(0)("remise") Is DBNull.Value, 0, CDbl(Me.dvBon.Item(0)("remise"))) <> destInfo.remise Then
         Me.lblRemiseFourn.Visible = True
       End If
     End If

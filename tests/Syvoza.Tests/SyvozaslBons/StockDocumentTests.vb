@@ -97,11 +97,11 @@ Namespace SyvozaslBons
 
         ''' <summary>A detail screen over one stored note of the given type, as ShowDialog reads it
         ''' from the database: its required right and its initialisation, up to the lines' fill.</summary>
-        Private Shared Function OpenStoredNote(f As frmDetailBon, type As Integer) As TypeBon
+        Private Shared Function OpenStoredNote(f As frmDetailBon, type As Integer, Optional remise As Object = 0) As TypeBon
             Dim dvBon = CType([Get](f, "dvBon"), C1.Data.C1DataView)
             Dim row = dvBon.AddNew()
             row("id") = 1 : row("type") = type : row("idMag") = 2 : row("idFourn") = 3 : row("numero") = "12"
-            row("dateLivr") = Now.Date : row("remise") = 0 : row("pointe") = 0 : row("comRetro") = 1
+            row("dateLivr") = Now.Date : row("remise") = remise : row("pointe") = 0 : row("comRetro") = 1
             row.EndEdit()
             Invoke(f, "GetRequiredAccess", dvBon(0))
             ReachesDatabase(Sub() Invoke(f, "InitializeDialog"))
@@ -210,6 +210,15 @@ Namespace SyvozaslBons
             Using f As New frmDetailBL
                 Assert.Equal(TypeBon.LivraisonDeCommande, OpenStoredNote(f, 10))
                 Assert.Equal(CInt(TypeBonLivraison.Livraison), CInt(CType([Get](f, "dvBon"), C1.Data.C1DataView)(0)("type")))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub SupplierNoteDetail_OpensANoteWithoutDiscountAsNoDiscount()
+            Using f As New frmDetailBL
+                Assert.Equal(TypeBon.Livraison, OpenStoredNote(f, TypeBonLivraison.FournisseurClient, DBNull.Value))
+                Assert.Equal(0.0, CDbl(CType([Get](f, "tbRemise"), C1.Win.C1Input.C1NumericEdit).Value))
+                Assert.Equal(1.0, CDbl([Get](f, "coefRemiseMarge")))
             End Using
         End Sub
 
