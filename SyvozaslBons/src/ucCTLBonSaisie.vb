@@ -771,10 +771,9 @@ Public Class ucCTLBonSaisie
                             pvLig = Me.PrixVente
                         Else
                             ' The same pricing modes apply, but they are based on the article's
-                            ' own average and last purchase prices. newFAMar has no case here and
-                            ' ends in the exception.
+                            ' own average and last purchase prices.
                             Select Case Me.retroInfoList(idDest).ModeRetro
-                                Case TypeRetro.noFAMar
+                                Case TypeRetro.noFAMar, TypeRetro.newFAMar
                                     paLig = prixAchatMoy
 
                                 Case TypeRetro.famar

@@ -478,6 +478,29 @@ Namespace SyvozaslBons
             Next
         End Sub
 
+        <Fact>
+        Public Sub ClientModelEntry_PricesANewFAMarClientAtTheArticlesAverageCost()
+            Using f As New frmCommande, u As New ucCTLBonSaisie
+                u.SetModeBon(TypeBon.Facture, ModeVisualisation.Saisie)
+                ' one article of colour 7 held at an average cost of 20, for client 5
+                Dim dv = CType([Get](f, "dvArtMod2"), C1.Data.C1DataView)
+                Dim art = dv.AddNew()
+                art("idArt") = 101L : art("idMag") = 5 : art("idCoul") = 7 : art("prixAchatMoy") = 20D : art("dernierPA") = 18D : art("prixVente") = 40D : art("quantite") = 3D
+                art.EndEdit()
+                u.SetData(Nothing, New ArrayList, dv)
+                CType([Get](u, "slCoul"), Syvoza.slStVt.cInfoList).Add(7, "Rouge")
+                Dim clients As New Syvoza.slStVt.cInfoListDestBon
+                clients.Add(5, "Client", 1)
+                [Set](u, "slMag", clients)
+                [Set](u, "dataLigne", Syvoza.slStVt.CTLDataType.Couleur)
+                [Set](u, "dataCol", Syvoza.slStVt.CTLDataType.Magasin)
+                u.SetRetroOptions(New Dictionary(Of Integer, cRetroInfo) From {{5, New cRetroInfo(TypeRetro.newFAMar)}}, 0)
+                Invoke(u, "FillGridDataClient")
+                Dim data = CType([Get](u, "gridData"), Syvoza.slStVt.gridElem(,,))
+                Assert.Equal(20.0, CType(data(0, 0, 0), Syvoza.slStVt.gridElemBonSaisie).pa)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
