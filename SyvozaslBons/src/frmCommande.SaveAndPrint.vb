@@ -394,7 +394,7 @@ Partial Public Class frmCommande
                         numBons.Add(row("numero"))
 
                     Case TypeBon.CommandeInterneMag 'Calculé dans bd aussi
-                        row("numero") = CStr(Utils.CalculateNumBon(TypeNumerotationBon.Inventaire, idExp))
+                        row("numero") = CStr(Utils.CalculateNumBon(TypeNumerotationBon.CommandeMagasin, idExp))
                         If numBons Is Nothing Then numBons = New ArrayList
                         numBons.Add(row("numero"))
 
