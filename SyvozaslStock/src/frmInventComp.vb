@@ -536,7 +536,7 @@ Public Class frmInventComp
             Try
 
                 ' The log entry, every stock row and the operation log are written before
-                ' CommitTransaction. An exception skips the commit and is rethrown wrapped.
+                ' CommitTransaction. An exception rolls them back and is rethrown wrapped.
                 slConnect.defs.gTxMgr.StartTransaction()
 
                 Using cmdAddLog As New cProcExec("InventLogCreate")
@@ -588,6 +588,7 @@ Public Class frmInventComp
                 End If
 
             Catch ex As Exception
+                slConnect.defs.gTxMgr.RollbackTransaction()
                 Throw New cTools.SyvozaException(My.Resources.Resources.ErrorErreurDeMiseAJourDuStock, ex)
             End Try
         End If
