@@ -200,10 +200,10 @@ Public Class frmModeleRech : Inherits frmBaseRech
                         .Item(colDef.pvst) = row.Item("PVS")
                         ' A zero quantity would divide by zero, so the unit prices fall back to
                         ' the stored PAM, PVM and PVSM fields. With PA 150 and qtt 3, pam is 50.
-                        If CInt(row.Item("qtt")) <> 0 Then
-                            .Item(colDef.pam) = CV.CMoney(CDbl(row("PA")) / CInt(row("qtt")))
-                            .Item(colDef.pvm) = CV.CMoney(CDbl(row("PV")) / CInt(row("qtt")))
-                            .Item(colDef.pvsm) = CV.CMoney(CDbl(row("PVS")) / CInt(row("qtt")))
+                        If CDec(row.Item("qtt")) <> 0 Then
+                            .Item(colDef.pam) = CV.CMoney(CDbl(row("PA")) / CDec(row("qtt")))
+                            .Item(colDef.pvm) = CV.CMoney(CDbl(row("PV")) / CDec(row("qtt")))
+                            .Item(colDef.pvsm) = CV.CMoney(CDbl(row("PVS")) / CDec(row("qtt")))
                         Else
                             .Item(colDef.pam) = CV.CMoney(row.Item("PAM"))
                             .Item(colDef.pvm) = CV.CMoney(row.Item("PVM"))
