@@ -86,8 +86,6 @@ Public Class frmOptionsExt
     End Sub
 
     Private Sub btDefaultFidel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDefaultFidel.Click
-        ' The local formula is cleared at once, even if the dialog is later cancelled.
-        slBase.defs.MyPoste.FormuleFideliteLocale = ""
         UcFormuleFidel1.Initialize(slCommun.defs.gGlobalOptions.FormuleFidel)
         chkUseFidel.Checked = slCommun.defs.gGlobalOptions.UseFidel
         cleanFormule = True

@@ -63,6 +63,28 @@ Namespace SyvozaCaisse
             Assert.Equal(1, again.ComPort)
         End Sub
 
+        <Fact>
+        Public Sub ExtendedOptions_DefaultLoyaltyThenCancel_KeepsTheLocalFormula()
+            Dim savedRights = slBase.defs.gAccessRights
+            Try
+                slBase.defs.gAccessRights = New cAccessRightsMgr
+                slBase.defs.gAccessRights.ChangePassword(AccessLevel.L1, "dir")
+                slBase.defs.gAccessRights.ChangeLevel("dir")
+                slCommun.defs.gGlobalOptions.ShareFidelInMags = False
+                slBase.defs.MyPoste.FormuleFideliteLocale = "True|0|"
+                Using f As New frmOptionsExt
+                    Using driver As New DialogDriver(
+                            Sub() DialogDriver.Find(Of Button)(f, "btDefaultFidel").PerformClick(),
+                            Sub() DialogDriver.Find(Of Button)(f, "btCancel").PerformClick())
+                        Assert.Equal(DialogResult.Cancel, f.ShowDialog())
+                    End Using
+                End Using
+                Assert.Equal("0|", slBase.defs.MyPoste.FormuleFideliteLocale)
+            Finally
+                slBase.defs.gAccessRights = savedRights
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
