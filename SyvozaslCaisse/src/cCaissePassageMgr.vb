@@ -164,7 +164,7 @@ Public Class cCaissePassageMgr
         Using cx As New dcCaisseDataContext(gDBConfigMgr.cxString)
             With cx
                 ' Without a caisse for this store and day, nothing is deleted or imported.
-                Dim c As Caisse = (From o In .Caisses Where o.idMag = MyPoste.IdMag And o.date = jm).FirstOrDefault
+                Dim c As Caisse = (From o In .Caisses Where o.idMag = idMag And o.date = jm).FirstOrDefault
                 If c Is Nothing Then
                     SyvozaMessage.Show(String.Format(My.Resources.LaCaisseDu0DNExistePasLesInformationsDePassageNOntPasÉtéCréées, jm), My.Resources.GestionDesPassages)
                     Exit Sub
