@@ -110,33 +110,33 @@ Public Class cVendeurMgr
 
     Public ReadOnly Property VendeurLastPointage(ByVal idVendeur As Integer) As Date
         Get
-            Dim i As Integer = dvVendeursCaisse.Find(idVendeur)
-            If dvVendeursCaisse(i)("lastEvtDate") Is DBNull.Value Then
+            Dim i As Integer = dvTousVendeurs.Find(idVendeur)
+            If dvTousVendeurs(i)("lastEvtDate") Is DBNull.Value Then
                 Return Now
             End If
-            Return CDate(dvVendeursCaisse(i)("lastEvtDate"))
+            Return CDate(dvTousVendeurs(i)("lastEvtDate"))
         End Get
     End Property
 
     Public ReadOnly Property IsValidPassword(ByVal idVendeur As Integer, ByVal pass As String) As Boolean
         Get
-            Dim i As Integer = dvVendeursCaisse.Find(idVendeur)
-            If dvVendeursCaisse(i)("password") Is DBNull.Value OrElse pass Is Nothing OrElse pass.Length = 0 Then
+            Dim i As Integer = dvTousVendeurs.Find(idVendeur)
+            If dvTousVendeurs(i)("password") Is DBNull.Value OrElse pass Is Nothing OrElse pass.Length = 0 Then
                 Return False
             End If
-            Return CStr(dvVendeursCaisse(i)("password")).ToLower() = pass.ToLower()
+            Return CStr(dvTousVendeurs(i)("password")).ToLower() = pass.ToLower()
         End Get
     End Property
 
     Public Sub AddPointage(ByVal idVendeur As Integer, ByVal type As typePointage)
-        Dim i As Integer = dvVendeursCaisse.Find(idVendeur)
+        Dim i As Integer = dvTousVendeurs.Find(idVendeur)
 
         If i >= 0 Then
             Dim toto As Date = Nothing
             AddPointage(idVendeur, type, toto, "")
-            dvVendeursCaisse(i)("evtType") = CInt(type)
-            dvVendeursCaisse(i)("lastEvtDate") = toto
-            dvVendeursCaisse(i)("lastEvtMag") = MyPoste.IdMag
+            dvTousVendeurs(i)("evtType") = CInt(type)
+            dvTousVendeurs(i)("lastEvtDate") = toto
+            dvTousVendeurs(i)("lastEvtMag") = MyPoste.IdMag
             SaveDataLocally()
         Else
             SyvozaMessage.Show(My.Resources.ErrorVendeurInconnu, My.Resources.TxtVeuillezRedemarrerLApplication, My.Resources.TitleErreurNonGeree)

@@ -142,6 +142,20 @@ Namespace SyvozaslCaisse
         End Sub
 
         <Fact>
+        Public Sub ClockCode_OfASellerOfThisStore_IsChecked_AfterTheOtherStoresListWasShown()
+            Dim ds As New C1.Data.C1DataSet With {.DataLibrary = "slDataLibrary", .DataSetDef = "DSVendeursCaisse", .SchemaClassName = "Syvoza.slDataLibrary.DataClass"}
+            Dim vd As New C1.Data.C1DataView With {.DataSet = ds, .TableViewName = "VendeursCaisse"}
+            For Each v In {(3, 1, "Abc"), (8, 2, "Xyz")}
+                Dim r As C1.Data.C1DataRow = vd.AddNew()
+                r("idVendeur") = v.Item1 : r("idMag") = v.Item2 : r("nomcomplet") = "V" & v.Item1 : r("password") = v.Item3 : r.EndEdit()
+            Next
+            Syvoza.slCommun.Utils.WriteCryptedXML(ds, dataDir & "\DBVendeurs.xml")
+            Dim mgr As New cVendeurMgr
+            Assert.Equal(1, mgr.AutresVendeurs.Count)          ' the "other seller" dialog's list, left unchosen
+            Assert.True(mgr.IsValidPassword(3, "abc"))         ' the clock-in grid's code check
+        End Sub
+
+        <Fact>
         Public Sub LocalVatFile_MapsEachRateOfTheTill_TheLastOneToo()
             ' tvaLocale.csv: one local rate a line, for the till's rates in order (5.5 %, then 20 %).
             Dim csv As String = Application.StartupPath & "\tvaLocale.csv"
