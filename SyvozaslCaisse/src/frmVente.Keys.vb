@@ -824,7 +824,7 @@ Partial Public Class frmVente
 
     Public Shared Sub WriteAIRTAG_MODIF()
         'Format AIRTAG : AAAA-MM-JJTHH:MM:SS;NumMagasin;NumTerminal;EtatDuTerminal;CodeBarredelaCarte;|
-        Dim str As String = String.Format("{0};{1};{2};MODIFICATION_PANIER;", Now.ToShortDateString, Now.ToShortTimeString, MyPoste.MagName)
+        Dim str As String = String.Format("{0:s};{1};{2};MODIFICATION_PANIER;", Now, MyPoste.MagName, MyPoste.CaisseNumber)
         ' The file is overwritten, not appended, so it holds only the last basket change. It is
         ' written in the system ANSI code page.
         My.Computer.FileSystem.WriteAllText(kAirtagResultFile, str, False, System.Text.Encoding.Default)
