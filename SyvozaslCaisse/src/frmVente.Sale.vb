@@ -1442,7 +1442,7 @@ Partial Public Class frmVente
    ''' </summary>
    Public Shared Function WriteAIRTAG_AttenteCarte(ByRef v As Double) As Boolean
       If File.Exists(kAirtagResultFile) Then File.Delete(kAirtagResultFile)
-      My.Computer.FileSystem.WriteAllText(kAirtagAttenteCarteCadeauFile, String.Format("{0};{1};{2};ATTENTE_CARTE;{3};", Now.ToShortDateString, Now.ToShortTimeString, MyPoste.MagName, v), False, System.Text.Encoding.Default)
+      My.Computer.FileSystem.WriteAllText(kAirtagAttenteCarteCadeauFile, String.Format("{0:s};{1};{2};ATTENTE_CARTE;{3};", Now, MyPoste.MagName, MyPoste.CaisseNumber, v), False, System.Text.Encoding.Default)
       Dim limite As Date = Now.AddSeconds(30)
       While Now < limite
          If File.Exists(kAirtagResultFile) Then
