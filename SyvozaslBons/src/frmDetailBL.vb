@@ -33,7 +33,7 @@ Partial Public Class frmDetailBL
     Me.tbRemise.Value = If(Me.dvBon.Item(0)("remise") Is DBNull.Value, 0, CDbl(Me.dvBon.Item(0)("remise")))
     ' Discount percent turned into a price multiplier, e.g. a 12.5 % discount gives 1 - 12.5 / 100
     ' = 0.875.
-    Me.coefRemiseMarge = 1 - If(Me.dvBon.Item(0)("remise") Is DBNull.Value, 0, CDbl(Me.dvBon.Item(0)("remise"))) / 100
+    Me.coefRemiseMarge = 1 - CDbl(Me.tbRemise.Value) / 100
     Me.lblGainGlobal.Visible = False
     Me.lblMargeGlobale.Visible = False
     Me.lblTGainGlobal.Visible = False
